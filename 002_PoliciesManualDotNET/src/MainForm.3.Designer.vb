@@ -1,0 +1,57 @@
+Partial Class MainForm
+    Inherits Crownwood.DotNetMagic.Forms.DotNetMagicForm
+
+    Friend WithEvents compileHandbookToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents FontDialog1 As System.Windows.Forms.FontDialog
+    Friend WithEvents ToolStripLabel4 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents styleListToolStripComboBox As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ToolStripLabel5 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents EditStylesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents InsertToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PageBreakToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator14 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents FileToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PictureToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents TmpBPanel As System.Windows.Forms.Panel
+    Friend WithEvents TabControl2 As Crownwood.DotNetMagic.Controls.TabControl
+    Friend WithEvents TabPage3 As Crownwood.DotNetMagic.Controls.TabPage
+    Friend WithEvents SplitContainer2 As System.Windows.Forms.SplitContainer
+    Friend WithEvents approvedByTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents appByEmpListButton As System.Windows.Forms.Button
+    Friend WithEvents createdDateTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents modifiedByTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents modifiedDateTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents createdByTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents statusComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents policyTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents policyNoTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents MPanel As System.Windows.Forms.Panel
+    Friend WithEvents Panel6 As System.Windows.Forms.Panel
+    Friend WithEvents ToolStrip5 As System.Windows.Forms.ToolStrip
+    Friend WithEvents StyleToolStripComboBox As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents FontToolStripComboBox As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents SizeToolStripComboBox As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents BoldToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ItalicToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents UnderlineToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator29 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents LeftToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents CenterToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents RightToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents JustifyToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator30 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents NumberingToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BulletsToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents DecIndentToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents IncIndentToolStripButton As System.Windows.Forms.ToolStripButton
+End Class

@@ -1,0 +1,49 @@
+Partial Class MainForm
+    Inherits Crownwood.DotNetMagic.Forms.DotNetMagicForm
+
+    Friend WithEvents searchWordTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents whomToApplyButton As System.Windows.Forms.Button
+    Friend WithEvents whomToApplyTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents TableLayoutPanel8 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents ButtonWithStyle1 As Crownwood.DotNetMagic.Controls.ButtonWithStyle
+    Friend WithEvents TableLayoutPanel9 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents ButtonWithStyle2 As Crownwood.DotNetMagic.Controls.ButtonWithStyle
+    Friend WithEvents goBackwardToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents policyToolStripSplitButton As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents ToolStripSeparator35 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents goForwardToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripLabel6 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripSeparator36 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents AddNewPolicyToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddNewHeadingToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator34 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents DeleteThePolicyToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeleteTheHeadingToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator37 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MoveUpToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MoveDownToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator38 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents RenameThePolicyToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator39 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CutToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PasteToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BeforeToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AfterToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator40 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents AsChildToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator41 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CheckForUpdatesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents emailHandbookToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripLabel7 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents NotificationGeneralToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NotificationViaEmailToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UnderstandingEmployeesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OptionsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EmailBodyTextToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator22 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TreeViewBackgroundToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ViewComplianceByPoliciesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ViewComplianceByEmployeesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator42 As System.Windows.Forms.ToolStripSeparator
+End Class
