@@ -287,7 +287,7 @@ Public Class ExportPoliciesForm
             If excelVersion = XlVersionStatus.VersionExcel2007OrLater Then word.FileValidation = MsoFileValidationMode.msoFileValidationSkip
             word.Visible = True
             doc2 = word.Documents.Add(Missing.Value, Missing.Value, Missing.Value, Missing.Value)
-            word.WindowState = Word.WdWindowState.wdWindowStateNormal
+            word.WindowState = Microsoft.Office.Interop.Word.WdWindowState.wdWindowStateNormal
             word.Left = 0
             word.Top = 0
             word.Width = 400

@@ -692,7 +692,7 @@ Public Class Handbook
             ul = 70
             ur = 70
 
-            xconv = Microsoft.VisualBasic.Compatibility.VB6.TwipsPerPixelX
+            xconv = 1440 / GCurDpi
             TE.TerSetMarginEx(-2, ul * xconv, ur * xconv, -1, -1, -1, -1, True)
 
             '----------------------------
@@ -1540,7 +1540,7 @@ Public Class Handbook
             _TE.TerPosTable(tableTopLine, table_rowHeight, 1, extracol, True)
             ' The date is written in "dd MMM yyyy" form, with a two-digit day, an abbreviated
             ' month name and a four-digit year.
-            _TE.TerInsertText(Microsoft.VisualBasic.Compatibility.VB6.Format(mRow.Item("CreatedDate"), "dd MMM yyyy"), -1, -1, True)
+            _TE.TerInsertText(Format(mRow.Item("CreatedDate"), "dd MMM yyyy"), -1, -1, True)
             _TE.SetTerParaFmt(2, True, True)
 
 
@@ -2049,7 +2049,7 @@ Public Class Handbook
                             SetHeaderStyle(Tern1)
                             Tern1.InsertTerText(_header.Text, True)
 
-                            Tern1.TerInsertDrawObject(3, 0, -1, tWidth - (Microsoft.VisualBasic.Compatibility.VB6.TwipsPerPixelX * LeftMarginPixels + Microsoft.VisualBasic.Compatibility.VB6.TwipsPerPixelX * RightMarginPixels), -1)
+                            Tern1.TerInsertDrawObject(3, 0, -1, tWidth - ((1440 / GCurDpi) * LeftMarginPixels + (1440 / GCurDpi) * RightMarginPixels), -1)
                             Tern1.TerCommand(677)
                         End If
 
@@ -2060,7 +2060,7 @@ Public Class Handbook
                             SetFooterStyle(Tern1)
                             Tern1.InsertTerText(_footer.Text, True)
 
-                            Tern1.TerInsertDrawObject(3, 0, -100, tWidth - (Microsoft.VisualBasic.Compatibility.VB6.TwipsPerPixelX * LeftMarginPixels + Microsoft.VisualBasic.Compatibility.VB6.TwipsPerPixelX * RightMarginPixels), -1)
+                            Tern1.TerInsertDrawObject(3, 0, -100, tWidth - ((1440 / GCurDpi) * LeftMarginPixels + (1440 / GCurDpi) * RightMarginPixels), -1)
 
                             Tern1.TerCommand(677)
                         End If
@@ -2085,7 +2085,7 @@ Public Class Handbook
 
 
                             If Not BlFTRPrinted Then
-                                Tern1.TerInsertDrawObject(3, 0, -100, tWidth - (Microsoft.VisualBasic.Compatibility.VB6.TwipsPerPixelX * LeftMarginPixels + Microsoft.VisualBasic.Compatibility.VB6.TwipsPerPixelX * RightMarginPixels), -1)
+                                Tern1.TerInsertDrawObject(3, 0, -100, tWidth - ((1440 / GCurDpi) * LeftMarginPixels + (1440 / GCurDpi) * RightMarginPixels), -1)
                             End If
 
                             Tern1.TerCommand(677)

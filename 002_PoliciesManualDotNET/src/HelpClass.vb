@@ -369,13 +369,11 @@ End Class
 ''' </summary>
 Public Class INIAccess
 
-    Private Declare Unicode Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringW" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
     ''' <summary>
     ''' The Unicode alias means buffers and sizes are counted in characters. nSize is the capacity
     ''' of lpReturnedString, and the return value is the number of characters copied, not counting
     ''' the terminating null.
     ''' </summary>
-    Private Declare Unicode Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringW" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
 
     Public Shadows Function INIRead(ByVal INIPath As String, ByVal SectionName As String, ByVal KeyName As String, ByVal DefaultValue As String) As String
         Dim sPadStr As String    ' allocate to receive return string
@@ -389,7 +387,7 @@ Public Class INIAccess
         ' Keeps only the characters the API reported. A return of 0 (a missing key with an empty
         ' default) gives "". A missing key with a non-empty default returns that default.
         If x > 0 Then INIRead = sPadStr.Substring(0, x) _
-                    Else : INIRead = ""
+                    Else INIRead = ""
     End Function
 
     Public Shadows Function INIRead(ByVal INIPath As String, ByVal SectionName As String, ByVal KeyName As String) As String

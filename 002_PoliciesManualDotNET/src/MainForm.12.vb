@@ -226,7 +226,7 @@ Partial Public Class MainForm
             Dim guidID As String = ""
             Dim strWebApproval As String = ""
             guidID = System.Guid.NewGuid.ToString
-            If mamcl.clsCommonMod.DecryptFile(IO.Path.Combine(CommonAppDataProductDir, PSettingsINIFileName), IO.Path.Combine(Decrypted_FileDir, guidID & ".ini")) = False Then
+            If clsCommonMod.DecryptFile(IO.Path.Combine(CommonAppDataProductDir, PSettingsINIFileName), IO.Path.Combine(Decrypted_FileDir, guidID & ".ini")) = False Then
                 Throw New Exception("File Decryption failed!")
             End If
             strWebApproval = INIAcc.INIRead(IO.Path.Combine(Decrypted_FileDir, guidID & ".ini"), "Application Info", "WebApproval", "No")

@@ -459,34 +459,34 @@ Partial Public Class MainForm
                             ' FontStyleForFontDiag is compared to one style at a time. If it holds
                             ' Bold together with Italic, it equals neither value, so choosing bold
                             ' still marks the text as modified.
-                            If (_ternWin.FontStyleForFontDiag <> FontStyle.Bold) Then
+                            If (_ternWin.FontStyleForFontDiag <> Drawing.FontStyle.Bold) Then
                                 _policyTree.PolicyBodyTextStyleModified = True
                             End If
                             Tern1.SetTerCharStyle(2, True, True)
                         Else
-                            If (_ternWin.FontStyleForFontDiag = FontStyle.Bold) Then
+                            If (_ternWin.FontStyleForFontDiag = Drawing.FontStyle.Bold) Then
                                 _policyTree.PolicyBodyTextStyleModified = True
                             End If
                             Tern1.SetTerCharStyle(2, False, True)
                         End If
                         If .Font.Italic Then
-                            If (_ternWin.FontStyleForFontDiag <> FontStyle.Italic) Then
+                            If (_ternWin.FontStyleForFontDiag <> Drawing.FontStyle.Italic) Then
                                 _policyTree.PolicyBodyTextStyleModified = True
                             End If
                             Tern1.SetTerCharStyle(4, True, True)
                         Else
-                            If (_ternWin.FontStyleForFontDiag = FontStyle.Italic) Then
+                            If (_ternWin.FontStyleForFontDiag = Drawing.FontStyle.Italic) Then
                                 _policyTree.PolicyBodyTextStyleModified = True
                             End If
                             Tern1.SetTerCharStyle(4, False, True)
                         End If
                         If .Font.Underline Then
-                            If (_ternWin.FontStyleForFontDiag <> FontStyle.Underline) Then
+                            If (_ternWin.FontStyleForFontDiag <> Drawing.FontStyle.Underline) Then
                                 _policyTree.PolicyBodyTextStyleModified = True
                             End If
                             Tern1.SetTerCharStyle(1, True, True)
                         Else
-                            If (_ternWin.FontStyleForFontDiag = FontStyle.Underline) Then
+                            If (_ternWin.FontStyleForFontDiag = Drawing.FontStyle.Underline) Then
                                 _policyTree.PolicyBodyTextStyleModified = True
                             End If
                             Tern1.SetTerCharStyle(1, False, True)

@@ -135,7 +135,7 @@ Partial Public Class MainForm
     ''' _tempTern is not WithEvents, so events it raises reach no Handles-bound handler unless code
     ''' subscribes with AddHandler.
     ''' </summary>
-    Private _tempTern As Tern
+    Private _tempTern As SubSystems.TE.Tern
 
     ' ------------- font panel ---------------
     Private _doFontComboBoxTextUpdate As Boolean

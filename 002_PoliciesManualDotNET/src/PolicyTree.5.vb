@@ -180,7 +180,7 @@ Partial Public Class PolicyTree
             _tern1.SetTerCursorPos(-1, 0, True)
             ' Merge fields are filled with data unless author mode is checked, so authors see the
             ' raw fields.
-            If _mainForm.authorModeToolStripButton.CheckState <> CheckState.Checked Then
+            If _mainForm.authorModeToolStripButton.CheckState <> Windows.Forms.CheckState.Checked Then
                 _tern1.TerMergeFields("MergeFields", "MergeData", True)
             End If
             _tern1.DeselectTerText(True)

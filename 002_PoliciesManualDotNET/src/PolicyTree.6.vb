@@ -232,10 +232,10 @@ Partial Public Class PolicyTree
                 ' Catch.
                 If _mainForm.ActivationInst.MyProdInfo.CurProdEdition = CType(3, BRADANOR_Product_Activation.clsActivation.ProductEdition) Then
                     'Consultant edition
-                    data = ELDARELConsultantDetailsDtTable.Rows(0).Item("ConLong")
+                    data = GINIConsultantDetailsDtTable.Rows(0).Item("ConLong")
                 Else
                     'Standard or sales demo version?
-                    data = ELDARELCompanyDetailsDtTable.Rows(0).Item("BusiEntityName")
+                    data = GINICompanyDetailsDtTable.Rows(0).Item("BusiEntityName")
                 End If
                 Return True
             ElseIf name.ToUpper = "CLIENTCOMPANYNAME" Then
@@ -245,7 +245,7 @@ Partial Public Class PolicyTree
                     'Consultant edition
                     data = PMClientDetailsDtTable.Rows(0).Item("BusiEntityName")
                 Else
-                    data = ELDARELCompanyDetailsDtTable.Rows(0).Item("BusiEntityName")
+                    data = GINICompanyDetailsDtTable.Rows(0).Item("BusiEntityName")
                 End If
                 Return True
             Else

@@ -146,7 +146,10 @@ Partial Public Class PolicyTree
 		End Set
 	End Property
 
-	Public WriteOnly Property HandBook() As Handbook
+	Public Property HandBook() As Handbook
+		Get
+			Return _handBook
+		End Get
 		Set(ByVal Value As Handbook)
 			_handBook = Value
 		End Set

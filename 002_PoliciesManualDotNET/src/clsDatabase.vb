@@ -181,6 +181,30 @@ Public Class clsDatabase
 
     End Sub
 
+    'ExecuteScalar
+    Public Function ExecuteScalar(ByVal sql As String) As Object
+        Dim connection As OleDbConnection = Nothing
+        Dim dbCmd As OleDbCommand
+
+        Try
+            connection = New OleDbConnection(_connectionString)
+            dbCmd = New OleDbCommand
+            dbCmd.Connection = connection
+            connection.Open()
+
+            dbCmd.CommandText = sql
+            ' The first column of the first row, or Nothing when the query returns no rows.
+            Return dbCmd.ExecuteScalar()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error in ExecuteScalar", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+            Return Nothing
+        Finally
+            If (Not connection.State = ConnectionState.Closed) Then
+                connection.Close()
+            End If
+        End Try
+    End Function
+
     ''' <summary>
     ''' Keeps a single workbook slot in the SpreadSheet row with ID 1, so each call replaces the
     ''' previously stored file. It also creates that row, and adds the ExcelFileName column,

@@ -6,8 +6,10 @@ Imports System.Data.OleDb
 Imports System.Windows.Forms
 
 Public Class clsOnlineUpdateClient
-    Private Const UpdateURL As String = "http://updates.example/ProductUpdate/Update.asp"
-    Private Const FileUpdateURL As String = "http://updates.example/ProductUpdate/FileUpdates"
+    ' The update addresses are the UpdateURL and FileUpdateURL settings of this program's .config
+    ' file, which point at this machine; the fixed addresses stand only for a missing setting.
+    Private Shared ReadOnly UpdateURL As String = UpdateSetting("UpdateURL", "http://updates.example/ProductUpdate/Update.asp")
+    Private Shared ReadOnly FileUpdateURL As String = UpdateSetting("FileUpdateURL", "http://updates.example/ProductUpdate/FileUpdates")
     Public Event endall()
     Private wClient As System.Net.WebClient
     Private t As String
@@ -43,7 +45,7 @@ Public Class clsOnlineUpdateClient
         sw.WriteLine(vbTab + vbTab + "<add key=" + Chr(34) + "ProcessName" + Chr(34) + " value=" + Chr(34) + AssemblyName + Chr(34) + " />")
         sw.WriteLine(vbTab + vbTab + "<add key=" + Chr(34) + "WaitParentToExit" + Chr(34) + " value=" + Chr(34) + "1" + Chr(34) + " />")
         sw.WriteLine(vbTab + vbTab + "<add key=" + Chr(34) + "KillParentAfterWait" + Chr(34) + " value=" + Chr(34) + "1" + Chr(34) + " />")
-        sw.WriteLine(vbTab + vbTab + "<add key=" + Chr(34) + "UpdateURL" + Chr(34) + " value=" + Chr(34) + "http://updates.example/ProductUpdate/FileUpdates/" + AssemblyName + "_" + AssemblyVersion + ".msi" + Chr(34) + " />")
+        sw.WriteLine(vbTab + vbTab + "<add key=" + Chr(34) + "UpdateURL" + Chr(34) + " value=" + Chr(34) + FileUpdateURL + "/" + AssemblyName + "_" + AssemblyVersion + ".msi" + Chr(34) + " />")
         sw.WriteLine(vbTab + vbTab + "<add key=" + Chr(34) + "BasePath" + Chr(34) + " value=" + Chr(34) + Path.GetDirectoryName(Application.ExecutablePath) + Chr(34) + " />")
         sw.WriteLine(vbTab + vbTab + "<add key=" + Chr(34) + "StartExe" + Chr(34) + " value=" + Chr(34) + StartupExe + Chr(34) + " />")
         sw.WriteLine(vbTab + vbTab + "<add key=" + Chr(34) + "KillParentAfterWait" + Chr(34) + " value=" + Chr(34) + "1" + Chr(34) + " />")
@@ -56,6 +58,11 @@ Public Class clsOnlineUpdateClient
         Process.Start(Path.GetDirectoryName(Application.ExecutablePath) + "\RestarterPM.exe", RestartInst)
         RaiseEvent endall()
     End Sub
+
+    Private Shared Function UpdateSetting(ByVal key As String, ByVal fixedAddress As String) As String
+        Dim setting As System.Configuration.KeyValueConfigurationElement = System.Configuration.ConfigurationManager.OpenExeConfiguration(GetType(clsOnlineUpdateClient).Assembly.Location).AppSettings.Settings(key)
+        Return If(setting IsNot Nothing, setting.Value, fixedAddress)
+    End Function
 
     Private Sub SetUpdateCheckDate()
         Try

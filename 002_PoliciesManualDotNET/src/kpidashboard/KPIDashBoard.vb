@@ -75,12 +75,14 @@ Namespace kpidashboard
         Public Sub New()
             MyBase.New
             ' Goes through the shadowed Url setter below, so the same credential rule governs this
-            ' first address and any later change of address.
-            Me.Url = "https://www.kpi-service.example/kpidashboard.asmx"
-            ' The fixed address is https on its default port 443 with a host other than localhost.
-            ' IsLocalFileSystemWebService therefore returns False (443 is below 1024) and the Else
-            ' branch runs. The first branch is taken only for a localhost address on port 1024 or
-            ' higher.
+            ' first address and any later change of address. The address is the KPIDashboardUrl
+            ' setting of this program's .config file, which points at this machine; the fixed
+            ' address stands only for a missing setting.
+            Dim setting As System.Configuration.KeyValueConfigurationElement = System.Configuration.ConfigurationManager.OpenExeConfiguration(GetType(KPIDashBoard).Assembly.Location).AppSettings.Settings("KPIDashboardUrl")
+            Me.Url = If(setting IsNot Nothing, setting.Value, "https://www.kpi-service.example/kpidashboard.asmx")
+            ' Neither the setting's 127.0.0.1 address nor the fixed https one (port 443) names the
+            ' host localhost, so IsLocalFileSystemWebService returns False and the Else branch
+            ' runs. The first branch is taken only for a localhost address on port 1024 or higher.
             If (Me.IsLocalFileSystemWebService(Me.Url) = true) Then
                 ' For a local endpoint, default credentials are switched on but the flag stays
                 ' False, so a later move to a remote Url switches them off again.

@@ -1,0 +1,49 @@
+''' <summary>
+''' Asks for the admin password and compares it, case and all, with UserPWD of the ADMIN row of
+''' mstUserID in oDB, the employee database. OK closes the form with DialogResult.OK only on a
+''' match; a wrong password is reported and may be typed again. oDB must be set before OK.
+''' </summary>
+Public Class frmLogon
+    Public oDB As clsDatabase
+
+    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
+        Dim oConn As OleDb.OleDbConnection = Nothing
+        Dim oReader As OleDb.OleDbDataReader = Nothing
+        Dim adminPwd As String = Nothing
+
+        Try
+            oConn = oDB.Connection
+            oConn.Open()
+            Dim oComm As OleDb.OleDbCommand = oConn.CreateCommand()
+            oComm.CommandText = "SELECT UserPWD FROM mstUserID WHERE UserID = @UserID"
+            oComm.Parameters.Add("@UserID", OleDb.OleDbType.VarChar).Value = "ADMIN"
+            oReader = oComm.ExecuteReader()
+            ' No ADMIN row leaves adminPwd Nothing, which matches no typed password.
+            If oReader.Read Then
+                If IsDBNull(oReader(0)) Then
+                    adminPwd = String.Empty
+                Else
+                    adminPwd = oReader(0).ToString
+                End If
+            End If
+            oReader.Close()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error in btnOK_Click", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+            Return
+        Finally
+            If oConn IsNot Nothing AndAlso oConn.State <> ConnectionState.Closed Then
+                oConn.Close()
+            End If
+        End Try
+
+        If String.Equals(adminPwd, txtPassword.Text) Then
+            Me.DialogResult = DialogResult.OK
+            Me.Close()
+        Else
+            MessageBox.Show("The admin password is not correct.", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            txtPassword.SelectAll()
+            txtPassword.Focus()
+        End If
+    End Sub
+
+End Class

@@ -1,0 +1,163 @@
+Imports EmpIntegration
+Imports Crownwood.DotNetMagic.Controls
+
+''' <summary>
+''' 003: the employee trees of two employee databases, copied through Form1 (whole tree, or
+''' dragged nodes) and filled from a CSV file through Form2.
+''' </summary>
+<TestFixture>
+Public Class EmpIntegrationTests
+    Private _dir As String
+    Private _src As String
+    Private _dest As String
+
+    <SetUp>
+    Public Sub MakeDatabases()
+        _dir = Path.Combine(Path.GetTempPath(), "emp" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(_dir)
+        _src = MakeKpd("src.kpd", "1,Company,,,0,GROUP,1", "2,Sales,,,1,GROUP,1", "3,,Ann,Smith,2,EMPLOYEE,1", "4,,Bob,Jones,1,EMPLOYEE,1")
+        _dest = MakeKpd("dest.kpd", "1,Head Office,,,0,GROUP,1", "2,Team,,,1,GROUP,1")
+    End Sub
+
+    <TearDown>
+    Public Sub RemoveDatabases()
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            f.Dispose()
+        Next
+        Directory.Delete(_dir, True)
+    End Sub
+
+    ''' <summary>An employee database with the EmployeeTree table 002 creates, and rows "id,group,first,last,parent,type,order".</summary>
+    Private Function MakeKpd(ByVal name As String, ByVal ParamArray rows() As String) As String
+        Dim file As String = Path.Combine(_dir, name)
+        IO.File.WriteAllBytes(file, New Byte() {})
+        Dim db As New clsDatabase(file, "ADMIN", "")
+        db.ExecuteNonQuery("CREATE TABLE EmployeeTree (EmployeeTreeID AUTOINCREMENT PRIMARY KEY, GroupName TEXT(200), FirstName TEXT(200), LastName TEXT(200), " &
+            "Email TEXT(200), EmployeeID TEXT(200), DateOfBirth DATETIME, Gender BIT, Depth INTEGER, NodeOrder INTEGER, PNodeID INTEGER, NodeType TEXT(20), " &
+            "CreatedBy BIT, ModifiedBy BIT, ApprovedBy BIT, Deleted BIT)")
+        For Each r As String In rows
+            Dim v() As String = r.Split(","c)
+            db.ExecuteNonQuery(String.Format("INSERT INTO EmployeeTree (EmployeeTreeID, GroupName, FirstName, LastName, Email, PNodeID, NodeType, NodeOrder, Depth) VALUES ({0}, '{1}', '{2}', '{3}', '{2}@example.com', {4}, '{5}', {6}, 1)", v))
+        Next
+        db.Connection.Close()
+        Return file
+    End Function
+
+    Private Function Rows(ByVal file As String, ByVal where As String) As DataTable
+        Dim db As New clsDatabase(file, "ADMIN", "")
+        Dim dt As DataTable = db.ExecuteReader("SELECT * FROM EmployeeTree WHERE " & where)
+        db.Connection.Close()
+        Return dt
+    End Function
+
+    ''' <summary>Shows Form1 and loads both files through its Search buttons and file dialogs.</summary>
+    Private Function LoadedForm1() As Form1
+        Dim f As New Form1
+        f.Show()
+        Using New Dialogs(Dialogs.PickFile(_src), Dialogs.PickFile(_dest))
+            f.btnSource.PerformClick()
+            f.btnSearchDest.PerformClick()
+        End Using
+        Return f
+    End Function
+
+    <Test>
+    Public Sub LoadsBothTreesAndSaysWhenAFileHasNoRoot()
+        Dim f As Form1 = LoadedForm1()
+        Assert.AreEqual("Company", f.tvSrc.Nodes(0).Text)
+        Assert.AreEqual(New String() {"Jones, Bob", "Sales"}, f.tvSrc.Nodes(0).Nodes.Cast(Of Node).Select(Function(n) n.Text).ToArray())
+        Assert.AreEqual("Smith, Ann", f.tvSrc.Nodes(0).Nodes(1).Nodes(0).Text)
+        Assert.AreEqual("Team", f.tvDest.Nodes(0).Nodes(0).Text)
+
+        Dim noRoot As String = MakeKpd("noroot.kpd", "5,Orphans,,,3,GROUP,1")
+        Using d As New Dialogs(Dialogs.PickFile(noRoot), Dialogs.Reply(DialogResult.OK))
+            f.btnSource.PerformClick()
+            Assert.That(d.Seen.Last(), Does.Contain("Root Employee tree not found"))
+        End Using
+        Assert.AreEqual(0, f.tvSrc.Nodes.Count)
+    End Sub
+
+    <Test>
+    Public Sub CopiesTheWholeSourceTreeUnderTheDestinationRoot()
+        Dim f As Form1 = LoadedForm1()
+        Using d As New Dialogs(Dialogs.Reply(DialogResult.Yes), Dialogs.Reply(DialogResult.OK))
+            f.btnAdd.PerformClick()
+            Assert.That(d.Seen.Last(), Does.EndWith("Finish"))
+        End Using
+        Dim sales As DataTable = Rows(_dest, "GroupName = 'Sales' AND PNodeID = 1")
+        Assert.AreEqual(1, sales.Rows.Count)
+        Assert.AreEqual(1, Rows(_dest, "LastName = 'Smith' AND PNodeID = " & sales.Rows(0)("EmployeeTreeID")).Rows.Count)
+        Assert.AreEqual(1, Rows(_dest, "LastName = 'Jones' AND PNodeID = 1").Rows.Count)
+        Assert.AreEqual(3, f.tvDest.Nodes(0).Nodes.Count, "the destination tree is shown again")
+    End Sub
+
+    <Test>
+    Public Sub DraggedSourceNodesLandUnderTheDestinationGroup()
+        Dim f As Form1 = LoadedForm1()
+        f.tvSrc.SelectedNode = f.tvSrc.Nodes(0).Nodes(1)
+        Dim team As Node = f.tvDest.Nodes(0).Nodes(0)
+        Dim centre As Point = f.tvDest.PointToScreen(New Point(team.Bounds.X + 5, team.Bounds.Y + team.Bounds.Height \ 2))
+        Dim drag As New DragEventArgs(New DataObject(f.tvSrc.SelectedNode), 0, centre.X, centre.Y, DragDropEffects.Copy, DragDropEffects.Copy)
+        Using d As New Dialogs(Dialogs.Reply(DialogResult.Yes))
+            Invoke(f.tvDest, "OnDragOver", drag)
+            Invoke(f.tvDest, "OnDragDrop", drag)
+            Assert.That(d.Seen.First(), Does.Contain("under Team"))
+        End Using
+        Dim sales As DataTable = Rows(_dest, "GroupName = 'Sales' AND PNodeID = 2")
+        Assert.AreEqual(1, sales.Rows.Count)
+        Assert.AreEqual(1, Rows(_dest, "LastName = 'Smith' AND PNodeID = " & sales.Rows(0)("EmployeeTreeID")).Rows.Count)
+        Assert.AreEqual(0, Rows(_dest, "LastName = 'Jones'").Rows.Count, "only the selected node is copied")
+    End Sub
+
+    <Test>
+    Public Sub DroppingOnAnEmployeeIsRefused()
+        Dim f As Form1 = LoadedForm1()
+        f.tvSrc.SelectedNode = f.tvSrc.Nodes(0).Nodes(0)
+        f.tvDest.SelectedNode = f.tvDest.Nodes(0)
+        f.tvDest.SelectedNode.Tag = "EMPLOYEE"
+        Dim drag As New DragEventArgs(Nothing, 0, -1, -1, DragDropEffects.Copy, DragDropEffects.Copy)
+        Using d As New Dialogs(Dialogs.Reply(DialogResult.OK))
+            Invoke(f.tvDest, "OnDragDrop", drag)
+            Assert.That(d.Seen.Single(), Does.Contain("Can not copy under Employee"))
+        End Using
+        Assert.AreEqual(2, Rows(_dest, "1 = 1").Rows.Count)
+    End Sub
+
+    <Test>
+    Public Sub ImportsEmployeesFromACsvFileAndMarksEachRowDone()
+        Dim csv As String = Path.Combine(_dir, "staff.csv")
+        File.WriteAllText(csv, "Last,First,Email,Group" & vbLf & "Brown,Carl,carl@example.com,Team" & vbLf & "Green,Dana,dana@example.com,Warehouse" & vbLf)
+        Dim f As New Form2
+        f.Show()
+        Using d As New Dialogs(Dialogs.PickFile(csv), Dialogs.PickFile(_dest), Dialogs.Reply(DialogResult.Yes), Dialogs.Reply(DialogResult.OK))
+            f.btnSource.PerformClick()
+            f.btnSearchDest.PerformClick()
+            f.btnAdd.PerformClick()
+            Assert.That(d.Seen.Last(), Does.EndWith("Finish"))
+        End Using
+        Assert.AreEqual(1, Rows(_dest, "LastName = 'Brown' AND FirstName = 'Carl' AND PNodeID = 2").Rows.Count)
+        Dim warehouse As DataTable = Rows(_dest, "GroupName = 'Warehouse' AND PNodeID = 1")
+        Assert.AreEqual(1, warehouse.Rows.Count, "a missing group is created under the root")
+        Assert.AreEqual(1, Rows(_dest, "LastName = 'Green' AND PNodeID = " & warehouse.Rows(0)("EmployeeTreeID")).Rows.Count)
+        Assert.AreEqual("DONE", f.wbv.ActiveWorksheet.Cells(1, 4).Value)
+        Assert.AreEqual("DONE - Add Group", f.wbv.ActiveWorksheet.Cells(2, 4).Value)
+    End Sub
+
+    <Test>
+    Public Sub ReplaceShowsItsMessageAndCloseClosesTheForm()
+        Dim f As New Form2
+        f.Show()
+        ' The designer hides the button; shown, it asks and answers as its handler says.
+        f.btnReplace.Visible = True
+        Using d As New Dialogs(Dialogs.Reply(DialogResult.Yes), Dialogs.Reply(DialogResult.OK))
+            f.btnReplace.PerformClick()
+            Assert.That(d.Seen.Last(), Does.EndWith(": Replacing"))
+        End Using
+        f.btnSave.PerformClick()
+        Assert.IsTrue(f.IsDisposed OrElse Not f.Visible)
+    End Sub
+
+    Private Shared Sub Invoke(ByVal target As Object, ByVal method As String, ByVal arg As Object)
+        target.GetType().GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, New Object() {arg})
+    End Sub
+End Class
