@@ -661,7 +661,7 @@ Public Class ConvertToKPIDashboard
             End If
 
             ' Checking for the existance of the setting file
-            Const INI_SETTING_FILEPATH As String = "C:\pdf995\res\pdf995.ini"
+            Dim INI_SETTING_FILEPATH As String = _mainForm.PDF995SettingsFile()
             Dim pathExists As Boolean = System.IO.File.Exists(INI_SETTING_FILEPATH)
             If (pathExists = False) Then
                 ' The output location can only be set through this INI file. Without it the method

@@ -747,11 +747,11 @@ noAccess:
             ExpFilePath = strTempDir & "\" & ExpFileName & ".pdf"
 
             If File.Exists(ExpFilePath) = True Then Kill(ExpFilePath)
-            If File.Exists("C:\pdf995\res\pdf995.ini") = False Then Throw New Exception("Setting file does not exist.")
+            If File.Exists(_mainForm.PDF995SettingsFile()) = False Then Throw New Exception("Setting file does not exist.")
 
-            INIAcc.INIWrite("C:\pdf995\res\pdf995.ini", "Parameters", "Output File", ExpFilePath)
-            INIAcc.INIWrite("C:\pdf995\res\pdf995.ini", "Parameters", "Product Code", "YOUR_PDF995_PRODUCT_CODE")
-            INIAcc.INIWrite("C:\pdf995\res\pdf995.ini", "Parameters", "Autolaunch", "0")
+            INIAcc.INIWrite(_mainForm.PDF995SettingsFile(), "Parameters", "Output File", ExpFilePath)
+            INIAcc.INIWrite(_mainForm.PDF995SettingsFile(), "Parameters", "Product Code", "YOUR_PDF995_PRODUCT_CODE")
+            INIAcc.INIWrite(_mainForm.PDF995SettingsFile(), "Parameters", "Autolaunch", "0")
 
             Dim myP As New System.Drawing.Printing.PrinterSettings
             Dim myPS As New System.Drawing.Printing.PageSettings

@@ -11,6 +11,15 @@ Partial Public Class MainForm
     Inherits DotNetMagicForm
 
     ''' <summary>
+    ''' The PDF printer's settings file, C:\pdf995\res\pdf995.ini, unless the PDF995SettingsFile setting
+    ''' points it at this machine (a path from the program's folder).
+    ''' </summary>
+    Friend Function PDF995SettingsFile() As String
+        Dim setting As System.Configuration.KeyValueConfigurationElement = System.Configuration.ConfigurationManager.OpenExeConfiguration(GetType(MainForm).Assembly.Location).AppSettings.Settings("PDF995SettingsFile")
+        Return Path.Combine(Application.StartupPath, If(setting IsNot Nothing, setting.Value, "C:\pdf995\res\pdf995.ini"))
+    End Function
+
+    ''' <summary>
     ''' Returns False whenever the settings file is missing or any step throws, and shows the
     ''' exception text in a message box first. The same settings file path is used for all three
     ''' writes, so the PDF printer must read its output path from there when the print job runs.
@@ -20,15 +29,15 @@ Partial Public Class MainForm
             ' This is a precondition. Without the settings file, the output path could not be
             ' passed to the printer, so the method throws at once and the Catch turns that into a
             ' message box and a False result.
-            If Not File.Exists("C:\pdf995\res\pdf995.ini") Then
+            If Not File.Exists(PDF995SettingsFile()) Then
                 Throw New Exception("Setting file does not exist.")
             End If
             ' Only the "Parameters" section is written: the target file path, the product code
             ' value and an "Autolaunch" value of "0". This happens before printing, so the job
             ' picks up the new path.
-            INIAcc.INIWrite("C:\pdf995\res\pdf995.ini", "Parameters", "Output File", ExpFilePath)
-            INIAcc.INIWrite("C:\pdf995\res\pdf995.ini", "Parameters", "Product Code", "YOUR_PDF995_PRODUCT_CODE")
-            INIAcc.INIWrite("C:\pdf995\res\pdf995.ini", "Parameters", "Autolaunch", "0")
+            INIAcc.INIWrite(PDF995SettingsFile(), "Parameters", "Output File", ExpFilePath)
+            INIAcc.INIWrite(PDF995SettingsFile(), "Parameters", "Product Code", "YOUR_PDF995_PRODUCT_CODE")
+            INIAcc.INIWrite(PDF995SettingsFile(), "Parameters", "Autolaunch", "0")
             ' Fresh PrinterSettings and PageSettings are built on every call. Only the printer
             ' name and portrait orientation are set here; every other setting keeps its .NET
             ' default.

@@ -62,7 +62,7 @@ Public NotInheritable Class SplashScreen
     Private Sub SplashScreen_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The file named by ProdSplashFName must exist in the Splash Screen folder under the
         ' startup path; Image.FromFile throws otherwise, and Load has no handler around it.
-        PictureBox1.Image = Image.FromFile(System.Windows.Forms.Application.StartupPath & "\Splash Screen\" & ProdSplashFName)
+        PictureBox1.Image = Image.FromFile(Path.Combine(System.Windows.Forms.Application.StartupPath, "Splash Screen", ProdSplashFName))
 
         Copyright.Text = My.Application.Info.Copyright + vbCrLf _
             & "Unauthorized use of the software may result in prosecution." & vbCrLf & vbCrLf _

@@ -151,7 +151,7 @@ Partial Class ViewComplianceForm
         Me.Column6.Name = "Column6"
         Me.Column6.ReadOnly = True
         Me.Column6.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
-        Me.Column6.Width = 115
+        Me.Column6.Width = 130
         '
         'Column7
         '

@@ -71,7 +71,6 @@ Public Class ViewComplianceForm
     Private Sub ViewComplianceForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             Me.Text = "View Agreement"
-            TabPage1.Title = "By " & Terminology.Policy
             Column2.HeaderText = Terminology.Policy
             Label1.Text = String.Empty
             ' The grids are filled on the first tick, once the form is on screen.

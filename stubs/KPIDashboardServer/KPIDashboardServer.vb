@@ -44,7 +44,7 @@ Module Program
 
     Private Sub Answer(ByVal ctx As HttpListenerContext)
         Dim method As String = ""
-        Dim body As String
+        Dim body() As Byte
         Dim status As Integer = 200
         Try
             If ctx.Request.HttpMethod <> "POST" Then Throw New Exception("Only SOAP requests are answered.")
@@ -62,28 +62,23 @@ Module Program
             Console.WriteLine(method & " -> " & ok)
         Catch ex As Exception
             status = 500
-            body = "<?xml version=""1.0"" encoding=""utf-8""?><soap:Envelope xmlns:soap=""" & SoapNs & """><soap:Body><soap:Fault>" & _
-                   "<faultcode>soap:Server</faultcode><faultstring>" & SecurityElement(ex.Message) & "</faultstring></soap:Fault></soap:Body></soap:Envelope>"
+            body = System.Text.Encoding.UTF8.GetBytes("<?xml version=""1.0"" encoding=""utf-8""?><soap:Envelope xmlns:soap=""" & SoapNs & """><soap:Body><soap:Fault>" & _
+                   "<faultcode>soap:Server</faultcode><faultstring>" & System.Security.SecurityElement.Escape(ex.Message) & "</faultstring></soap:Fault></soap:Body></soap:Envelope>")
             Console.WriteLine(method & " fault: " & ex.Message)
         End Try
-        Dim bytes() As Byte = System.Text.Encoding.UTF8.GetBytes(body)
         ctx.Response.StatusCode = status
         ctx.Response.ContentType = "text/xml; charset=utf-8"
-        ctx.Response.ContentLength64 = bytes.Length
-        ctx.Response.OutputStream.Write(bytes, 0, bytes.Length)
+        ctx.Response.ContentLength64 = body.Length
+        ctx.Response.OutputStream.Write(body, 0, body.Length)
         ctx.Response.Close()
     End Sub
 
-    Private Function SecurityElement(ByVal s As String) As String
-        Return System.Security.SecurityElement.Escape(s)
-    End Function
-
     ''' <summary>The response element, its parts in the order of the proxy's results array.</summary>
-    Private Function Envelope(ByVal name As String, ByVal parts As List(Of KeyValuePair(Of String, Object))) As String
-        Dim sb As New System.Text.StringBuilder
+    Private Function Envelope(ByVal name As String, ByVal parts As List(Of KeyValuePair(Of String, Object))) As Byte()
+        Dim ms As New MemoryStream
         Dim settings As New XmlWriterSettings
         settings.Encoding = New System.Text.UTF8Encoding(False)
-        Using w As XmlWriter = XmlWriter.Create(New StringWriter(sb), settings)
+        Using w As XmlWriter = XmlWriter.Create(ms, settings)
             w.WriteStartDocument()
             w.WriteStartElement("soap", "Envelope", SoapNs)
             w.WriteAttributeString("xmlns", "xsi", Nothing, "http://www.w3.org/2001/XMLSchema-instance")
@@ -105,7 +100,7 @@ Module Program
             Next
             w.WriteEndDocument()
         End Using
-        Return sb.ToString
+        Return ms.ToArray
     End Function
 
     Private Function Arg(ByVal name As String) As String
@@ -175,7 +170,7 @@ Module Program
     Private Function FindUser(ByVal email As String, ByVal pwd As String, ByVal companyID As String) As XmlElement
         For Each u As XmlElement In _users.SelectNodes("/dashboard/company/user")
             If u.GetAttribute("email").ToLower = email.Trim.ToLower AndAlso u.GetAttribute("password") = pwd _
-               AndAlso (companyID Is Nothing OrElse CType(u.ParentNode, XmlElement).GetAttribute("id") = companyID) Then Return u
+               AndAlso CType(u.ParentNode, XmlElement).GetAttribute("id") = companyID Then Return u
         Next
         Return Nothing
     End Function
@@ -197,6 +192,7 @@ Module Program
             .Add("docid", GetType(Integer)) : .Add("CompanyID") : .Add("catID", GetType(Integer)) : .Add("doctitle")
             .Add("shortdesc") : .Add("docseq", GetType(Integer)) : .Add("AuthorizedUsers") : .Add("userID")
         End With
+        _store.Tables.Add("sequence").Columns.Add("lastid", GetType(Integer))
         Dim file As String = Path.Combine(_dataDir, "store.xml")
         If System.IO.File.Exists(file) Then
             _store.ReadXml(file, XmlReadMode.IgnoreSchema)
@@ -215,11 +211,12 @@ Module Program
         _store.WriteXml(Path.Combine(_dataDir, "store.xml"))
     End Sub
 
-    ''' <summary>Categories and documents share one id sequence, so an id names one thing.</summary>
+    ''' <summary>Categories and documents share one id sequence, and no id is given twice, so an id names one thing.</summary>
     Private Function NextID() As Integer
-        Dim m As Object = _store.Tables("treecat").Compute("max(CatID)", "")
-        Dim d As Object = _store.Tables("docs").Compute("max(docid)", "")
-        Return Math.Max(If(IsDBNull(m), 0, CInt(m)), If(IsDBNull(d), 0, CInt(d))) + 1
+        Dim seq As DataTable = _store.Tables("sequence")
+        If seq.Rows.Count = 0 Then seq.Rows.Add(0)
+        seq.Rows(0)("lastid") = CInt(seq.Rows(0)("lastid")) + 1
+        Return CInt(seq.Rows(0)("lastid"))
     End Function
 
     Private Function AddCat(ByVal companyID As String, ByVal desc As String, ByVal catType As String, ByVal parent As Integer, ByVal seq As Integer, ByVal sourcefile As String, ByVal userID As String) As DataRow
@@ -289,10 +286,9 @@ Module Program
         ds = New DataSet("Companies")
         Dim t As DataTable = ds.Tables.Add("Company")
         t.Columns.Add("CompanyID") : t.Columns.Add("CompanyName") : t.Columns.Add("userID")
-        For Each u As XmlElement In _users.SelectNodes("/dashboard/company/user")
-            If FindUser(email, pwd, CType(u.ParentNode, XmlElement).GetAttribute("id")) Is u Then
-                t.Rows.Add(CType(u.ParentNode, XmlElement).GetAttribute("id"), CType(u.ParentNode, XmlElement).GetAttribute("name"), u.GetAttribute("id"))
-            End If
+        For Each c As XmlElement In _users.SelectNodes("/dashboard/company")
+            Dim u As XmlElement = FindUser(email, pwd, c.GetAttribute("id"))
+            If u IsNot Nothing Then t.Rows.Add(c.GetAttribute("id"), c.GetAttribute("name"), u.GetAttribute("id"))
         Next
         If t.Rows.Count = 0 Then
             sErr = "Invalid user ID or password."

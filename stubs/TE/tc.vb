@@ -7,7 +7,7 @@ Namespace SubSystems.TE
             Public LinkDblClick As Boolean
         End Structure
         Public Structure StrHyperlink
-            Public code, text As String
+            Public code As String
             Public used As Boolean
         End Structure
     End Class

@@ -29,7 +29,12 @@ Public Class Dialogs
                 _handled.Add(f)
                 Seen.Add(f.Text & ": " & MessageOf(f))
                 If _answers.Count > 0 Then
-                    _answers.Dequeue()(f)
+                    Try
+                        _answers.Dequeue()(f)
+                    Catch ex As Exception
+                        Seen.Add("the answer failed: " & ex.ToString())
+                        f.DialogResult = DialogResult.Cancel
+                    End Try
                 Else
                     f.DialogResult = DialogResult.Cancel
                 End If

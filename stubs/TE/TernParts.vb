@@ -1,0 +1,244 @@
+' Stand-in for the SubSystems.TE Tern control: tables (each cell a paragraph that knows its table, row and
+' column, written to RTF as real rows), fields and merge fields, hyperlinks, pictures and the table of contents.
+Namespace SubSystems.TE
+    Partial Public Class Tern
+#Region "Tables"
+        Public Sub TerCreateTable(rows As Integer, cols As Integer, Optional repaint As Boolean = True)
+            Dim d = _cur
+            If rows <= 0 OrElse cols <= 0 Then Return
+            If d.Caret <> d.Starts(d.LineOf(d.Caret)) Then InsertTerText(vbLf)
+            Dim p = d.Caret, id = NewTableId(), mf = MarkFmt(d, d.LineOf(p)).Clone(), fl As New List(Of Integer)
+            mf.TakeChar(_fmts(InsFmt(d)))
+            mf.PageBreak = False : mf.SectBreak = False
+            For r = 0 To rows - 1
+                For c = 0 To cols - 1
+                    Dim g = mf.Clone()
+                    g.Table = id : g.Row = r : g.Col = c
+                    fl.Add(Intern(g))
+                Next
+            Next
+            RawInsert(d, p, New String(LF, rows * cols), fl)
+            _lastTable = id
+            SetSel(d, p, p)
+        End Sub
+        Private Function CurTable(d As TDoc) As Integer
+            Dim t = MarkFmt(d, d.LineOf(d.Caret)).Table
+            Return If(t <> 0, t, _lastTable)
+        End Function
+        Private Function TableLines(d As TDoc, id As Integer) As List(Of Integer)
+            Dim res As New List(Of Integer)
+            For l = 0 To d.Lines - 1
+                If MarkFmt(d, l).Table = id Then res.Add(l)
+            Next
+            Return res
+        End Function
+        ''' <summary>Moves to the start of cell (row, col) of the table on line table, or of the current table for -1.</summary>
+        Public Sub TerPosTable(table As Integer, row As Integer, col As Integer, pos As Integer, Optional repaint As Boolean = True)
+            Dim d = _cur, id = If(table >= 0 AndAlso table < d.Lines, MarkFmt(d, table).Table, 0)
+            If id = 0 Then id = CurTable(d)
+            For Each l In TableLines(d, id)
+                Dim f = MarkFmt(d, l)
+                If f.Row = row AndAlso f.Col = col Then
+                    Dim p = If(pos > 0, d.MarkAt(l), d.Starts(l))
+                    SetSel(d, p, p)
+                    Return
+                End If
+            Next
+        End Sub
+        Public Sub TerGetTablePos(ByRef line As Integer, ByRef rowAlign As Integer, ByRef rowHeight As Integer)
+            Dim ls = TableLines(_cur, CurTable(_cur))
+            line = If(ls.Count > 0, ls(0), -1) : rowAlign = 0 : rowHeight = 0
+        End Sub
+        Public Sub TerSelectTable(table As Integer, Optional repaint As Boolean = True)
+            Dim ls = TableLines(_cur, CurTable(_cur))
+            If ls.Count > 0 Then SetSel(_cur, _cur.Starts(ls(0)), _cur.MarkAt(ls(ls.Count - 1)) + 1)
+        End Sub
+        Public Sub TerSelectCellText(Optional repaint As Boolean = True)
+            Dim d = _cur, f = MarkFmt(d, d.LineOf(d.Caret))
+            If f.Table = 0 Then Return
+            Dim cell = TableLines(d, f.Table).FindAll(Function(l) MarkFmt(d, l).Row = f.Row AndAlso MarkFmt(d, l).Col = f.Col)
+            SetSel(d, d.Starts(cell(0)), d.MarkAt(cell(cell.Count - 1)))
+        End Sub
+        ''' <summary>Selects the column of cells under the caret; formats then apply to every cell of it.</summary>
+        Public Sub TerSelectCol(Optional repaint As Boolean = True)
+            Dim d = _cur, f = MarkFmt(d, d.LineOf(d.Caret))
+            If f.Table = 0 Then Return
+            Dim rs As New List(Of Integer())
+            For Each l In TableLines(d, f.Table)
+                If MarkFmt(d, l).Col = f.Col Then rs.Add({d.Starts(l), d.MarkAt(l) + 1})
+            Next
+            SetSel(d, rs(0)(0), rs(0)(1))
+            _colSel = rs
+        End Sub
+        Public Sub TerCellBorder2(cells As Integer, left As Integer, top As Integer, right As Integer, bottom As Integer, p6 As Boolean, Optional repaint As Boolean = True)
+            Dim w = Math.Max(Math.Max(left, top), Math.Max(right, bottom))
+            ParaOp(Sub(f) If f.Table <> 0 Then f.Border = w)
+        End Sub
+        Public Sub TerCellWidth(cells As Integer, width As Integer, p3 As Integer, Optional repaint As Boolean = True)
+            ParaOp(Sub(f) If f.Table <> 0 Then f.CellWidth = width)
+        End Sub
+        Public Sub TerPosAfterTable(Optional p1 As Boolean = True, Optional p2 As Boolean = True)
+            Dim ls = TableLines(_cur, CurTable(_cur))
+            If ls.Count = 0 Then Return
+            Dim p = Math.Min(_cur.MarkAt(ls(ls.Count - 1)) + 1, _cur.S.Length - 1)
+            SetSel(_cur, p, p)
+        End Sub
+#End Region
+
+#Region "Fields and links"
+        ''' <summary>The run around the caret whose characters share a non-empty key (a link or field).</summary>
+        Private Function RunAt(d As TDoc, key As Func(Of Fmt, String), ByRef a As Integer, ByRef b As Integer) As String
+            Dim p = Math.Min(d.Caret, d.S.Length - 1)
+            If key(_fmts(d.F(p))) Is Nothing AndAlso p > 0 Then p -= 1
+            Dim k = key(_fmts(d.F(p)))
+            If k Is Nothing Then Return Nothing
+            a = p : b = p
+            While a > 0 AndAlso key(_fmts(d.F(a - 1))) = k
+                a -= 1
+            End While
+            While b < d.S.Length AndAlso key(_fmts(d.F(b))) = k
+                b += 1
+            End While
+            Return k
+        End Function
+        ''' <summary>Replaces [a, b) with text in the format of its first character, less the field or link when drop.</summary>
+        Private Sub ReplaceRun(d As TDoc, a As Integer, b As Integer, text As String, drop As Boolean)
+            Dim f = _fmts(d.F(a)).CharOnly(Not drop)
+            SetSel(d, a, a)
+            Delete(d, a, b - a)
+            _insFmt = Intern(f)
+            InsertPlain(d, a, text)
+            _insFmt = -1
+            d.Anchor = d.Caret
+        End Sub
+        ''' <summary>Inserts text with a special format; typing then goes on in the format from before.</summary>
+        Private Sub InsertSpecial(text As String, act As Action(Of Fmt))
+            Dim keep = InsFmt(_cur), f = _fmts(keep).Clone()
+            act(f)
+            _insFmt = Intern(f)
+            InsertTerText(text)
+            _insFmt = keep
+        End Sub
+
+        Public Sub TerInsertField(name As String, text As String, Optional repaint As Boolean = True)
+            InsertSpecial(If(String.IsNullOrEmpty(text), name, text), Sub(f) f.Field = name)
+        End Sub
+        Public Function TerLocateField(kind As Integer, name As String, p3 As Boolean, p4 As Boolean) As Boolean
+            Dim i = _cur.F.FindIndex(Function(x) _fmts(x).Field = name)
+            If i >= 0 Then SetSel(_cur, i, i)
+            Return i >= 0
+        End Function
+        ''' <summary>Position and text of the field at the caret.</summary>
+        Public Function TerGetField(ByRef line As Integer, ByRef col As Integer, kind As Integer, ByRef data As String) As Boolean
+            Dim a, b As Integer
+            If RunAt(_cur, Function(f) f.Field, a, b) Is Nothing Then Return False
+            TerAbsToRowCol(a, line, col)
+            data = _cur.S.Substring(a, b - a)
+            Return True
+        End Function
+        Public Sub TerDeleteField(Optional repaint As Boolean = True)
+            Dim a, b As Integer
+            If RunAt(_cur, Function(f) f.Field, a, b) IsNot Nothing Then Delete(_cur, a, b - a)
+        End Sub
+        ''' <summary>Raises MergeData for each merge field; a field the handler answers becomes its text.</summary>
+        Public Sub TerMergeFields(names As String, data As String, Optional repaint As Boolean = True)
+            For Each d In {_body, _hdr, _ftr}
+                Dim i = d.S.Length - 1
+                While i >= 0
+                    Dim fl = _fmts(d.F(i)).Field
+                    If fl IsNot Nothing AndAlso fl.StartsWith("MERGEFIELD ") Then
+                        Dim a = i
+                        While a > 0 AndAlso _fmts(d.F(a - 1)).Field = fl
+                            a -= 1
+                        End While
+                        Dim value As String = Nothing
+                        RaiseEvent MergeData(Me, fl.Substring(11), value)
+                        If value IsNot Nothing Then
+                            Dim cur = _cur, anchor = d.Anchor, caret = d.Caret
+                            _cur = d
+                            ReplaceRun(d, a, i + 1, value, True)
+                            _cur = cur : d.Anchor = Math.Min(anchor, d.S.Length - 1) : d.Caret = Math.Min(caret, d.S.Length - 1)
+                        End If
+                        i = a
+                    End If
+                    i -= 1
+                End While
+            Next
+        End Sub
+
+        ''' <summary>Inserts text linked to code, in the link style and colour of SetTerFields.</summary>
+        Public Function TerInsertHyperlink(text As String, code As String, p3 As Integer, Optional repaint As Boolean = True) As Short
+            If String.IsNullOrEmpty(code) Then Return 0
+            InsertSpecial(If(String.IsNullOrEmpty(text), code, text), Sub(f)
+                                                                          f.Link = code : f.Bits = f.Bits Or _linkStyle : f.Fore = _linkColor
+                                                                      End Sub)
+            Return 1
+        End Function
+        Public Function TerGetHypertextEx(ByRef text As String, ByRef code As String, p3 As Boolean) As Boolean
+            Dim a, b As Integer
+            code = RunAt(_cur, Function(f) f.Link, a, b)
+            If code Is Nothing Then code = "" : Return False
+            text = _cur.S.Substring(a, b - a)
+            Return True
+        End Function
+        Public Sub TerUpdateHyperlinkCode(code As String)
+            Dim a, b As Integer
+            If RunAt(_cur, Function(f) f.Link, a, b) IsNot Nothing Then ForRanges(_cur, {New Integer() {a, b}}, Sub(f, m) f.Link = code)
+        End Sub
+        Public Sub TerUpdateHyperlinkText(text As String, Optional repaint As Boolean = True)
+            Dim a, b As Integer
+            If RunAt(_cur, Function(f) f.Link, a, b) IsNot Nothing AndAlso Not String.IsNullOrEmpty(text) Then ReplaceRun(_cur, a, b, text, False)
+        End Sub
+#End Region
+
+#Region "Pictures and contents"
+        Public Function TerInsertPictureFile(path As String, Optional embed As Object = True, Optional align As Integer = 0, Optional repaint As Boolean = True) As Boolean
+            Try
+                Dim bytes = File.ReadAllBytes(path)
+                InsertPicture(Image.FromStream(New MemoryStream(bytes)), bytes)
+                Return True
+            Catch
+                Return False
+            End Try
+        End Function
+        Private Sub InsertPicture(img As Image, Optional bytes As Byte() = Nothing)
+            Dim kind = If(img.RawFormat.Equals(Imaging.ImageFormat.Jpeg), "jpeg", "png")
+            If bytes Is Nothing OrElse Not (kind = "jpeg" OrElse img.RawFormat.Equals(Imaging.ImageFormat.Png)) Then
+                Dim ms As New MemoryStream
+                img.Save(ms, Imaging.ImageFormat.Png)
+                bytes = ms.ToArray() : kind = "png"
+            End If
+            Dim dpiX = If(img.HorizontalResolution > 1, img.HorizontalResolution, 96), dpiY = If(img.VerticalResolution > 1, img.VerticalResolution, 96)
+            Dim n = AddPic(New Pic With {.Data = bytes, .Kind = kind, .W = CInt(img.Width * 1440 / dpiX), .H = CInt(img.Height * 1440 / dpiY)})
+            InsertSpecial(ChrW(&HFFFC), Sub(f) f.Pict = n)
+        End Sub
+
+        ''' <summary>Inserts a table of contents at the caret: one "toc n" paragraph (text, tab, page) per "heading n" paragraph.</summary>
+        Public Sub TerInsertToc(Optional repaint As Boolean = True)
+            Dim d = _body, items As New List(Of Tuple(Of Integer, String, Integer))
+            For l = 0 To d.Lines - 1
+                Dim sn = _styles(Math.Min(MarkFmt(d, l).Style, _styles.Count - 1)).Name, lv As Integer
+                If sn.StartsWith("heading ", StringComparison.OrdinalIgnoreCase) AndAlso Integer.TryParse(sn.Substring(8), lv) Then
+                    Dim t = d.S.Substring(d.Starts(l), d.MarkAt(l) - d.Starts(l)).Trim()
+                    If t <> "" Then items.Add(Tuple.Create(lv, t, TerPageFromLine(l) + 1))
+                End If
+            Next
+            _cur = _body
+            For Each it In items
+                Dim id = TerGetStyleId("toc " & it.Item1)
+                If id < 0 Then
+                    Dim f As New Fmt With {.LeftInd = (it.Item1 - 1) * 220}
+                    _styles.Add(New TStyle With {.Name = "toc " & it.Item1, .F = f})
+                    id = _styles.Count - 1
+                End If
+                Dim p = d.Caret
+                InsertTerText(it.Item2 & vbTab & it.Item3 & vbLf)
+                Dim q = d.Caret
+                SetSel(d, p, p)
+                TerSelectParaStyle(id)
+                SetSel(d, q, q)
+            Next
+        End Sub
+#End Region
+    End Class
+End Namespace

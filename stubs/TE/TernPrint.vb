@@ -1,0 +1,270 @@
+' Stand-in for the SubSystems.TE Tern control: printing and print preview. The body is laid out word by word on
+' a PrintDocument (fonts, colours, alignment, indents, spacing, list numbers, pictures, page and section breaks,
+' each section's orientation and margins), with the header and footer (page number fields filled) on each page;
+' the same drawing makes the preview's pages.
+Namespace SubSystems.TE
+    Partial Public Class Tern
+        Private _printer As PrinterSettings, _pageSettings As PageSettings, _printerName As String, _lineOut As Action(Of String, Single, Single, Single)
+
+        Public Sub TerSetPrinter(printer As PrinterSettings, page As PageSettings, Optional p3 As Boolean = False)
+            _printer = printer : _pageSettings = page
+            _printerName = If(printer Is Nothing, Nothing, printer.PrinterName)
+        End Sub
+
+        ''' <summary>Prints the document, after the print dialog when asked; False when it could not.</summary>
+        Public Function TerPrint(Optional dialog As Boolean = True) As Boolean
+            Try
+                Dim pd = MakePrintDocument()
+                If dialog Then
+                    Using dlg As New PrintDialog With {.Document = pd, .UseEXDialog = True}
+                        If dlg.ShowDialog(Me) <> DialogResult.OK Then Return False
+                    End Using
+                End If
+                Return PrintOut(pd)
+            Catch
+                Return False
+            End Try
+        End Function
+        ''' <summary>The one place where a document goes to the printer named by TerSetPrinter (_printerName). The
+        ''' PDF995 printer (stubs/PDF995) takes the rendered pages, each with its text lines.</summary>
+        Private Function PrintOut(pd As PrintDocument) As Boolean
+            If _printerName = "PDF995" Then
+                Dim pdf As New PDF995.PdfPrinter
+                For Each page In RenderPages(AddressOf pdf.AddText)
+                    pdf.AddPage(page) : page.Dispose()
+                Next
+                pdf.EndDoc()
+                Return True
+            End If
+            pd.Print()
+            Return True
+        End Function
+
+        ''' <summary>Command 717: shows the laid-out pages in place of the text, and back (also by double-click or Esc).
+        ''' The pages are drawn here, each when it comes into view, rather than through a print preview, which Mono
+        ''' refuses without a printer.</summary>
+        Private Sub TogglePreview()
+            If _preview IsNot Nothing Then
+                Controls.Remove(_preview) : _preview.Dispose() : _preview = Nothing
+                _rtb.Visible = True
+                Return
+            End If
+            _preview = New FlowLayoutPanel With {.Dock = DockStyle.Fill, .AutoScroll = True, .FlowDirection = FlowDirection.TopDown,
+                .WrapContents = False, .BackColor = Color.DimGray}
+            For Each ps In PageStates()
+                Dim page, margins As Rectangle, st = ps
+                PageRects(st, page, margins)
+                Dim pb As New PictureBox With {.BackColor = Color.White, .Size = New Size(page.Width * 3 \ 4, page.Height * 3 \ 4), .Margin = New Padding(12)}
+                AddHandler pb.Paint, Sub(s, e)
+                                         e.Graphics.ScaleTransform(0.75F, 0.75F)
+                                         PrintPage(e.Graphics, page, margins, st.Copy())
+                                     End Sub
+                AddHandler pb.DoubleClick, Sub() BeginInvoke(New MethodInvoker(AddressOf TogglePreview))
+                _preview.Controls.Add(pb)
+            Next
+            AddHandler _preview.KeyDown, Sub(s, e) If e.KeyCode = Keys.Escape Then BeginInvoke(New MethodInvoker(AddressOf TogglePreview))
+            Controls.Add(_preview)
+            _preview.BringToFront()
+            _rtb.Visible = False
+        End Sub
+
+        Private Class PrintState
+            Public Line, Row, Page As Integer, Nums As Dictionary(Of Integer, String), Fonts As New Dictionary(Of Integer, Font)
+            Function Copy() As PrintState
+                Return DirectCast(MemberwiseClone(), PrintState)
+            End Function
+        End Class
+        ''' <summary>Page and margin rectangles (hundredths of an inch) of the section where the page begins.</summary>
+        Private Sub PageRects(st As PrintState, ByRef page As Rectangle, ByRef margins As Rectangle)
+            Dim f = MarkFmt(_body, SectionStart(_body, Math.Min(st.Line, _body.Lines - 1)))
+            page = New Rectangle(0, 0, If(f.Landscape, 1100, 850), If(f.Landscape, 850, 1100))
+            Dim ml = CInt(f.MarL / 14.4), mt = CInt(f.MarT / 14.4)
+            margins = New Rectangle(ml, mt, page.Width - ml - CInt(f.MarR / 14.4), page.Height - mt - CInt(f.MarB / 14.4))
+        End Sub
+        ''' <summary>The state at the start of each page, found by laying the pages out on a scrap picture.</summary>
+        Private Function PageStates() As List(Of PrintState)
+            Dim res As New List(Of PrintState), st As New PrintState With {.Nums = ListNumbers(_body)}, more = True
+            Using bmp As New Bitmap(1, 1)
+                bmp.SetResolution(100, 100)
+                Using g = Graphics.FromImage(bmp)
+                    While more AndAlso res.Count < 5000
+                        res.Add(st.Copy())
+                        Dim page, margins As Rectangle
+                        PageRects(st, page, margins)
+                        more = PrintPage(g, page, margins, st)
+                    End While
+                End Using
+            End Using
+            Return res
+        End Function
+        ''' <summary>The printed pages one by one as pictures, at 100 pixels to the inch; lineOut, when given, gets
+        ''' each drawn line's text, x, y and height.</summary>
+        Friend Iterator Function RenderPages(Optional lineOut As Action(Of String, Single, Single, Single) = Nothing) As IEnumerable(Of Bitmap)
+            For Each ps In PageStates()
+                Dim page, margins As Rectangle
+                PageRects(ps, page, margins)
+                Dim bmp As New Bitmap(page.Width, page.Height)
+                bmp.SetResolution(100, 100)
+                Using g = Graphics.FromImage(bmp)
+                    g.Clear(Color.White)
+                    _lineOut = lineOut
+                    PrintPage(g, page, margins, ps)
+                    _lineOut = Nothing
+                End Using
+                Yield bmp
+            Next
+        End Function
+        Private Class Item
+            Public Text As String, Fi As Integer, W, H As Single, Img As Image
+        End Class
+        Private Class PRow
+            Public Items As New List(Of Item), W, H, X As Single
+        End Class
+
+        Friend Function MakePrintDocument() As PrintDocument
+            Dim pd As New PrintDocument With {.DocumentName = If(String.IsNullOrEmpty(Name), "Document", Name)}
+            If _printer IsNot Nothing Then pd.PrinterSettings = _printer
+            If _pageSettings IsNot Nothing Then pd.DefaultPageSettings = CType(_pageSettings.Clone(), PageSettings)
+            Dim st As New PrintState
+            AddHandler pd.BeginPrint, Sub(s, e)
+                                          st.Line = 0 : st.Row = 0 : st.Page = 0 : st.Nums = ListNumbers(_body)
+                                      End Sub
+            AddHandler pd.QueryPageSettings, Sub(s, e)
+                                                 Dim f = MarkFmt(_body, SectionStart(_body, Math.Min(st.Line, _body.Lines - 1)))
+                                                 e.PageSettings.Landscape = f.Landscape
+                                                 e.PageSettings.Margins = New Margins(CInt(f.MarL / 14.4), CInt(f.MarR / 14.4), CInt(f.MarT / 14.4), CInt(f.MarB / 14.4))
+                                             End Sub
+            AddHandler pd.PrintPage, Sub(s, e) e.HasMorePages = PrintPage(e.Graphics, e.PageBounds, e.MarginBounds, st)
+            AddHandler pd.EndPrint, Sub(s, e)
+                                        For Each f In st.Fonts.Values
+                                            f.Dispose()
+                                        Next
+                                        st.Fonts.Clear()
+                                    End Sub
+            Return pd
+        End Function
+
+        ''' <summary>Draws the next page; True while pages remain.</summary>
+        Private Function PrintPage(g As Graphics, page As Rectangle, r As Rectangle, st As PrintState) As Boolean
+            Dim y As Single = r.Top, d = _body, first = True
+            st.Page += 1
+            If Not _pageBack.IsEmpty Then
+                Using b As New SolidBrush(_pageBack)
+                    g.FillRectangle(b, page)
+                End Using
+            End If
+            PrintBand(g, _hdr, r, (page.Top + r.Top) / 2.0F - 8, st)
+            PrintBand(g, _ftr, r, r.Bottom + (page.Bottom - r.Bottom) / 2.0F - 8, st)
+            While st.Line < d.Lines
+                Dim mf = MarkFmt(d, st.Line)
+                If Not first AndAlso st.Row = 0 AndAlso (mf.PageBreak OrElse mf.SectBreak) Then Return True
+                If st.Row = 0 AndAlso Not first Then y += mf.SpBefore / 14.4F
+                Dim rows = Layout(g, d, st.Line, r.Width, st)
+                For k = st.Row To rows.Count - 1
+                    If y + rows(k).H > r.Bottom AndAlso Not first Then st.Row = k : Return True
+                    DrawRow(g, rows(k), r.Left, y, st)
+                    y += rows(k).H
+                    first = False
+                Next
+                y += mf.SpAfter / 14.4F
+                st.Line += 1 : st.Row = 0
+            End While
+            Return False
+        End Function
+
+        ''' <summary>Header or footer: each of its paragraphs on one line, page fields showing the page number.</summary>
+        Private Sub PrintBand(g As Graphics, d As TDoc, r As Rectangle, y As Single, st As PrintState)
+            If d.S.Length <= 1 Then Return
+            For l = 0 To d.Lines - 1
+                For Each row In Layout(g, d, l, r.Width, st, True)
+                    DrawRow(g, row, r.Left, y, st)
+                    y += row.H
+                Next
+            Next
+        End Sub
+
+        Private Function FontOf(fi As Integer, st As PrintState) As Font
+            Dim f As Font = Nothing
+            If Not st.Fonts.TryGetValue(fi, f) Then
+                Dim x = _fmts(fi), fs = FontStyle.Regular
+                If (x.Bits And 2) <> 0 Then fs = fs Or FontStyle.Bold
+                If (x.Bits And 4) <> 0 Then fs = fs Or FontStyle.Italic
+                If (x.Bits And 1) <> 0 Then fs = fs Or FontStyle.Underline
+                If (x.Bits And 8) <> 0 Then fs = fs Or FontStyle.Strikeout
+                Try
+                    f = New Font(x.Font, Math.Max(1, x.Size), fs, GraphicsUnit.Point)
+                Catch
+                    f = New Font(FontFamily.GenericSansSerif, Math.Max(1, x.Size), fs, GraphicsUnit.Point)
+                End Try
+                st.Fonts(fi) = f
+            End If
+            Return f
+        End Function
+
+        ''' <summary>Breaks one paragraph into rows that fit the width (hundredths of an inch).</summary>
+        Private Function Layout(g As Graphics, d As TDoc, line As Integer, width As Single, st As PrintState, Optional band As Boolean = False) As List(Of PRow)
+            Dim sf = CType(StringFormat.GenericTypographic.Clone(), StringFormat)
+            sf.FormatFlags = sf.FormatFlags Or StringFormatFlags.MeasureTrailingSpaces
+            Dim s = d.Starts(line), m = d.MarkAt(line), mf = _fmts(d.F(m))
+            Dim left = mf.LeftInd / 14.4F, avail = Math.Max(50, width - left - mf.RightInd / 14.4F)
+            Dim items As New List(Of Item)
+            If Not band AndAlso st.Nums.ContainsKey(line) Then items.Add(New Item With {.Text = st.Nums(line) & "  ", .Fi = d.F(If(m > s, s, m))})
+            Dim i = s
+            While i < m
+                Dim f = _fmts(d.F(i))
+                If f.Pict > 0 AndAlso f.Pict <= _pics.Count Then
+                    Dim pc = _pics(f.Pict - 1), sc = Math.Min(1.0F, avail / Math.Max(1, pc.W / 14.4F))
+                    items.Add(New Item With {.Img = pc.Img(), .W = pc.W / 14.4F * sc, .H = pc.H / 14.4F * sc, .Fi = d.F(i)})
+                    i += 1
+                    Continue While
+                End If
+                Dim j = i
+                While j < m AndAlso d.F(j) = d.F(i) AndAlso Not (j > i AndAlso d.S(j - 1) = " "c AndAlso d.S(j) <> " "c)
+                    j += 1
+                End While
+                Dim t = d.S.Substring(i, j - i).Replace(vbTab, "    ")
+                If f.Field = "PAGE" Then t = st.Page.ToString()
+                items.Add(New Item With {.Text = t, .Fi = d.F(i)})
+                i = j
+            End While
+            Dim rows As New List(Of PRow), row As New PRow
+            For Each it In items
+                Dim fnt = FontOf(it.Fi, st)
+                If it.Img Is Nothing Then it.W = g.MeasureString(it.Text, fnt, PointF.Empty, sf).Width : it.H = fnt.GetHeight(g)
+                If row.Items.Count > 0 AndAlso row.W + it.W > avail AndAlso Not band Then rows.Add(row) : row = New PRow
+                row.Items.Add(it) : row.W += it.W : row.H = Math.Max(row.H, it.H)
+            Next
+            If row.Items.Count = 0 Then row.H = FontOf(d.F(m), st).GetHeight(g)
+            rows.Add(row)
+            For Each rw In rows
+                rw.X = left + If(mf.Align = 1, (avail - rw.W) / 2, If(mf.Align = 2, avail - rw.W, 0))
+                If mf.LineSp > 0 Then rw.H = Math.Max(rw.H, mf.LineSp / 14.4F)
+            Next
+            rows(0).X += If(mf.Align = 0, mf.FirstInd / 14.4F, 0)
+            Return rows
+        End Function
+
+        Private Sub DrawRow(g As Graphics, row As PRow, x0 As Single, y As Single, st As PrintState)
+            Dim x = x0 + row.X
+            Dim sf = StringFormat.GenericTypographic
+            For Each it In row.Items
+                If it.Img IsNot Nothing Then
+                    g.DrawImage(it.Img, x, y, it.W, it.H)
+                Else
+                    Dim f = _fmts(it.Fi), c = If(f.Fore.IsEmpty, If((f.Bits And 256) <> 0, Color.Gray, Color.Black), f.Fore)
+                    Dim fnt = FontOf(it.Fi, st)
+                    If Not f.Back.IsEmpty Then
+                        Using bb As New SolidBrush(f.Back)
+                            g.FillRectangle(bb, x, y, it.W, it.H)
+                        End Using
+                    End If
+                    Using b As New SolidBrush(c)
+                        g.DrawString(it.Text, fnt, b, x, y + row.H - it.H, sf)
+                    End Using
+                End If
+                x += it.W
+            Next
+            If _lineOut IsNot Nothing Then _lineOut(String.Concat(row.Items.Select(Function(i) i.Text)), x0 + row.X, y, row.H)
+        End Sub
+    End Class
+End Namespace

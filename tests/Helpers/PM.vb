@@ -1,0 +1,119 @@
+Imports System.Reflection
+Imports Policies_Manual_DotNET
+
+''' <summary>
+''' Starts 002 as Sub Main and the splash do, with the shared data folders in a new temporary
+''' folder, and goes on behind the licence check: the activation stand-in refuses, and MainForm's
+''' Timer1 would then End the program, so that timer is stopped and StartProgram runs as after a
+''' passed check.
+''' </summary>
+Public Class PM
+    ''' <summary>The temporary folder that stands for the common application data folder.</summary>
+    Public Shared Root As String
+    ''' <summary>The dialogs that the start answered.</summary>
+    Public Shared Seen As List(Of String)
+
+    ''' <summary>Sub Main and the splash; the main window shown, before StartProgram.</summary>
+    Public Shared Function Launch() As MainForm
+        Root = Path.Combine(Path.GetTempPath(), "pm" & Guid.NewGuid().ToString("N"))
+        Module1.CommonAppDataCompanyDir = Path.Combine(Root, CommonAppDataCompanyName)
+        Module1.CommonAppDataProductDir = Path.Combine(CommonAppDataCompanyDir, CommonAppDataProductName)
+        Environment.SetEnvironmentVariable("OUTLOOK_FOLDER", Path.Combine(Root, "Outlook"))
+        Dim mf As New MainForm(PSettingsINIFileName)
+        Dim splash As New SplashScreen
+        splash.MForm = mf
+        splash.Show()
+        PumpUntil(Function() splash.OKButton.Enabled, 30000)
+        splash.OKButton.PerformClick()
+        ' MainForm's Load has just enabled Timer1, whose first tick runs the activation check.
+        mf.Timer1.Enabled = False
+        Dialogs.Pump(200)
+        Return mf
+    End Function
+
+    ''' <summary>Launches, then StartProgram with the dialogs it opens answered in turn.</summary>
+    Public Shared Function Start(ByVal ParamArray answers() As Action(Of Form)) As MainForm
+        Dim mf As MainForm = Launch()
+        Using d As New Dialogs(answers)
+            Seen = d.Seen
+            CallPrivate(mf, "StartProgram")
+            Dialogs.Pump(300)
+        End Using
+        Return mf
+    End Function
+
+    ''' <summary>The first run's company details, filled in and saved.</summary>
+    Public Shared Function CompanyDetails() As Action(Of Form)
+        Return Dialogs.Fill(Sub(f)
+                                Dim d As frmClientDetails = DirectCast(f, frmClientDetails)
+                                d.ClientCompNameTextBox.Text = "Acme Pty Ltd"
+                                d.ClientCompNameShortTextBox.Text = "Acme"
+                                d.SalutationTextBox.Text = "Ms"
+                                d.FirstNameTextBox.Text = "Jane"
+                                d.LastNameTextBox.Text = "Doe"
+                                d.EmailTextBox.Text = "jane@acme.example"
+                            End Sub, "OK")
+    End Function
+
+    ''' <summary>The New/Open dialog's New tab: a handbook of that name in the test's folder.</summary>
+    Public Shared Function NewHandbook(ByVal name As String, Optional ByVal sample As Boolean = False) As Action(Of Form)
+        Return Dialogs.Fill(Sub(f)
+                                Dim d As frmNewOpen = DirectCast(f, frmNewOpen)
+                                d.TabControl1.SelectedTab = d.NewTabPage
+                                d.handbookNameTextBox.Text = name
+                                d.destinationFolderTextBox.Text = Root
+                                d.sampleTemplateCheckBox.Checked = sample
+                            End Sub, "OK")
+    End Function
+
+    ''' <summary>The employee editor that a new handbook's empty employee database forces: one employee, chosen as created and modified by.</summary>
+    Public Shared Function FirstEmployee() As Action(Of Form)
+        Return Dialogs.Fill(Sub(f)
+                                Dim d As EditEmployeesForm = DirectCast(f, EditEmployeesForm)
+                                d.TreeControl1.SelectedNode = d.TreeControl1.Nodes(0)
+                                d.addEmployeeButton.PerformClick()
+                                d.firstNameTextBox.Text = "Ann"
+                                d.lastNameTextBox.Text = "Smith"
+                                d.emailAddressTextBox.Text = "ann@acme.example"
+                                d.saveEmployeeButton.PerformClick()
+                                d.ComboBox1.SelectedIndex = 0
+                                d.ComboBox2.SelectedIndex = 0
+                            End Sub, "OK")
+    End Function
+
+    ''' <summary>A first run that saves the company details and creates a new handbook.</summary>
+    Public Shared Function StartWithNewHandbook(Optional ByVal name As String = "Staff Handbook", Optional ByVal sample As Boolean = False) As MainForm
+        Dim mf As MainForm = Start(CompanyDetails(), AddressOf CloseUserGuide, NewHandbook(name, sample), FirstEmployee())
+        PumpUntil(Function() mf.PMFile IsNot Nothing, 20000)
+        Assert.IsNotNull(mf.PMFile, "no handbook opened; dialogs seen: " & String.Join(" | ", Seen))
+        Return mf
+    End Function
+
+    ''' <summary>The user guide that a first run opens before the New/Open dialog.</summary>
+    Public Shared Sub CloseUserGuide(ByVal f As Form)
+        f.Close()
+    End Sub
+
+    ''' <summary>Closes every window the test opened, without the program's closing steps.</summary>
+    Public Shared Sub Finish()
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            f.Dispose()
+        Next
+        Try
+            If Root IsNot Nothing Then Directory.Delete(Root, True)
+        Catch
+        End Try
+    End Sub
+
+    Public Shared Function CallPrivate(ByVal target As Object, ByVal method As String, ByVal ParamArray args() As Object) As Object
+        Return target.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(target, args)
+    End Function
+
+    Public Shared Sub PumpUntil(ByVal done As Func(Of Boolean), ByVal milliseconds As Integer)
+        Dim clock As Stopwatch = Stopwatch.StartNew()
+        Do Until done() OrElse clock.ElapsedMilliseconds > milliseconds
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+    End Sub
+End Class
