@@ -83,7 +83,7 @@ Public Class Email
             registered = True
 
             ' Release comobject
-            Do While System.Runtime.InteropServices.Marshal.ReleaseComObject(oMail) > 0
+            Do While System.Runtime.InteropServices.Marshal.IsComObject(oMail) AndAlso System.Runtime.InteropServices.Marshal.ReleaseComObject(oMail) > 0
             Loop
             oMail = Nothing
             GC.Collect()
@@ -140,7 +140,7 @@ Public Class Email
                 oMail.Display(False)
                 registered = True
                 ' Release comobject
-                Do While System.Runtime.InteropServices.Marshal.ReleaseComObject(oMail) > 0
+                Do While System.Runtime.InteropServices.Marshal.IsComObject(oMail) AndAlso System.Runtime.InteropServices.Marshal.ReleaseComObject(oMail) > 0
                 Loop
             Else
 
@@ -375,7 +375,7 @@ Public Class Email
             Next
 
             If oMail IsNot Nothing Then
-                Do While System.Runtime.InteropServices.Marshal.ReleaseComObject(oMail) > 0
+                Do While System.Runtime.InteropServices.Marshal.IsComObject(oMail) AndAlso System.Runtime.InteropServices.Marshal.ReleaseComObject(oMail) > 0
                 Loop
             End If
             oMail = Nothing
@@ -553,19 +553,19 @@ Public Class Email
             Next
 
             If oRecipient IsNot Nothing Then
-                Do While System.Runtime.InteropServices.Marshal.ReleaseComObject(oRecipient) > 0
+                Do While System.Runtime.InteropServices.Marshal.IsComObject(oRecipient) AndAlso System.Runtime.InteropServices.Marshal.ReleaseComObject(oRecipient) > 0
                 Loop
             End If
             oRecipient = Nothing
 
             If oMailReply IsNot Nothing Then
-                Do While System.Runtime.InteropServices.Marshal.ReleaseComObject(oMailReply) > 0
+                Do While System.Runtime.InteropServices.Marshal.IsComObject(oMailReply) AndAlso System.Runtime.InteropServices.Marshal.ReleaseComObject(oMailReply) > 0
                 Loop
             End If
             oMailReply = Nothing
 
             If oMail IsNot Nothing Then
-                Do While System.Runtime.InteropServices.Marshal.ReleaseComObject(oMail) > 0
+                Do While System.Runtime.InteropServices.Marshal.IsComObject(oMail) AndAlso System.Runtime.InteropServices.Marshal.ReleaseComObject(oMail) > 0
                 Loop
             End If
             oMail = Nothing
@@ -646,19 +646,19 @@ Public Class Email
             Next
 
             If oRecipient IsNot Nothing Then
-                Do While System.Runtime.InteropServices.Marshal.ReleaseComObject(oRecipient) > 0
+                Do While System.Runtime.InteropServices.Marshal.IsComObject(oRecipient) AndAlso System.Runtime.InteropServices.Marshal.ReleaseComObject(oRecipient) > 0
                 Loop
             End If
             oRecipient = Nothing
 
             If oMailReply IsNot Nothing Then
-                Do While System.Runtime.InteropServices.Marshal.ReleaseComObject(oMailReply) > 0
+                Do While System.Runtime.InteropServices.Marshal.IsComObject(oMailReply) AndAlso System.Runtime.InteropServices.Marshal.ReleaseComObject(oMailReply) > 0
                 Loop
             End If
             oMailReply = Nothing
 
             If oMail IsNot Nothing Then
-                Do While System.Runtime.InteropServices.Marshal.ReleaseComObject(oMail) > 0
+                Do While System.Runtime.InteropServices.Marshal.IsComObject(oMail) AndAlso System.Runtime.InteropServices.Marshal.ReleaseComObject(oMail) > 0
                 Loop
             End If
             oMail = Nothing

@@ -540,12 +540,6 @@ Public Class Handbook
             _progressBarForm.Close()
 
             If _toHtml Then
-                ' Process.Start on a file path opens it with the program associated with .html. It
-                ' is skipped when the template set did not provide default.html.
-                If IO.File.Exists(_selPathToHTML & "\default.html") Then
-                    System.Diagnostics.Process.Start(_selPathToHTML & "\default.html")
-                End If
-
                 'Put back the filterTagsTV to Docking UI
                 _mainForm.PolicyTree.OpenSelectedTreeNode(False)
                 ' Shows docking content C again and resets the split container and first layout
@@ -557,6 +551,13 @@ Public Class Handbook
 
             ' Every run, RTF or HTML, successful or not, ends with the second tab selected.
             _mainForm.TabControl1.SelectedIndex = 1
+
+            ' Process.Start on a file path opens it with the program associated with .html. It
+            ' is skipped when the template set did not provide default.html. It comes last, so
+            ' that a system that cannot open the file still gets the window back as it was.
+            If _toHtml AndAlso IO.File.Exists(_selPathToHTML & "\default.html") Then
+                System.Diagnostics.Process.Start(_selPathToHTML & "\default.html")
+            End If
 
         End Try
 

@@ -665,7 +665,7 @@ Partial Public Class MainForm
             ' controls.
             Dim treeViewBGI As Image = Nothing
             If GlobalINIInst.UseBackGroundImageForTreeView = True Then
-                treeViewBGI = Image.FromFile(Application.StartupPath + "\Images\treeback.jpg")
+                treeViewBGI = Image.FromFile(Path.Combine(Application.StartupPath, "Images", "treeback.jpg"))
             End If
 
             Panel2.BackgroundImage = treeViewBGI

@@ -670,11 +670,12 @@ End Function 'isValidAdminPassword
         Me.TreeControl1.SelectedNode = nd
         _policyTree.OpenSelectedTreeNode(False)
 
-        ' The DoEvents calls around fifteen one-millisecond sleeps let the newly opened node
-        ' repaint before the search starts.
+        ' DoEvents around and between fifteen sleeps of one clock tick (16 ms) lets the newly
+        ' opened node's text load (PolicyTree's 100 ms timer) and repaint before the search starts.
         Application.DoEvents()   ' let it draw ' a li'l pause here
         For z = 1 To 15
-            Thread.Sleep(1)
+            Thread.Sleep(16)
+            Application.DoEvents()
         Next z
         Application.DoEvents()   ' let it draw
 

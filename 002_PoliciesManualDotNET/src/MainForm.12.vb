@@ -179,6 +179,8 @@ Partial Public Class MainForm
                     b = False
                 End If
 
+            Else
+                b = False
             End If
         Catch ex As Exception
             MsgBox("Runtime error in " & vbNewLine & ex.Message)

@@ -297,7 +297,7 @@ Partial Public Class MainForm
             ' Relies on GlobalINIInst.InitTreeBackGroundImage having run, which KickOffMainProgram
             ' calls just before this method.
             If GlobalINIInst.UseBackGroundImageForTreeView Then
-                img = Image.FromFile(Application.StartupPath & "\Images\treeback.jpg")
+                img = Image.FromFile(Path.Combine(Application.StartupPath, "Images", "treeback.jpg"))
             End If
 
             Panel2.BackgroundImage = img

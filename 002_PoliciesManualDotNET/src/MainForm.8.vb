@@ -86,10 +86,11 @@ Partial Public Class MainForm
             End If
         End If
         If bDeletePolicy Then
-            ' The parent's TNodeInfo is read from its Tag before the delete, because the selected
-            ' node and its link to the parent are gone afterwards. This line assumes the selected
-            ' node has a parent.
+            ' The parent's and the policy's TNodeInfo are read from their Tags before the delete,
+            ' because the selected node and its link to the parent are gone afterwards. This line
+            ' assumes the selected node has a parent.
             OldTreeNodeInfo = CType(Me.TreeControl1.SelectedNode.Parent.Tag, TNodeInfo)
+            Dim DeleteTreeNodeInfo As PolicyTree.TNodeInfo = CType(Me.TreeControl1.SelectedNode.Tag, TNodeInfo)
             _policyTree.DeleteThePolicyTreeNode()
             _policyTree.RefreshPolicyTree()
             ' The id of the deleted policy is cleared as the current id before the parent is
@@ -98,9 +99,9 @@ Partial Public Class MainForm
             _policyTree.SelectNode(OldTreeNodeInfo.PolicyTreeID)
             If Me.isPublishedToDashboard Then
                 Dim sErr As String = ""
-                ' The id passed here is the parent's PolicyTreeID. Any dashboard errors are shown
-                ' inside DeleteDashBoard, and sErr is not read afterwards.
-                DeleteDashBoard(OldTreeNodeInfo.PolicyTreeID, False, sErr)
+                ' The id passed here is the deleted policy's PolicyTreeID. Any dashboard errors are
+                ' shown inside DeleteDashBoard, and sErr is not read afterwards.
+                DeleteDashBoard(DeleteTreeNodeInfo.PolicyTreeID, False, sErr)
             End If
         End If
     End Sub
@@ -109,7 +110,7 @@ Partial Public Class MainForm
     ''' Removes a policy's dashboard entries company by company. It reads the distinct CompanyIDs
     ''' from dashboard_map_tree, passes each company's mapping rows to the web service's
     ''' DeletePolicy, and deletes those rows locally only when that company reports no error. The
-    ''' queries key on the PolicyTreeID of Me.PolicyTree.CurTreeNodeInfo.
+    ''' queries key on the PolicyTreeID passed in.
     ''' </summary>
     Private Function DeleteDashBoard(ByVal PolicyTreeID As Integer, ByVal isCategory As Boolean, ByRef sErr As String) As Boolean
         Dim rtnValue As Boolean = True
@@ -125,7 +126,7 @@ Partial Public Class MainForm
             End If
             Dim rtn As String = ""
             Dim dtCompID As DataTable = PMFile.Database.ExecuteReader("select distinct CompanyID from dashboard_map_tree where PolicyTreeID=" & _
-                    Me.PolicyTree.CurTreeNodeInfo.PolicyTreeID)
+                    PolicyTreeID)
             Dim oPapi As Policies_Manual_DotNET.kpidashboard.KPIDashBoard = New Policies_Manual_DotNET.kpidashboard.KPIDashBoard
             ' If no company maps to the id, the loop never runs, sErr stays empty and the function
             ' returns True.
@@ -134,7 +135,7 @@ Partial Public Class MainForm
                 ' The CompanyID is quoted as text with single quotes doubled. For example, O'Neil
                 ' becomes 'O''Neil'.
                 Dim dtPolJoin As DataTable = PMFile.Database.ExecuteReader("select * from dashboard_map_tree where companyID = '" & drCompany.Item("CompanyID").ToString().Replace("'", "''") & "'" & " and PolicyTreeID=" & _
-                    Me.PolicyTree.CurTreeNodeInfo.PolicyTreeID)
+                    PolicyTreeID)
                 ' The table is given the name dashboard_map_tree and wrapped in a DataSet because
                 ' DeletePolicy takes the rows as a DataSet.
                 dtPolJoin.TableName = "dashboard_map_tree"
@@ -149,7 +150,7 @@ Partial Public Class MainForm
                     sErr = sErr & IIf(sErr.Trim = "", "", vbCrLf) & "Company " & drCompany.Item("CompanyID") & " : " & errPol
                 Else
                     PMFile.Database.ExecuteNonQuery("delete from Dashboard_map_tree where companyID = '" & drCompany.Item("CompanyID").ToString().Replace("'", "''") & "'" & " and PolicyTreeID=" & _
-                    Me.PolicyTree.CurTreeNodeInfo.PolicyTreeID)
+                    PolicyTreeID)
                 End If
             Next
             ' Service-reported errors are shown here but leave rtnValue True. Only an exception

@@ -258,6 +258,7 @@ Namespace Crownwood.DotNetMagic.Controls
         Private _byCode As Boolean
         Private _selectRaised As Boolean
         Private _lastRaised As Node
+        Private _closedSelection As Node
         Private _gettingFocus As Boolean
         Private _dragNode As Node
         Private _labelEdit As Boolean = True
@@ -394,10 +395,15 @@ Namespace Crownwood.DotNetMagic.Controls
         ''' <summary>The focused selected node. Setting it makes it the only selected node.</summary>
         Public Shadows Property SelectedNode As Node
             Get
+                ' Mono's TreeView forgets its selection when its window goes (a dialog closed): the
+                ' node selected then stays selected.
+                If MyBase.SelectedNode Is Nothing AndAlso Not IsHandleCreated AndAlso _closedSelection IsNot Nothing _
+                    AndAlso _closedSelection.TreeView Is Me Then Return _closedSelection
                 Return TryCast(MyBase.SelectedNode, Node)
             End Get
             Set(ByVal value As Node)
                 If value IsNot Nothing AndAlso value Is MyBase.SelectedNode Then Exit Property
+                _closedSelection = Nothing
                 SetSelection(value)
                 _byCode = True
                 _selectRaised = False
@@ -495,6 +501,11 @@ Namespace Crownwood.DotNetMagic.Controls
             Else
                 SetSelection(n)
             End If
+        End Sub
+
+        Protected Overrides Sub OnHandleDestroyed(ByVal e As EventArgs)
+            _closedSelection = SelectedNode
+            MyBase.OnHandleDestroyed(e)
         End Sub
 
         Protected Overrides Sub OnGotFocus(ByVal e As EventArgs)

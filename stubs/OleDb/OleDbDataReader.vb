@@ -81,7 +81,10 @@ Namespace Global.System.Data.OleDb
 
         Public Overrides Function GetSchemaTable() As DataTable
             Dim schema As DataTable = _reader.GetSchemaTable()
+            ' A join repeats each table's keys in its rows, and Jet reports no key for it.
+            Dim isJoin As Boolean = schema.DefaultView.ToTable(True, "BaseTableName").Rows.Count > 1
             For Each row As DataRow In schema.Rows
+                If isJoin Then row("IsKey") = False : row("IsUnique") = False
                 If row("DataType") Is GetType(Long) Then row("DataType") = GetType(Integer)
                 If row("DataType") Is GetType(Boolean) Then row("AllowDBNull") = True
                 Select Case row("DataTypeName").ToString().ToUpperInvariant()

@@ -4,11 +4,10 @@
 ' the same drawing makes the preview's pages.
 Namespace SubSystems.TE
     Partial Public Class Tern
-        Private _printer As PrinterSettings, _pageSettings As PageSettings, _printerName As String, _lineOut As Action(Of String, Single, Single, Single)
+        Private _printer As PrinterSettings, _pageSettings As PageSettings, _lineOut As Action(Of String, Single, Single, Single)
 
         Public Sub TerSetPrinter(printer As PrinterSettings, page As PageSettings, Optional p3 As Boolean = False)
             _printer = printer : _pageSettings = page
-            _printerName = If(printer Is Nothing, Nothing, printer.PrinterName)
         End Sub
 
         ''' <summary>Prints the document, after the print dialog when asked; False when it could not.</summary>
@@ -25,10 +24,10 @@ Namespace SubSystems.TE
                 Return False
             End Try
         End Function
-        ''' <summary>The one place where a document goes to the printer named by TerSetPrinter (_printerName). The
+        ''' <summary>The one place where a document goes to its printer, named by TerSetPrinter or chosen in the print dialog. The
         ''' PDF995 printer (stubs/PDF995) takes the rendered pages, each with its text lines.</summary>
         Private Function PrintOut(pd As PrintDocument) As Boolean
-            If _printerName = "PDF995" Then
+            If pd.PrinterSettings.PrinterName = "PDF995" Then
                 Dim pdf As New PDF995.PdfPrinter
                 For Each page In RenderPages(AddressOf pdf.AddText)
                     pdf.AddPage(page) : page.Dispose()

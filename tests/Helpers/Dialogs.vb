@@ -18,6 +18,8 @@ Public Class Dialogs
         For Each a As Action(Of Form) In answers
             _answers.Enqueue(a)
         Next
+        ' A dialog already open (the one whose answer made this one) is not this one's to answer.
+        _handled.UnionWith(Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal))
         AddHandler _timer.Tick, AddressOf OnTick
         _timer.Start()
     End Sub

@@ -22,8 +22,11 @@ Public Class PM
         Dim mf As New MainForm(PSettingsINIFileName)
         Dim splash As New SplashScreen
         splash.MForm = mf
-        splash.Show()
-        PumpUntil(Function() splash.OKButton.Enabled, 30000)
+        ' The splash's daily update check asks before it updates: no answer here, so no update.
+        Using New Dialogs()
+            splash.Show()
+            PumpUntil(Function() splash.OKButton.Enabled, 30000)
+        End Using
         splash.OKButton.PerformClick()
         ' MainForm's Load has just enabled Timer1, whose first tick runs the activation check.
         mf.Timer1.Enabled = False

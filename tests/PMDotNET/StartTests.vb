@@ -45,5 +45,22 @@ Public Class StartTests
         Assert.IsTrue(File.Exists(Path.Combine(PM.Root, "Staff Handbook.pm")))
         Assert.AreEqual("Acme Pty Ltd", GINICompanyDetailsDtTable.Rows(0)("BusiEntityName"))
         Assert.AreEqual("Staff Handbook", mf.TreeControl1.Nodes(0).Text)
+        Assert.That(String.Join(" | ", PM.Seen), Does.Not.Contain("auto translator"))
+        Assert.IsTrue(mf.PMFile.Database.CheckIfTableExists("PolicyText"), "the handbook tables are created")
+        Dim empDb As New clsDatabase(Path.Combine(mf.PMFile.EmployeeDbFilePath, mf.PMFile.EmployeeDbFileName), "ADMIN", "")
+        Assert.AreEqual(1, empDb.ExecuteReader("SELECT * FROM EmployeeTree WHERE LastName = 'Smith'").Rows.Count)
+    End Sub
+
+    ''' <summary>A3: File › New from the sample template, on the employee database already there: the copy is named after its file and its policies are stamped.</summary>
+    <Test>
+    Public Sub NewFromTheSampleTemplateIsNamedAfterItsFileAndStamped()
+        Dim mf As MainForm = PM.StartWithNewHandbook("Staff Handbook")
+        Using d As New Dialogs(PM.NewHandbook("Safety Manual", True), Dialogs.Fill(Sub(f) DirectCast(f, ChooseEmployeeDatabaseForm).RadioButton2.Checked = True, "OK"))
+            mf.NewToolStripMenuItem.PerformClick()
+        End Using
+        Assert.AreEqual("Safety Manual", mf.TreeControl1.Nodes(0).Text)
+        Assert.AreEqual(2, mf.TreeControl1.Nodes(0).Nodes.Count)
+        Dim policies As DataTable = mf.PMFile.Database.ExecuteReader("SELECT CreatedBy FROM PolicyTree WHERE NodeType = 'Policy'")
+        Assert.AreEqual({"Ann Smith", "Ann Smith", "Ann Smith"}, policies.Rows.Cast(Of DataRow).Select(Function(r) r(0)).ToArray())
     End Sub
 End Class

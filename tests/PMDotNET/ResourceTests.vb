@@ -1,0 +1,95 @@
+Imports System.Reflection
+Imports Policies_Manual_DotNET
+Imports Crownwood.DotNetMagic.Controls
+
+''' <summary>H1–H3: the resource library (Resources\ beside the exe: Leave.rtf, Code of Conduct.pdf), its mapped folder, and the policies written out as resource RTF files.</summary>
+<TestFixture>
+Public Class ResourceTests
+    <TearDown>
+    Public Sub Finish()
+        PM.Finish()
+    End Sub
+
+    ''' <summary>An answer to Mono's folder browser: that folder chosen (as a click on its node in the tree does), then OK.</summary>
+    Private Shared Function PickFolder(ByVal folder As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim tree As TreeView = Dialogs.Find(Of TreeView)(f, Function(t) True)
+                   Dim browser As Object = tree.GetType().GetField("parentDialog", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(tree)
+                   GetType(FolderBrowserDialog).GetField("selectedPath", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(browser, folder)
+                   Dialogs.Click(f, "OK")
+               End Sub
+    End Function
+
+    ''' <summary>The library node with that text, clicked.</summary>
+    Private Shared Sub Open(ByVal mf As MainForm, ByVal text As String)
+        mf.TreeControl2.SelectedNode = mf.TreeControl2.Nodes.Cast(Of Node)().First(Function(n) n.Text = text)
+        PM.CallPrivate(mf.TreeControl2, "OnClick", EventArgs.Empty)
+    End Sub
+
+    <Test>
+    Public Sub TheLibraryShowsAnRtfReadOnlyAndAPdfThroughTheBrowserPage()
+        Dim mf As MainForm = PM.StartWithNewHandbook()
+        PM.CallPrivate(mf.resourceLibraryPictureBox, "OnClick", EventArgs.Empty)
+        Assert.AreEqual(2, mf.TabControl1.SelectedIndex, "the library tab")
+        Assert.That(mf.TreeControl2.Nodes.Cast(Of Node)().Select(Function(n) n.Text), Does.Contain("Leave").And.Contain("Code of Conduct"))
+        Open(mf, "Leave")
+        Assert.That(mf.Tern2.GetTerBuffer(), Does.Contain("Staff take their paid annual leave"))
+        Using d As New Dialogs(Dialogs.Reply(DialogResult.OK))
+            PM.CallPrivate(mf.Tern2, "OnKeyDown", New KeyEventArgs(Keys.A))
+            Assert.That(d.Seen(0), Does.Contain("This resource is Read-Only."))
+        End Using
+        mf.TabControl3.SelectedIndex = 1
+        Open(mf, "Code of Conduct")
+        Dim page As String = Resources.PdfHtmPath
+        Assert.IsTrue(File.Exists(page), "the viewer page")
+        Dim pdf As String = CType(mf.TreeControl2.SelectedNode.Tag, FileInfo).FullName
+        Assert.That(File.ReadAllText(page), Does.Contain("<EMBED SRC=""" & pdf & """"))
+        Assert.IsTrue(File.Exists(pdf))
+    End Sub
+
+    <Test>
+    Public Sub MapResourceDirectoryKeepsTheFolderInTheSettings()
+        Dim mf As MainForm = PM.StartWithNewHandbook()
+        Dim folder As String = Path.Combine(PM.Root, "Library")
+        Directory.CreateDirectory(folder)
+        Using New Dialogs(PickFolder(folder))
+            mf.MapResourceDirectoryToolStripMenuItem.PerformClick()
+        End Using
+        Dim plain As String = Path.Combine(PM.Root, "Settings.plain.ini")
+        Assert.IsTrue(clsCommonMod.DecryptFile(Path.Combine(CommonAppDataProductDir, SettingsINIFileName), plain))
+        Assert.AreEqual(folder, INIAcc.INIRead(plain, "Resources", "Path", ""))
+    End Sub
+
+    <Test>
+    Public Sub GenerateResourceRtfFilesWritesEachPolicyInItsHeadingsFolder()
+        Dim mf As MainForm = PM.StartWithNewHandbook("Staff Handbook", True)
+        Dim folder As String = Path.Combine(PM.Root, "Export")
+        Directory.CreateDirectory(folder)
+        ' Windows' explorer.exe, which shows the folder at the end, stands here as a script on the PATH that notes its argument.
+        Dim explorer As String = Path.Combine(PM.Root, "explorer.exe")
+        File.WriteAllText(explorer, "#!/bin/sh" & vbLf & "echo ""$1"" > """ & explorer & ".args""" & vbLf)
+        Process.Start("chmod", "+x """ & explorer & """").WaitForExit()
+        Dim searchPath As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", PM.Root & ":" & searchPath)
+        Dim gen As GenerateResRtfFilesForm = Nothing
+        Using New Dialogs(Sub(f)
+                                   gen = DirectCast(f, GenerateResRtfFilesForm)
+                                   gen.BeginInvoke(New Action(AddressOf gen.generateButton.PerformClick))
+                               End Sub, PickFolder(folder), Sub(f)
+                                                                Assert.AreEqual("Extracting policies done!", Dialogs.MessageOf(f))
+                                                                f.DialogResult = DialogResult.OK
+                                                                gen.BeginInvoke(New Action(AddressOf gen.cancelButton.PerformClick))
+                                                            End Sub)
+            mf.GenerateResourceRtfFilesToolStripMenuItem.PerformClick()
+        End Using
+        Environment.SetEnvironmentVariable("PATH", searchPath)
+        Dim leave As String = Path.Combine(folder, "Staff Handbook", "Human Resources", "Leave.rtf")
+        Assert.IsTrue(File.Exists(leave), "Leave.rtf in its heading's folder")
+        Assert.IsTrue(File.Exists(Path.Combine(folder, "Staff Handbook", "Health and Safety", "Workplace Safety.rtf")))
+        Dim tern As New SubSystems.TE.Tern
+        tern.ReadTerFile(leave)
+        Assert.That(tern.GetTerBuffer(), Does.Contain("Apply for leave in writing"))
+        PM.PumpUntil(Function() File.Exists(explorer & ".args"), 5000)
+        Assert.AreEqual(folder, File.ReadAllText(explorer & ".args").Trim(), "the folder shown")
+    End Sub
+End Class

@@ -1,0 +1,129 @@
+Imports Policies_Manual_DotNET
+Imports Crownwood.DotNetMagic.Controls
+
+''' <summary>J1, J3, J5, J6, K3, N1, N3: employees, tags, styles, company details, a manual notification, the user guide and the activation re-check.</summary>
+<TestFixture>
+Public Class SettingsTests
+    <TearDown>
+    Public Sub Finish()
+        PM.Finish()
+    End Sub
+
+    ''' <summary>The handbook's rows, read through a connection of its own.</summary>
+    Private Shared Function Rows(ByVal mf As MainForm, ByVal sql As String) As DataTable
+        Return New clsDatabase(mf.PMFile.PmFilePath, "ADMIN", "").ExecuteReader(sql)
+    End Function
+
+    <Test>
+    Public Sub EditEmployeesAddsAnEmployeeAndStoresTheListInTheHandbook()
+        Dim mf As MainForm = PM.StartWithNewHandbook()
+        Using New Dialogs(Dialogs.Fill(Sub(f)
+                                                Dim e As EditEmployeesForm = DirectCast(f, EditEmployeesForm)
+                                                e.TreeControl1.SelectedNode = e.TreeControl1.Nodes(0)
+                                                e.addEmployeeButton.PerformClick()
+                                                e.firstNameTextBox.Text = "Bob"
+                                                e.lastNameTextBox.Text = "Jones"
+                                                e.emailAddressTextBox.Text = "bob@acme.example"
+                                                e.saveEmployeeButton.PerformClick()
+                                            End Sub, "OK"))
+            mf.EditEmployeesToolStripMenuItem.PerformClick()
+        End Using
+        Assert.AreEqual(1, BradanorCommData.EmpListDb.ExecuteReader("SELECT * FROM EmployeeTree WHERE FirstName = 'Bob' AND LastName = 'Jones' AND Email = 'bob@acme.example'").Rows.Count)
+        Dim kpd() As Byte = File.ReadAllBytes(Path.Combine(mf.PMFile.EmployeeDbFilePath, mf.PMFile.EmployeeDbFileName))
+        Dim kept() As Byte = CType(Rows(mf, "SELECT DbFileBinary FROM EmployeeDatabase").Rows(0)(0), Byte())
+        CollectionAssert.AreEqual(kpd, kept.Take(kpd.Length), "the employee database kept in the handbook")
+    End Sub
+
+    <Test>
+    Public Sub EditTagsSavesANewTagThroughItsAdapter()
+        Dim mf As MainForm = PM.StartWithNewHandbook()
+        Using New Dialogs(Dialogs.Fill(Sub(f)
+                                                Dim t As EditTagsForm = DirectCast(f, EditTagsForm)
+                                                t.addTagButton.PerformClick()
+                                                t.tagNameTextBox.Text = "Safety"
+                                                t.saveButton.PerformClick()
+                                            End Sub, "OK"))
+            mf.EditTagsToolStripMenuItem.PerformClick()
+        End Using
+        Assert.AreEqual(1, Rows(mf, "SELECT * FROM Tags WHERE TagName = 'Safety'").Rows.Count)
+    End Sub
+
+    <Test>
+    Public Sub EditStylesSavesThePolicyAlignment()
+        Dim mf As MainForm = PM.StartWithNewHandbook()
+        Dim rightAligned As String = "SELECT * FROM FontSet WHERE Align = 'Right'"
+        Dim before As Integer = GlobalINIInst.GlobalINIDBInst.ExecuteReader(rightAligned).Rows.Count
+        Using New Dialogs(Dialogs.Fill(Sub(f) DirectCast(f, EditCoverHeaderPolicyForm).policyRightToolStripButton.PerformClick(), "OK"))
+            mf.EditStylesToolStripMenuItem.PerformClick()
+        End Using
+        Assert.AreEqual(before + 1, GlobalINIInst.GlobalINIDBInst.ExecuteReader(rightAligned).Rows.Count)
+    End Sub
+
+    <Test>
+    Public Sub CompanyDetailsAreSaved()
+        Dim mf As MainForm = PM.StartWithNewHandbook()
+        Assert.AreEqual("Company Details...", mf.ConsultantDetailsToolStripMenuItem.Text)
+        Using New Dialogs(Dialogs.Fill(Sub(f) DirectCast(f, frmClientDetails).ClientCompNameTextBox.Text = "Acme Holdings", "OK"))
+            mf.ConsultantDetailsToolStripMenuItem.PerformClick()
+        End Using
+        Assert.AreEqual("Acme Holdings", GlobalINIInst.GlobalINIDBInst.ExecuteReader("SELECT BusiEntityName FROM CompanyDetails").Rows(0)(0))
+    End Sub
+
+    <Test>
+    Public Sub NotificationGeneralRecordsWhoAgreedToWhichPolicy()
+        Dim mf As MainForm = PM.StartWithNewHandbook("Staff Handbook", True)
+        Using New Dialogs(Dialogs.Fill(Sub(f)
+                                                Dim n As NotificationGeneralForm = DirectCast(f, NotificationGeneralForm)
+                                                n.nextButton.PerformClick()
+                                                n.TreeControl1.Nodes(0).Nodes(0).Nodes.Cast(Of Node)().First(Function(x) x.Text = "Leave").Checked = True
+                                                n.nextButton.PerformClick()
+                                                For Each x As Node In n.TreeControl2.Nodes
+                                                    x.Checked = True
+                                                Next
+                                                n.nextButton.PerformClick()
+                                                n.RadioButton1.Checked = True
+                                                n.nextButton.PerformClick()
+                                                n.whereTextBox.Text = "Staff room"
+                                            End Sub, "Save"))
+            mf.NotificationGeneralToolStripMenuItem.PerformClick()
+        End Using
+        Dim sent As DataTable = Rows(mf, "SELECT * FROM SentEmail")
+        Assert.AreEqual(1, sent.Rows.Count)
+        Assert.AreEqual("Staff room", sent.Rows(0)("aWhere"))
+        Assert.AreEqual("Ann Smith", Rows(mf, "SELECT EmailedName FROM SentEmailEmployeeTree").Rows(0)(0))
+        Assert.AreEqual("Leave", Rows(mf, "SELECT EmailedPolicyName FROM SentEmailPolicyTree").Rows(0)(0))
+        Assert.AreEqual(2, CInt(Rows(mf, "SELECT Confirmation FROM EmployeeTreePolicyTree").Rows(0)(0)), "agreed")
+    End Sub
+
+    <Test>
+    Public Sub TheUserGuideShowsTheQuickStartGuide()
+        Dim mf As MainForm = PM.StartWithNewHandbook()
+        Dim page As String = Nothing, shown As String = Nothing
+        Using New Dialogs(Sub(f)
+                              page = CStr(GetType(frmUserGuide).GetField("_htmPath", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
+                              shown = File.ReadAllText(page)
+                              Dialogs.Click(f, "OK")
+                          End Sub)
+            mf.UserGuideToolStripMenuItem.PerformClick()
+        End Using
+        Dim guide As String = Path.Combine(Application.StartupPath, ProdQGuide)
+        Assert.IsTrue(File.Exists(guide), "the quick-start guide ships beside the exe")
+        Assert.That(shown, Does.Contain("<EMBED SRC=""" & guide & """"))
+        Assert.IsFalse(File.Exists(page), "the page goes when the guide closes")
+    End Sub
+
+    <Test>
+    Public Sub ProductActivationRunsTheCheckWhichRefuses()
+        Dim mf As MainForm = PM.StartWithNewHandbook()
+        Using d As New Dialogs()
+            mf.ProductActivationToolStripMenuItem.PerformClick()
+            Assert.IsTrue(mf.Timer5.Enabled, "the check is queued")
+            PM.PumpUntil(Function() Not mf.Timer5.Enabled, 5000)
+            Dialogs.Pump(300)
+            Assert.IsFalse(mf.Timer5.Enabled, "the check ran")
+            Assert.IsEmpty(d.Seen, "no message")
+        End Using
+        Assert.IsFalse(mf.Timer4.Enabled, "no second check follows a refusal")
+        Assert.IsFalse(mf.IsDisposed)
+    End Sub
+End Class
