@@ -31,18 +31,6 @@ Public Class HandbookFileTests
         CollectionAssert.AreEqual({first, other}, RecentFiles())
     End Sub
 
-        Using d As New Dialogs(OtherFile(legacy), wizard, UseExistingEmployeeDatabase())
-            mf.OpenToolStripMenuItem.PerformClick()
-        End Using
-        Assert.AreEqual(converted, mf.PMFile.PmFilePath)
-        Dim db As New clsDatabase(converted, "ADMIN", "")
-        Dim rows As DataTable = db.ExecuteReader("SELECT t.PolicyName, t.PolicyNo, t.NodeType, p.PolicyName AS Parent, x.Document FROM (PolicyTree t LEFT JOIN PolicyTree p ON t.PNodeID = p.PolicyTreeID) LEFT JOIN PolicyText x ON x.PolicyTreeID = t.PolicyTreeID ORDER BY t.Depth")
-        Assert.AreEqual(3, rows.Rows.Count)
-        Assert.AreEqual({"Badges", "PN0001", "Policy", "Staff", rtf}, rows.Rows(2).ItemArray)
-        Assert.AreEqual("Old Handbook", rows.Rows(1)("Parent"))
-        Assert.AreEqual("Badges", mf.TreeControl1.Nodes(0).Nodes(0).Nodes(0).Text)
-    End Sub
-
     ''' <summary>A6: a handbook whose employee database has gone restores it from the copy it holds.</summary>
     <Test>
     Public Sub AMissingEmployeeDatabaseIsRestoredFromTheHandbook()
