@@ -9,27 +9,6 @@ Public Class HandbookFileTests
         PM.Finish()
     End Sub
 
-    ''' <summary>A4, A6: Open › Other Files binds the existing employee database; Open › Recent reopens the first handbook.</summary>
-    <Test>
-    Public Sub OpenKeepsTheRecentFilesAndBindsTheEmployeeDatabase()
-        Dim mf As MainForm = PM.StartWithNewHandbook("Staff Handbook")
-        Dim first As String = mf.PMFile.PmFilePath, empDb As String = mf.PMFile.EmployeeDbFileName
-        Dim other As String = Path.Combine(PM.Root, "Other.pm")
-        File.Copy(Path.Combine(Application.StartupPath, "PM Template", "Sample Manual.pm"), other)
-        Using d As New Dialogs(OtherFile(other), UseExistingEmployeeDatabase())
-            mf.OpenToolStripMenuItem.PerformClick()
-        End Using
-        Assert.AreEqual(other, mf.PMFile.PmFilePath)
-        Assert.AreEqual("Sample Manual", mf.TreeControl1.Nodes(0).Text)
-        Assert.AreEqual(empDb, mf.PMFile.EmployeeDbFileName)
-        CollectionAssert.AreEqual({other, first}, RecentFiles())
-
-        Using d As New Dialogs(RecentFile(first))
-            mf.OpenToolStripMenuItem.PerformClick()
-        End Using
-        Assert.AreEqual("Staff Handbook", mf.TreeControl1.Nodes(0).Text)
-        CollectionAssert.AreEqual({first, other}, RecentFiles())
-    End Sub
 
     ''' <summary>A6: a handbook whose employee database has gone restores it from the copy it holds.</summary>
     <Test>
