@@ -9,6 +9,27 @@ Public Class HandbookFileTests
         PM.Finish()
     End Sub
 
+    ''' <summary>A4, A6: Open › Other Files binds the existing employee database; Open › Recent reopens the first handbook.</summary>
+    <Test>
+    Public Sub OpenKeepsTheRecentFilesAndBindsTheEmployeeDatabase()
+        Dim mf As MainForm = PM.StartWithNewHandbook("Staff Handbook")
+        Dim first As String = mf.PMFile.PmFilePath, empDb As String = mf.PMFile.EmployeeDbFileName
+        Dim other As String = Path.Combine(PM.Root, "Other.pm")
+        File.Copy(Path.Combine(Application.StartupPath, "PM Template", "Sample Manual.pm"), other)
+        Using d As New Dialogs(OtherFile(other), UseExistingEmployeeDatabase())
+            mf.OpenToolStripMenuItem.PerformClick()
+        End Using
+        Assert.AreEqual(other, mf.PMFile.PmFilePath)
+        Assert.AreEqual("Sample Manual", mf.TreeControl1.Nodes(0).Text)
+        Assert.AreEqual(empDb, mf.PMFile.EmployeeDbFileName)
+        CollectionAssert.AreEqual({other, first}, RecentFiles())
+
+        Using d As New Dialogs(RecentFile(first))
+            mf.OpenToolStripMenuItem.PerformClick()
+        End Using
+        Assert.AreEqual("Staff Handbook", mf.TreeControl1.Nodes(0).Text)
+        CollectionAssert.AreEqual({first, other}, RecentFiles())
+    End Sub
 
     ''' <summary>A6: a handbook whose employee database has gone restores it from the copy it holds.</summary>
     <Test>
@@ -151,7 +172,7 @@ Public Class HandbookFileTests
                    Dim d As frmNewOpen = DirectCast(f, frmNewOpen)
                    d.TabControl1.SelectedTab = d.RecentTabPage
                    d.RecentListView.Items(0).Selected = True
-                   Using inner As Dialogs = Nested(Dialogs.PickFile(file))
+                   Using inner As New Dialogs(Dialogs.PickFile(file))
                        Dialogs.Click(d, "OK")
                    End Using
                End Sub
@@ -164,13 +185,6 @@ Public Class HandbookFileTests
                                 d.TabControl1.SelectedTab = d.RecentTabPage
                                 d.RecentListView.Items.Cast(Of ListViewItem).First(Function(i) CStr(i.Tag) = file).Selected = True
                             End Sub, "OK")
-    End Function
-
-    ' Answers the dialogs that open over the one being answered, leaving that one open.
-    Private Function Nested(ByVal ParamArray answers() As Action(Of Form)) As Dialogs
-        Dim leave As Action(Of Form) = Sub(f)
-                                       End Sub
-        Return New Dialogs({leave}.Concat(answers).ToArray())
     End Function
 
     Private Function UseExistingEmployeeDatabase() As Action(Of Form)
