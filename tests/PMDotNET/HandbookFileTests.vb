@@ -31,6 +31,57 @@ Public Class HandbookFileTests
         CollectionAssert.AreEqual({first, other}, RecentFiles())
     End Sub
 
+    ''' <summary>A5: a handbook of the old format goes through the conversion wizard into a new file, which opens.</summary>
+    <Test>
+    Public Sub ALegacyHandbookIsConvertedAndOpened()
+        Dim mf As MainForm = PM.StartWithNewHandbook()
+        Dim legacy As String = Path.Combine(PM.Root, "Old.pm"), converted As String = Path.Combine(PM.Root, "Converted.WFP")
+        Dim rtf As String = "{\rtf1 Wear your badge.\par }"
+        File.WriteAllBytes(legacy, {})
+        Dim conn = New clsDatabase(legacy, "ADMIN", "").Connection
+        conn.Open()
+        Dim cmd = conn.CreateCommand()
+        cmd.CommandText = "CREATE TABLE StatusMap (Status INTEGER)"
+        cmd.ExecuteNonQuery()
+        cmd.CommandText = "CREATE TABLE Procedures (RecordID INTEGER, ChildOf INTEGER, [Procedure] TEXT, [Level] INTEGER, CreatedDate DATETIME, ModifiedDate DATETIME, " &
+            "CreatedBy TEXT, ModifiedBy TEXT, ApprovedBy TEXT, Status INTEGER, Description BLOB, Purpose BLOB, Scope BLOB, Document BLOB)"
+        cmd.ExecuteNonQuery()
+        cmd.CommandText = "INSERT INTO Procedures (RecordID, ChildOf, [Procedure], [Level], Status, Document) VALUES (?, ?, ?, ?, 0, ?)"
+        For Each row As Object() In {New Object() {1, 0, "Old Handbook", 1, DBNull.Value}, New Object() {2, 1, "Staff", 2, DBNull.Value}, New Object() {3, 2, "Badges", 3, Text.Encoding.Unicode.GetBytes(rtf)}}
+            cmd.Parameters.Clear()
+            For Each v As Object In row
+                Dim p = cmd.CreateParameter()
+                p.Value = v
+                cmd.Parameters.Add(p)
+            Next
+            cmd.ExecuteNonQuery()
+        Next
+        conn.Close()
+        Dim wizard As Action(Of Form) = Sub(f)
+                                            Dim w As PmDbConvWizardForm = DirectCast(f, PmDbConvWizardForm)
+                                            w.nextButton.PerformClick()
+                                            w.SaveFileDialog1.InitialDirectory = PM.Root
+                                            Using inner As New Dialogs(Dialogs.PickFile(converted))
+                                                w.browseButton.PerformClick()
+                                                w.nextButton.PerformClick()
+                                                w.nextButton.PerformClick()
+                                                PM.PumpUntil(Function() w.WelcomeLabel.Text = "Conversion Completed", 20000)
+                                                Assert.AreEqual("Converted successfully.", w.Label5.Text, String.Join(" | ", inner.Seen))
+                                            End Using
+                                            w.cancelButton.PerformClick()
+                                        End Sub
+        Using d As New Dialogs(OtherFile(legacy), wizard, UseExistingEmployeeDatabase())
+            mf.OpenToolStripMenuItem.PerformClick()
+        End Using
+        Assert.AreEqual(converted, mf.PMFile.PmFilePath)
+        Dim rows As DataTable = New clsDatabase(converted, "ADMIN", "").ExecuteReader("SELECT t.PolicyName, t.PolicyNo, t.NodeType, p.PolicyName AS Parent, x.Document FROM (PolicyTree t LEFT JOIN PolicyTree p ON t.PNodeID = p.PolicyTreeID) LEFT JOIN PolicyText x ON x.PolicyTreeID = t.PolicyTreeID ORDER BY t.Depth")
+        Assert.AreEqual(3, rows.Rows.Count)
+        Assert.AreEqual({"Badges", "PN0001", "Policy", "Staff", rtf}, rows.Rows(2).ItemArray)
+        Assert.AreEqual("Old Handbook", rows.Rows(1)("Parent"))
+        Assert.AreEqual("Badges", mf.TreeControl1.Nodes(0).Nodes(0).Nodes(0).Text)
+        CollectionAssert.Contains(RecentFiles(), converted)
+    End Sub
+
     ''' <summary>A6: a handbook whose employee database has gone restores it from the copy it holds.</summary>
     <Test>
     Public Sub AMissingEmployeeDatabaseIsRestoredFromTheHandbook()
