@@ -45,11 +45,11 @@ Public Class PM
         Return mf
     End Function
 
-    ''' <summary>The first run's company details, filled in and saved.</summary>
-    Public Shared Function CompanyDetails() As Action(Of Form)
+    ''' <summary>The first run's company details (or a client's), filled in and saved.</summary>
+    Public Shared Function CompanyDetails(Optional ByVal name As String = "Acme Pty Ltd") As Action(Of Form)
         Return Dialogs.Fill(Sub(f)
                                 Dim d As frmClientDetails = DirectCast(f, frmClientDetails)
-                                d.ClientCompNameTextBox.Text = "Acme Pty Ltd"
+                                d.ClientCompNameTextBox.Text = name
                                 d.ClientCompNameShortTextBox.Text = "Acme"
                                 d.SalutationTextBox.Text = "Ms"
                                 d.FirstNameTextBox.Text = "Jane"

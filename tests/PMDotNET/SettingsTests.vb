@@ -1,7 +1,7 @@
 Imports Policies_Manual_DotNET
 Imports Crownwood.DotNetMagic.Controls
 
-''' <summary>J1, J3, J5, J6, K3, N1, N3: employees, tags, styles, company details, a manual notification, the user guide and the activation re-check.</summary>
+''' <summary>J1, J3, J5, J6, J7, K3, N1, N3: employees, tags, styles, company and client details, a manual notification, the user guide and the activation re-check.</summary>
 <TestFixture>
 Public Class SettingsTests
     <TearDown>
@@ -67,6 +67,28 @@ Public Class SettingsTests
             mf.ConsultantDetailsToolStripMenuItem.PerformClick()
         End Using
         Assert.AreEqual("Acme Holdings", GlobalINIInst.GlobalINIDBInst.ExecuteReader("SELECT BusiEntityName FROM CompanyDetails").Rows(0)(0))
+    End Sub
+
+    ''' <summary>J7: in the shared-employee edition a new handbook asks for its client's details and keeps them.</summary>
+    <Test>
+    Public Sub ANewHandbookOfTheSharedEmployeeEditionKeepsItsClientDetails()
+        Dim plain As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".ini")
+        Dim edition As String = Path.Combine(Application.StartupPath, "PSettings.WithSharedEmployee.ini")
+        clsCommonMod.DecryptFile(Path.Combine(Application.StartupPath, PSettingsINIFileName), plain)
+        File.WriteAllText(plain, Text.RegularExpressions.Regex.Replace(File.ReadAllText(plain), "(?m)^Edition=.*$", "Edition=WithSharedEmployee"))
+        clsCommonMod.EncryptFile(plain, edition)
+        PSettingsINIFileName = Path.GetFileName(edition)
+        Try
+            Dim mf As MainForm = PM.Start(PM.CompanyDetails(), AddressOf PM.CloseUserGuide, PM.NewHandbook("Client Handbook"), PM.CompanyDetails("Client Co"), PM.FirstEmployee())
+            PM.PumpUntil(Function() mf.PMFile IsNot Nothing, 20000)
+            Assert.That(PM.Seen(3), Does.StartWith("Client Company Details"))
+            Assert.AreEqual("Client Co", Rows(mf, "SELECT BusiEntityName FROM ClientDetails").Rows(0)(0))
+            Assert.AreEqual("Acme Pty Ltd", GlobalINIInst.GlobalINIDBInst.ExecuteReader("SELECT BusiEntityName FROM CompanyDetails").Rows(0)(0))
+        Finally
+            PSettingsINIFileName = "PSettings.ini"
+            File.Delete(edition)
+            File.Delete(plain)
+        End Try
     End Sub
 
     <Test>
