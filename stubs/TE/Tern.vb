@@ -40,6 +40,8 @@ Namespace SubSystems.TE
             .DetectUrls = False, .AcceptsTab = True, .AllowDrop = True}
         Private WithEvents _timer As New Timer With {.Interval = 100}
         Private _rendering, _viewDirty, _selDirty As Boolean
+        ''' <summary>The view shows a ¶ before each paragraph end (TerCommand 692 turns it on and off).</summary>
+        Private _marks As Boolean
         Private _preview As FlowLayoutPanel
 
         Public Sub New()

@@ -62,7 +62,7 @@ Namespace SubSystems.TE
                 WriteRuns(o, d, Math.Max(ls, a), Math.Min(m, b), view, fonts, colors)
                 If m >= b OrElse (view AndAlso m = d.S.Length - 1) Then Continue For
                 If view OrElse mf.Table = 0 Then
-                    o.Append("\par" & vbCrLf)
+                    o.Append(If(view AndAlso _marks, "\u182?", "") & "\par" & vbCrLf)
                 Else
                     Dim nf = If(line + 1 < d.Lines, _fmts(d.F(d.MarkAt(line + 1))), Nothing)
                     If nf IsNot Nothing AndAlso nf.Table = mf.Table AndAlso nf.Row = mf.Row AndAlso nf.Col = mf.Col Then

@@ -23,9 +23,11 @@ Namespace SubSystems.TE
                 ShowSel()
             End If
         End Sub
-        ''' <summary>Redraws the view from the body; the view's text always equals the body's (less its last mark).</summary>
+        ''' <summary>Redraws the view from the body; the view's text always equals the body's (less its last mark, and
+        ''' with a ¶ before each paragraph end while the marks are shown).</summary>
         Private Sub Render()
             Dim d = _body, txt = d.S.Substring(0, d.S.Length - 1), t0 = Environment.TickCount
+            If _marks Then txt = txt.Replace(vbLf, ChrW(182) & vbLf)
             _rendering = True
             Try
                 Try
@@ -46,7 +48,7 @@ Namespace SubSystems.TE
         Private Sub ShowSel()
             Dim was = _rendering
             _rendering = True
-            Dim a = Math.Min(_body.SelA, _rtb.TextLength), b = Math.Min(_body.SelB, _rtb.TextLength)
+            Dim a = Math.Min(ViewPos(_body.SelA), _rtb.TextLength), b = Math.Min(ViewPos(_body.SelB), _rtb.TextLength)
             _rtb.Select(a, b - a)
             _selDirty = False
             _rendering = was
@@ -55,7 +57,7 @@ Namespace SubSystems.TE
         ''' <summary>Takes what the user changed in the view into the body: the span between the common start and end.</summary>
         Private Sub _rtb_TextChanged(sender As Object, e As EventArgs) Handles _rtb.TextChanged
             If _rendering OrElse _viewDirty Then Return
-            Dim d = _body, v = _rtb.Text, m = d.S.Length - 1, p = 0, s = 0
+            Dim d = _body, v = If(_marks, _rtb.Text.Replace(ChrW(182), ""), _rtb.Text), m = d.S.Length - 1, p = 0, s = 0
             Dim lim = Math.Min(v.Length, m)
             While p < lim AndAlso v(p) = d.S(p)
                 p += 1
@@ -68,16 +70,23 @@ Namespace SubSystems.TE
             Delete(d, p, m - s - p)
             _insFmt = keep
             InsertPlain(d, p, v.Substring(p, v.Length - s - p))
-            _viewDirty = d.S.Length - 1 <> v.Length ' the view held characters the model drops (CR, NUL): redraw it
+            _viewDirty = _marks OrElse d.S.Length - 1 <> v.Length ' the view held characters the model drops (CR, NUL) or lacks marks: redraw it
             If Not _viewDirty Then TakeSel()
             RaiseEvent UpdateToolbar(Me)
         End Sub
+        ''' <summary>A body position in the view, and a view position in the body, counting the shown ¶ marks.</summary>
+        Private Function ViewPos(i As Integer) As Integer
+            Return If(_marks, i + _body.S.Substring(0, Math.Min(i, _body.S.Length)).Count(Function(c) c = vbLf), i)
+        End Function
+        Private Function BodyPos(i As Integer) As Integer
+            Return If(_marks, i - _rtb.Text.Substring(0, Math.Min(i, _rtb.TextLength)).Count(Function(c) c = ChrW(182)), i)
+        End Function
         Private Sub _rtb_SelectionChanged(sender As Object, e As EventArgs) Handles _rtb.SelectionChanged, _rtb.MouseUp, _rtb.KeyUp
             If _rendering OrElse _viewDirty Then Return
             If TakeSel() Then RaiseEvent UpdateToolbar(Me)
         End Sub
         Private Function TakeSel() As Boolean
-            Dim a = _rtb.SelectionStart, b = a + _rtb.SelectionLength
+            Dim a = BodyPos(_rtb.SelectionStart), b = BodyPos(_rtb.SelectionStart + _rtb.SelectionLength)
             If a = _body.SelA AndAlso b = _body.SelB AndAlso _cur Is _body Then Return False
             _cur = _body
             _body.Anchor = Math.Min(a, _body.S.Length - 1) : _body.Caret = Math.Min(b, _body.S.Length - 1)
@@ -231,6 +240,7 @@ Namespace SubSystems.TE
                 Case 717 : TogglePreview()
                 Case 677 : _cur = _body ' leave the header or footer
                 Case 719 : InsertSpecial("#", Sub(f) f.Field = "PAGE") ' page number field
+                Case 692 : _marks = Not _marks : _viewDirty = True : Kick() ' show or hide the paragraph marks
             End Select
             RaiseEvent Action(Me, 1, id)
         End Sub

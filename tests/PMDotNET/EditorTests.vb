@@ -132,6 +132,17 @@ Public Class EditorTests
             Assert.That(d.Seen.Single(), Does.EndWith(": This style cannot be applied."))
         End Using
         Assert.That(mf.Tern1.Data, Does.Contain("\pard\qj{\f0\fs22\cf1 2. Raise").And.Contain("\pard{\f0\fs22 Scope}"))
+
+        ' The ¶ button shows a mark at each paragraph's end, on screen only, and hides them again.
+        mf.ToolStripBtnParagraph.PerformClick()
+        PM.PumpUntil(Function() View(mf).Text.Contains(ChrW(182)), 5000)
+        Assert.That(View(mf).Text, Does.Contain("Scope" & ChrW(182) & vbLf))
+        SelectInView(mf, "All staff", 3)
+        Assert.AreEqual("All", mf.Tern1.TerGetTextSel())
+        Assert.That(TextOf(mf), Does.Not.Contain(ChrW(182)))
+        mf.ToolStripBtnParagraph.PerformClick()
+        PM.PumpUntil(Function() Not View(mf).Text.Contains(ChrW(182)), 5000)
+        Assert.That(View(mf).Text, Does.Contain("Scope" & vbLf))
     End Sub
 
     <Test>

@@ -134,6 +134,15 @@ Public Class SettingsTests
         Assert.IsFalse(File.Exists(page), "the page goes when the guide closes")
     End Sub
 
+    ''' <summary>N1: Help › Help hands the shipped help file to the system to open. Mono here has no program for
+    ''' documents, so its Process.Start throws, and that shows the attempt.</summary>
+    <Test>
+    Public Sub HelpOpensTheHelpFile()
+        Dim mf As MainForm = PM.StartWithNewHandbook()
+        Assert.IsTrue(File.Exists(Path.Combine(Application.StartupPath, ProdHelpFile)), "the help file ships beside the exe")
+        Assert.Throws(Of ComponentModel.Win32Exception)(Sub() mf.helpPdfToolStripMenuItem.PerformClick())
+    End Sub
+
     <Test>
     Public Sub ProductActivationRunsTheCheckWhichRefuses()
         Dim mf As MainForm = PM.StartWithNewHandbook()
