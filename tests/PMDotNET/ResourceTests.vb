@@ -65,12 +65,7 @@ Public Class ResourceTests
         Dim mf As MainForm = PM.StartWithNewHandbook("Staff Handbook", True)
         Dim folder As String = Path.Combine(PM.Root, "Export")
         Directory.CreateDirectory(folder)
-        ' Windows' explorer.exe, which shows the folder at the end, stands here as a script on the PATH that notes its argument.
-        Dim explorer As String = Path.Combine(PM.Root, "explorer.exe")
-        File.WriteAllText(explorer, "#!/bin/sh" & vbLf & "echo ""$1"" > """ & explorer & ".args""" & vbLf)
-        Process.Start("chmod", "+x """ & explorer & """").WaitForExit()
-        Dim searchPath As String = Environment.GetEnvironmentVariable("PATH")
-        Environment.SetEnvironmentVariable("PATH", PM.Root & ":" & searchPath)
+        Dim searchPath As String = Environment.GetEnvironmentVariable("PATH"), explorer As String = NotingExplorer()
         Dim gen As GenerateResRtfFilesForm = Nothing
         Using New Dialogs(Sub(f)
                                    gen = DirectCast(f, GenerateResRtfFilesForm)
@@ -92,4 +87,45 @@ Public Class ResourceTests
         PM.PumpUntil(Function() File.Exists(explorer & ".args"), 5000)
         Assert.AreEqual(folder, File.ReadAllText(explorer & ".args").Trim(), "the folder shown")
     End Sub
+
+    ''' <summary>H3: Update Resource Folder replaces the library beside the exe by the handbook's policies, then shows it.</summary>
+    <Test>
+    Public Sub UpdateResourceFolderReplacesTheLibraryByTheHandbooksPolicies()
+        Dim mf As MainForm = PM.StartWithNewHandbook("Staff Handbook", True)
+        Dim library As String = Path.Combine(Application.StartupPath, "Resources"), kept As String = Path.Combine(PM.Root, "Resources")
+        FileIO.FileSystem.CopyDirectory(library, kept)
+        Dim explorer As String = NotingExplorer(), searchPath As String = Environment.GetEnvironmentVariable("PATH")
+        Try
+            Dim gen As GenerateResRtfFilesForm = Nothing
+            Using d As New Dialogs(Sub(f)
+                                       gen = DirectCast(f, GenerateResRtfFilesForm)
+                                       gen.BeginInvoke(New Action(AddressOf gen.generateButton.PerformClick))
+                                       Dim whenDone As New Timer With {.Interval = 100, .Enabled = True}
+                                       AddHandler whenDone.Tick, Sub()
+                                                                     If gen.cancelButton.Enabled AndAlso gen.cancelButton.Text = "Close" Then whenDone.Dispose() : gen.cancelButton.PerformClick()
+                                                                 End Sub
+                                   End Sub, Dialogs.Reply(DialogResult.Yes))
+                mf.UpdateResourceFolderToolStripMenuItem.PerformClick()
+                Assert.That(d.Seen(1), Does.Contain("This will delete all files in Resources folder."), String.Join(" | ", d.Seen))
+            End Using
+            Assert.IsFalse(File.Exists(Path.Combine(library, "Leave.rtf")), "the old library went")
+            Assert.IsTrue(File.Exists(Path.Combine(library, "Human Resources", "Leave.rtf")), "the policies in their headings' folders")
+            PM.PumpUntil(Function() File.Exists(explorer & ".args"), 5000)
+            ' Mono's argument parsing drops the backslash of the program's "\Resources".
+            Assert.AreEqual(Application.StartupPath & "Resources", File.ReadAllText(explorer & ".args"), "the folder shown")
+        Finally
+            Environment.SetEnvironmentVariable("PATH", searchPath)
+            Directory.Delete(library, True)
+            FileIO.FileSystem.CopyDirectory(kept, library)
+        End Try
+    End Sub
+
+    ''' <summary>Windows' explorer.exe, which shows the folder at the end, stands here as a script put first on the PATH that notes its argument.</summary>
+    Private Shared Function NotingExplorer() As String
+        Dim explorer As String = Path.Combine(PM.Root, "explorer.exe")
+        File.WriteAllText(explorer, "#!/bin/sh" & vbLf & "printf '%s' ""$1"" > """ & explorer & ".args""" & vbLf)
+        Process.Start("chmod", "+x """ & explorer & """").WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", PM.Root & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Return explorer
+    End Function
 End Class
