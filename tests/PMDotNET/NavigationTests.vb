@@ -56,21 +56,43 @@ Public Class NavigationTests
         Assert.That(doc, Does.Not.Contain("hazards"))
     End Sub
 
+    ''' <summary>G3: arranged by whom to apply, by tags (a placeholder while none is assigned) or by author, each group lists its own policies.</summary>
     <Test>
-    Public Sub ArrangeByCreatedByGroupsThePoliciesByAuthor()
+    Public Sub ArrangeByGroupsThePoliciesByWhomToApplyTagsAndAuthor()
         Dim mf As MainForm = StartSample()
-        Call New clsDatabase(mf.PMFile.PmFilePath, "ADMIN", "").ExecuteNonQuery("UPDATE PolicyTree SET CreatedBy = 'Bob Jones' WHERE PolicyName = 'Leave'")
+        ' Leave (id 5) is written by Bob Jones and no longer applies to the employee list's top group, All.
+        Dim conn = New clsDatabase(mf.PMFile.PmFilePath, "ADMIN", "").Connection
+        conn.Open()
+        Dim cmd = conn.CreateCommand()
+        Dim value = cmd.CreateParameter()
+        cmd.Parameters.Add(value)
+        value.Value = 5
+        cmd.CommandText = "DELETE FROM PolicyTreeEmployeeTree WHERE PolicyTreeID = ?"
+        cmd.ExecuteNonQuery()
+        value.Value = "Bob Jones"
+        cmd.CommandText = "UPDATE PolicyTree SET CreatedBy = ? WHERE PolicyTreeID = 5"
+        cmd.ExecuteNonQuery()
+        conn.Close()
         Side(mf, "Arrange By")
-        mf.arrangeByComboBox.DroppedDown = True
-        mf.arrangeByComboBox.SelectedIndex = 3
-        mf.arrangeByComboBox.DroppedDown = False
-        Dialogs.Pump(100)
-        Assert.AreEqual("Ann Smith, Bob Jones", String.Join(", ", mf.TreeControl3.Nodes.Cast(Of Node)().Select(Function(n) n.Text)))
+        Assert.AreEqual("No tag is assigned...", Arranged(mf, 2))
+        Assert.AreEqual("All", Arranged(mf, 1))
+        mf.TreeControl3.SelectedNode = mf.TreeControl3.Nodes(0)
+        Assert.AreEqual("Code of Conduct, Workplace Safety", Shown(mf))
+        Assert.AreEqual("Ann Smith, Bob Jones", Arranged(mf, 3))
         mf.TreeControl3.SelectedNode = mf.TreeControl3.Nodes(0)
         Assert.AreEqual("Code of Conduct, Workplace Safety", Shown(mf))
         mf.TreeControl3.SelectedNode = mf.TreeControl3.Nodes(1)
         Assert.AreEqual("Leave", Shown(mf))
     End Sub
+
+    ''' <summary>The arrange-by list's choice at that index, and the groups it gives, "a, b".</summary>
+    Private Shared Function Arranged(ByVal mf As MainForm, ByVal index As Integer) As String
+        mf.arrangeByComboBox.DroppedDown = True
+        mf.arrangeByComboBox.SelectedIndex = index
+        mf.arrangeByComboBox.DroppedDown = False
+        Dialogs.Pump(100)
+        Return String.Join(", ", mf.TreeControl3.Nodes.Cast(Of Node)().Select(Function(n) n.Text))
+    End Function
 
     <Test>
     Public Sub SideBarAndHomeButtonsReachTheirViews()
