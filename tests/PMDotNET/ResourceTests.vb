@@ -94,7 +94,7 @@ Public Class ResourceTests
         Dim mf As MainForm = PM.StartWithNewHandbook("Staff Handbook", True)
         Dim library As String = Path.Combine(Application.StartupPath, "Resources"), kept As String = Path.Combine(PM.Root, "Resources")
         FileIO.FileSystem.CopyDirectory(library, kept)
-        Dim explorer As String = NotingExplorer(), searchPath As String = Environment.GetEnvironmentVariable("PATH")
+        Dim searchPath As String = Environment.GetEnvironmentVariable("PATH"), explorer As String = NotingExplorer()
         Try
             Dim gen As GenerateResRtfFilesForm = Nothing
             Using d As New Dialogs(Sub(f)
