@@ -693,7 +693,7 @@ Public Class Handbook
             ul = 70
             ur = 70
 
-            xconv = 1440 / GCurDpi
+            xconv = Microsoft.VisualBasic.Compatibility.VB6.TwipsPerPixelX
             TE.TerSetMarginEx(-2, ul * xconv, ur * xconv, -1, -1, -1, -1, True)
 
             '----------------------------
@@ -1541,7 +1541,7 @@ Public Class Handbook
             _TE.TerPosTable(tableTopLine, table_rowHeight, 1, extracol, True)
             ' The date is written in "dd MMM yyyy" form, with a two-digit day, an abbreviated
             ' month name and a four-digit year.
-            _TE.TerInsertText(Format(mRow.Item("CreatedDate"), "dd MMM yyyy"), -1, -1, True)
+            _TE.TerInsertText(Microsoft.VisualBasic.Compatibility.VB6.Format(mRow.Item("CreatedDate"), "dd MMM yyyy"), -1, -1, True)
             _TE.SetTerParaFmt(2, True, True)
 
 
@@ -2050,7 +2050,7 @@ Public Class Handbook
                             SetHeaderStyle(Tern1)
                             Tern1.InsertTerText(_header.Text, True)
 
-                            Tern1.TerInsertDrawObject(3, 0, -1, tWidth - ((1440 / GCurDpi) * LeftMarginPixels + (1440 / GCurDpi) * RightMarginPixels), -1)
+                            Tern1.TerInsertDrawObject(3, 0, -1, tWidth - (Microsoft.VisualBasic.Compatibility.VB6.TwipsPerPixelX * LeftMarginPixels + Microsoft.VisualBasic.Compatibility.VB6.TwipsPerPixelX * RightMarginPixels), -1)
                             Tern1.TerCommand(677)
                         End If
 
@@ -2061,7 +2061,7 @@ Public Class Handbook
                             SetFooterStyle(Tern1)
                             Tern1.InsertTerText(_footer.Text, True)
 
-                            Tern1.TerInsertDrawObject(3, 0, -100, tWidth - ((1440 / GCurDpi) * LeftMarginPixels + (1440 / GCurDpi) * RightMarginPixels), -1)
+                            Tern1.TerInsertDrawObject(3, 0, -100, tWidth - (Microsoft.VisualBasic.Compatibility.VB6.TwipsPerPixelX * LeftMarginPixels + Microsoft.VisualBasic.Compatibility.VB6.TwipsPerPixelX * RightMarginPixels), -1)
 
                             Tern1.TerCommand(677)
                         End If
@@ -2086,7 +2086,7 @@ Public Class Handbook
 
 
                             If Not BlFTRPrinted Then
-                                Tern1.TerInsertDrawObject(3, 0, -100, tWidth - ((1440 / GCurDpi) * LeftMarginPixels + (1440 / GCurDpi) * RightMarginPixels), -1)
+                                Tern1.TerInsertDrawObject(3, 0, -100, tWidth - (Microsoft.VisualBasic.Compatibility.VB6.TwipsPerPixelX * LeftMarginPixels + Microsoft.VisualBasic.Compatibility.VB6.TwipsPerPixelX * RightMarginPixels), -1)
                             End If
 
                             Tern1.TerCommand(677)

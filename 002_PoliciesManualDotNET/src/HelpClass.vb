@@ -369,12 +369,6 @@ End Class
 ''' </summary>
 Public Class INIAccess
 
-    ''' <summary>
-    ''' The Unicode alias means buffers and sizes are counted in characters. nSize is the capacity
-    ''' of lpReturnedString, and the return value is the number of characters copied, not counting
-    ''' the terminating null.
-    ''' </summary>
-
     Public Shadows Function INIRead(ByVal INIPath As String, ByVal SectionName As String, ByVal KeyName As String, ByVal DefaultValue As String) As String
         Dim sPadStr As String    ' allocate to receive return string
         Dim x As Integer ' ret val

@@ -123,13 +123,13 @@ Partial Public Class PolicyTree
         _mainForm.Tern1.TerPosTable(-1, 0, 0, 0, True)
         _mainForm.Tern1.TerSelectCol(True)
         _mainForm.Tern1.SetTerColor(Color.Black, True)
-        _mainForm.Tern1.SetTerCharStyle(2, True, True) 'bold
+        _mainForm.Tern1.SetTerCharStyle(IDocFormWin.ECharStyle.ecsBold, True, True) 'bold
         _mainForm.Tern1.SetTerPointSize(10, True)
 
         _mainForm.Tern1.TerPosTable(-1, 0, 2, 0, True)
         _mainForm.Tern1.TerSelectCol(True)
         _mainForm.Tern1.SetTerColor(Color.Black, True)
-        _mainForm.Tern1.SetTerCharStyle(2, True, True) 'bold
+        _mainForm.Tern1.SetTerCharStyle(IDocFormWin.ECharStyle.ecsBold, True, True) 'bold
         _mainForm.Tern1.SetTerPointSize(10, True)
 
         ' Value columns 1 and 3 are coloured RGB(31, 73, 125) at 9 point and left unbolded.

@@ -420,7 +420,7 @@ Partial Public Class PolicyTree
 				Dim rightMargin As Integer = 70
 				' The 70-pixel left and right margins are converted to twips. At 15 twips per
 				' pixel (96 DPI) each margin becomes 1050 twips.
-				_mergeTern.TerSetMarginEx(-2, (1440 / GCurDpi) * leftMargin, (1440 / GCurDpi) * rightMargin, -1, -1, -1, -1)
+				_mergeTern.TerSetMarginEx(-2, Support.TwipsPerPixelX() * leftMargin, Support.TwipsPerPixelX() * rightMargin, -1, -1, -1, -1)
 
 				'===========================================================================
 

@@ -596,7 +596,7 @@ Public Class TernWin
     Sub SetMarginsOfAllSections(ByVal tern1 As SubSystems.TE.Tern)
         ' Both margins use the horizontal twips-per-pixel factor. At 96 DPI that factor is 15, so
         ' the 70-pixel default becomes 1050 twips on each side.
-        tern1.TerSetMarginEx(-1, (1440 / GCurDpi) * _leftMarginPixels, (1440 / GCurDpi) * _rightMarginPixels, -1, -1, -1, -1, True)
+        tern1.TerSetMarginEx(-1, Microsoft.VisualBasic.Compatibility.VB6.Support.TwipsPerPixelX * _leftMarginPixels, Microsoft.VisualBasic.Compatibility.VB6.Support.TwipsPerPixelX * _rightMarginPixels, -1, -1, -1, -1, True)
     End Sub
 
     ''' <summary>
