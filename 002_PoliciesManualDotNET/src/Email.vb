@@ -992,7 +992,7 @@ Public Class Email
             sqlCmd &= "AND SentEmailPolicyTree.EmailedPolicyBuild = " & emailedPolicyBuild & " "
             sqlCmd &= "AND SentEmailPolicyTree.EmailedPolicyRevision = " & emailedPolicyRevision & " "
             sqlCmd &= "AND SentEmailPolicyTree.PolicyTreeID = " & policyTreeId & " "
-            sqlCmd &= "AND SentEmail.EmailedDate <> NULL"
+            sqlCmd &= "AND SentEmail.EmailedDate IS NOT NULL"
             employeeTreeIdsSelected = pmDatabase.ExecuteReader(sqlCmd)
             Dim searchResult() As DataRow
             sentPercentageCounter = 0

@@ -230,7 +230,7 @@ Namespace Crownwood.DotNetMagic.Controls
             End Set
         End Property
 
-        ''' <summary>Makes this node the tree's only selected node.</summary>
+        ''' <summary>Selects this node as setting the tree's SelectedNode to it does.</summary>
         Public Sub [Select]()
             Dim tree As TreeControl = TryCast(TreeView, TreeControl)
             If tree IsNot Nothing Then tree.SelectedNode = Me
@@ -392,7 +392,10 @@ Namespace Crownwood.DotNetMagic.Controls
             End Get
         End Property
 
-        ''' <summary>The focused selected node. Setting it makes it the only selected node.</summary>
+        ''' <summary>
+        ''' The focused selected node. Setting it to a node that is not selected makes it the only
+        ''' selected node; to one already among the selected nodes, the focused one, keeping the others.
+        ''' </summary>
         Public Shadows Property SelectedNode As Node
             Get
                 ' Mono's TreeView forgets its selection when its window goes (a dialog closed): the
@@ -404,7 +407,11 @@ Namespace Crownwood.DotNetMagic.Controls
             Set(ByVal value As Node)
                 If value IsNot Nothing AndAlso value Is MyBase.SelectedNode Then Exit Property
                 _closedSelection = Nothing
-                SetSelection(value)
+                If value IsNot Nothing AndAlso _selected.Contains(value) Then
+                    If MyBase.SelectedNode IsNot Nothing Then Highlight(CType(MyBase.SelectedNode, Node), True)
+                Else
+                    SetSelection(value)
+                End If
                 _byCode = True
                 _selectRaised = False
                 Try

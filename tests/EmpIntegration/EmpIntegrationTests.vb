@@ -94,19 +94,41 @@ Public Class EmpIntegrationTests
     <Test>
     Public Sub DraggedSourceNodesLandUnderTheDestinationGroup()
         Dim f As Form1 = LoadedForm1()
-        f.tvSrc.SelectedNode = f.tvSrc.Nodes(0).Nodes(1)
+        Dim jones As Node = f.tvSrc.Nodes(0).Nodes(0), sales As Node = f.tvSrc.Nodes(0).Nodes(1)
+        ' Jones clicked, then Sales Ctrl+clicked; the drag starts on Jones and passes over the source tree.
+        f.tvSrc.SelectedNode = jones
+        HoldControlKey(True)
+        Try
+            CType(f.tvSrc, TreeView).SelectedNode = sales
+        Finally
+            HoldControlKey(False)
+        End Try
+        Invoke(f.tvSrc, "OnDragOver", DragAt(f.tvSrc, jones))
         Dim team As Node = f.tvDest.Nodes(0).Nodes(0)
-        Dim centre As Point = f.tvDest.PointToScreen(New Point(team.Bounds.X + 5, team.Bounds.Y + team.Bounds.Height \ 2))
-        Dim drag As New DragEventArgs(New DataObject(f.tvSrc.SelectedNode), 0, centre.X, centre.Y, DragDropEffects.Copy, DragDropEffects.Copy)
+        Dim drag As DragEventArgs = DragAt(f.tvDest, team)
         Using d As New Dialogs(Dialogs.Reply(DialogResult.Yes))
             Invoke(f.tvDest, "OnDragOver", drag)
             Invoke(f.tvDest, "OnDragDrop", drag)
             Assert.That(d.Seen.First(), Does.Contain("under Team"))
         End Using
-        Dim sales As DataTable = Rows(_dest, "GroupName = 'Sales' AND PNodeID = 2")
-        Assert.AreEqual(1, sales.Rows.Count)
-        Assert.AreEqual(1, Rows(_dest, "LastName = 'Smith' AND PNodeID = " & sales.Rows(0)("EmployeeTreeID")).Rows.Count)
-        Assert.AreEqual(0, Rows(_dest, "LastName = 'Jones'").Rows.Count, "only the selected node is copied")
+        Dim salesRows As DataTable = Rows(_dest, "GroupName = 'Sales' AND PNodeID = 2")
+        Assert.AreEqual(1, salesRows.Rows.Count)
+        Assert.AreEqual(1, Rows(_dest, "LastName = 'Smith' AND PNodeID = " & salesRows.Rows(0)("EmployeeTreeID")).Rows.Count)
+        Assert.AreEqual(1, Rows(_dest, "LastName = 'Jones' AND PNodeID = 2").Rows.Count, "both selected nodes are copied")
+    End Sub
+
+    ''' <summary>A drag at the middle of the node's label, in screen coordinates as Windows Forms gives them.</summary>
+    Private Shared Function DragAt(ByVal tree As TreeControl, ByVal n As Node) As DragEventArgs
+        Dim centre As Point = tree.PointToScreen(New Point(n.Bounds.X + 5, n.Bounds.Y + n.Bounds.Height \ 2))
+        Return New DragEventArgs(New DataObject(n), 0, centre.X, centre.Y, DragDropEffects.Copy, DragDropEffects.Copy)
+    End Function
+
+    ''' <summary>Holds the Ctrl key down or lets it go, in the key state that Mono's X11 keyboard keeps for Control.ModifierKeys.</summary>
+    Private Shared Sub HoldControlKey(ByVal down As Boolean)
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static Or Reflection.BindingFlags.Instance
+        Dim keyboard As Object = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11").GetField("Keyboard", flags).GetValue(Nothing)
+        Dim keyStates() As Byte = CType(keyboard.GetType().GetField("key_state_table", flags).GetValue(keyboard), Byte())
+        keyStates(Keys.ControlKey) = If(down, CByte(&H80), CByte(0))
     End Sub
 
     <Test>

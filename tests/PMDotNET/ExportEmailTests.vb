@@ -198,7 +198,7 @@ Public Class ExportEmailTests
         lines.Insert(3, "Date: " & Date.UtcNow.ToString("r"))
         File.WriteAllLines(Path.Combine(Folder("Sent Items"), Path.GetFileName(mail)), lines)
         File.WriteAllLines(Path.Combine(Folder("Inbox"), "reply.eml"), {"From: Ann Smith <ann@acme.example>", "To: root@vm", "Subject: RE: " & lines(2).Substring(9), "X-Message-Class: IPM.Note", "", "I agree."})
-        Dim x As ViewComplianceForm = Nothing, errorsSeen, agreed, byEmployee, policyLog, employeeLog As String
+        Dim x As ViewComplianceForm = Nothing, errorsSeen, notified, agreed, byEmployee, policyLog, employeeLog As String
         ' Any message box that Update Status shows is closed and kept; the compliance window stays.
         Dim others As Action(Of Form) = Sub(g) If Not TypeOf g Is ViewComplianceForm Then g.DialogResult = DialogResult.Cancel
         Using d As New Dialogs(Sub(f)
@@ -208,6 +208,7 @@ Public Class ExportEmailTests
                                        x.updateButton.PerformClick()
                                        errorsSeen = Errors(inner)
                                    End Using
+                                   notified = CStr(x.DataGridView1.Rows(1).Cells(6).FormattedValue)
                                    agreed = CStr(x.DataGridView1.Rows(1).Cells(7).FormattedValue)
                                    byEmployee = CStr(x.DataGridView2.Rows(1).Cells(3).FormattedValue)
                                    x.BeginInvoke(New Action(Sub() Raise(x.DataGridView1, "OnCellContentClick", New DataGridViewCellEventArgs(8, 1))))
@@ -221,6 +222,7 @@ Public Class ExportEmailTests
             mf.ViewComplianceByPoliciesToolStripMenuItem.PerformClick()
         End Using
         Assert.AreEqual("", errorsSeen)
+        Assert.AreEqual("100%", notified, "the mail was sent")
         Assert.AreEqual("100%", agreed)
         Assert.AreEqual("Agreed", byEmployee)
         Assert.AreEqual("Ann Smith ann@acme.example 1.0.0.0 Agreed", policyLog)

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports Policies_Manual_DotNET
 Imports Crownwood.DotNetMagic.Controls
 
-''' <summary>H1–H3: the resource library (Resources\ beside the exe: Leave.rtf, Code of Conduct.pdf), its mapped folder, and the policies written out as resource RTF files.</summary>
+''' <summary>H1–H3: the resource library (Resources\ beside the exe: Leave.rtf, Code of Conduct.pdf), the bundled resources, its mapped folder, and the policies written out as resource RTF files.</summary>
 <TestFixture>
 Public Class ResourceTests
     <TearDown>
@@ -45,6 +45,15 @@ Public Class ResourceTests
         Dim pdf As String = CType(mf.TreeControl2.SelectedNode.Tag, FileInfo).FullName
         Assert.That(File.ReadAllText(page), Does.Contain("<EMBED SRC=""" & pdf & """"))
         Assert.IsTrue(File.Exists(pdf))
+        ' The side bar's second resource button shows the bundled documents (Resources_BRADANOR\) in the PDF page.
+        Using d As New Dialogs()
+            Dialogs.Find(Of ButtonWithStyle)(mf, Function(b) "Resource 2".Equals(b.Tag)).PerformClick()
+            Dialogs.Pump(100)
+            Assert.IsEmpty(d.Seen)
+        End Using
+        Assert.That(mf.TreeControl2.Nodes.Cast(Of Node)().Select(Function(n) n.Text), [Is].EquivalentTo({"Health and Safety", "Sample Policies"}))
+        Open(mf, "Health and Safety")
+        Assert.That(File.ReadAllText(Resources.PdfHtmPath), Does.Contain(Path.Combine(Application.StartupPath, "Resources_BRADANOR", "Health and Safety.pdf")))
     End Sub
 
     <Test>
