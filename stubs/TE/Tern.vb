@@ -26,7 +26,7 @@ Namespace SubSystems.TE
         Private ReadOnly _fmtIx As New Dictionary(Of String, Integer)
         Private ReadOnly _styles As New List(Of TStyle) From {New TStyle With {.Name = "Normal", .F = New Fmt}}
         Private ReadOnly _pics As New List(Of Pic)
-        Private ReadOnly _lists As New List(Of String()), _listOr As New List(Of Integer)
+        Private ReadOnly _lists As New List(Of String()), _listOr As New List(Of Integer), _listNames As New List(Of String)
         Private ReadOnly _messages As New Dictionary(Of Integer, String)
         Private _body As New TDoc, _hdr As New TDoc, _ftr As New TDoc, _cur As TDoc = _body
         Private _insFmt As Integer = -1, _editStyle As Integer = -1, _editOld As Fmt
@@ -173,7 +173,9 @@ Namespace SubSystems.TE
         Public Sub TerRepaint(Optional repaint As Boolean = True)
             If IsHandleCreated Then SyncView()
         End Sub
+        ''' <summary>Lays the pages out again: the table of contents then gives the pages its headings print on.</summary>
         Public Sub TerRepaginate(Optional repaint As Boolean = True)
+            UpdateTocPages()
             TerRepaint(repaint)
         End Sub
         ''' <summary>Drawing objects (the header and footer rules) are accepted and not kept.</summary>
@@ -349,12 +351,6 @@ Namespace SubSystems.TE
             _undo.Clear() : _redo.Clear() : _insFmt = -1 : _colSel = Nothing : _editStyle = -1
             If Not String.IsNullOrEmpty(text) Then
                 InsertRtfBuf(text, 0, 0)
-                Dim d = _body
-                If d.S.Length > 1 AndAlso d.S(d.S.Length - 2) = LF Then ' the buffer's last paragraph mark ends the document
-                    d.F(d.S.Length - 1) = d.F(d.S.Length - 2)
-                    d.S = d.S.Remove(d.S.Length - 2, 1) : d.F.RemoveAt(d.S.Length - 1)
-                    d.Changed()
-                End If
             End If
             SetSel(_body, 0, 0)
             Changed(_body)
@@ -386,13 +382,27 @@ Namespace SubSystems.TE
             Dim d = _cur
             Dim p = If(line = -1, d.Caret, If(line < -1, d.S.Length - 1, RC(d, line, col)))
             If Not IsRtf(buf) Then SetSel(d, p, p) : InsertTerText(buf) : Return
+            InsertRtf(d, p, buf, True)
+        End Sub
+        ''' <summary>Inserts RTF at p. The last paragraph mark of a buffer that ends a document is not inserted: its
+        ''' last paragraph runs on into the paragraph at p, which takes that paragraph's format when it was empty.</summary>
+        Private Sub InsertRtf(ByVal d As TDoc, ByVal p As Integer, ByVal buf As String, ByVal endsDocument As Boolean)
             Dim r As New Reader(Me, buf)
-            If r.Body.Sb.Length > 0 Then RawInsert(d, p, r.Body.Sb.ToString(), r.Body.F)
+            Dim text As String = r.Body.Sb.ToString()
+            Dim formats As List(Of Integer) = r.Body.F
+            If endsDocument AndAlso text.EndsWith(LF) Then
+                BeginEdit(d)
+                If d.S(p) = LF AndAlso (p = 0 OrElse d.S(p - 1) = LF) Then d.F(p) = formats(formats.Count - 1)
+                text = text.Remove(text.Length - 1)
+                formats.RemoveAt(formats.Count - 1)
+                Changed(d)
+            End If
+            If text.Length > 0 Then RawInsert(d, p, text, formats)
             If d Is _body Then
                 If r.Header IsNot Nothing Then _hdr = ToDoc(r.Header)
                 If r.Footer IsNot Nothing Then _ftr = ToDoc(r.Footer)
             End If
-            SetSel(d, p + r.Body.Sb.Length, p + r.Body.Sb.Length)
+            SetSel(d, p + text.Length, p + text.Length)
         End Sub
         Private Function ToDoc(t As Reader.Target) As TDoc
             Dim d As New TDoc With {.S = t.Sb.ToString(), .F = t.F}
@@ -650,8 +660,12 @@ Namespace SubSystems.TE
             isBullet = f.Bullet = 1 : start = If(f.Bullet = 2 OrElse f.List > 0, 1, 0)
             listId = f.List : symbol = If(f.Bullet = 1, 183, 0) : attrib = 0
         End Sub
-        Public Function TerEditList(begin As Boolean, id As Integer, p3 As Boolean, name As String, p5 As Boolean, p6 As Integer) As Integer
+        ''' <summary>A new list, or the list already made under that name: the paragraphs of all its overrides number on together.</summary>
+        Public Function TerEditList(ByVal begin As Boolean, ByVal id As Integer, ByVal p3 As Boolean, ByVal name As String, ByVal p5 As Boolean, ByVal p6 As Integer) As Integer
+            Dim existing As Integer = If(String.IsNullOrEmpty(name), -1, _listNames.IndexOf(name))
+            If existing >= 0 Then Return existing + 1
             _lists.Add(New String(8) {})
+            _listNames.Add(name)
             Return _lists.Count
         End Function
         ''' <summary>Level numbering template of a list, "~1~.~2~" giving "1.2".</summary>
@@ -756,12 +770,18 @@ Namespace SubSystems.TE
         Private Function SectionOf(line As Integer) As Integer
             Return SectionStarts().FindLastIndex(Function(s) s <= line)
         End Function
-        ''' <summary>Pages as the breaks make them: the first lines of the pages.</summary>
+        ''' <summary>Pages as the breaks make them: the first lines of the pages. A page break on a page that so far
+        ''' holds only empty paragraphs starts no new page.</summary>
         Private Function PageStarts() As List(Of Integer)
             Dim res As New List(Of Integer) From {0}
+            Dim blank As Boolean = _body.MarkAt(0) = 0
             For l = 1 To _body.Lines - 1
                 Dim f = MarkFmt(_body, l)
-                If f.PageBreak OrElse f.SectBreak Then res.Add(l)
+                If f.SectBreak OrElse (f.PageBreak AndAlso Not blank) Then
+                    res.Add(l)
+                    blank = True
+                End If
+                blank = blank AndAlso _body.MarkAt(l) = _body.Starts(l)
             Next
             Return res
         End Function

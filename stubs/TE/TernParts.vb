@@ -213,15 +213,13 @@ Namespace SubSystems.TE
             InsertSpecial(ChrW(&HFFFC), Sub(f) f.Pict = n)
         End Sub
 
-        ''' <summary>Inserts a table of contents at the caret: one "toc n" paragraph (text, tab, page) per "heading n" paragraph.</summary>
+        ''' <summary>Inserts a table of contents at the caret: one "toc n" paragraph (text, tab, page) per "heading n"
+        ''' paragraph. The contents take a page of their own: what follows them starts on the next page.</summary>
         Public Sub TerInsertToc(Optional repaint As Boolean = True)
             Dim d = _body, items As New List(Of Tuple(Of Integer, String, Integer))
-            For l = 0 To d.Lines - 1
-                Dim sn = _styles(Math.Min(MarkFmt(d, l).Style, _styles.Count - 1)).Name, lv As Integer
-                If sn.StartsWith("heading ", StringComparison.OrdinalIgnoreCase) AndAlso Integer.TryParse(sn.Substring(8), lv) Then
-                    Dim t = d.S.Substring(d.Starts(l), d.MarkAt(l) - d.Starts(l)).Trim()
-                    If t <> "" Then items.Add(Tuple.Create(lv, t, TerPageFromLine(l) + 1))
-                End If
+            For Each l As Integer In HeadingLines()
+                Dim lv As Integer = Integer.Parse(StyleName(l).Substring(8))
+                items.Add(Tuple.Create(lv, d.S.Substring(d.Starts(l), d.MarkAt(l) - d.Starts(l)).Trim(), TerPageFromLine(l) + 1))
             Next
             _cur = _body
             For Each it In items
@@ -238,6 +236,53 @@ Namespace SubSystems.TE
                 TerSelectParaStyle(id)
                 SetSel(d, q, q)
             Next
+            If items.Count = 0 Then Return
+            Dim after As Integer = d.MarkAt(d.LineOf(d.Caret))
+            ForRanges(d, {New Integer() {after, after + 1}}, Sub(f, m) f.PageBreak = True)
+        End Sub
+
+        ''' <summary>The name of the style of a body paragraph.</summary>
+        Private Function StyleName(ByVal line As Integer) As String
+            Return _styles(Math.Min(MarkFmt(_body, line).Style, _styles.Count - 1)).Name
+        End Function
+
+        ''' <summary>The body paragraphs in a "heading n" style that hold text, in order.</summary>
+        Private Function HeadingLines() As List(Of Integer)
+            Dim lines As New List(Of Integer)
+            For l = 0 To _body.Lines - 1
+                Dim level As Integer
+                Dim name As String = StyleName(l)
+                If name.StartsWith("heading ", StringComparison.OrdinalIgnoreCase) AndAlso Integer.TryParse(name.Substring(8), level) _
+                    AndAlso _body.S.Substring(_body.Starts(l), _body.MarkAt(l) - _body.Starts(l)).Trim() <> "" Then lines.Add(l)
+            Next
+            Return lines
+        End Function
+
+        ''' <summary>Writes into each "toc n" paragraph, after its last tab, the page on which its heading (the
+        ''' headings taken in order) begins when the document is printed.</summary>
+        Private Sub UpdateTocPages()
+            Dim d As TDoc = _body
+            Dim tocLines As New List(Of Integer)
+            For l = 0 To d.Lines - 1
+                If StyleName(l).StartsWith("toc ", StringComparison.OrdinalIgnoreCase) Then tocLines.Add(l)
+            Next
+            If tocLines.Count = 0 Then Return
+            Dim headings As List(Of Integer) = HeadingLines()
+            Dim starts As List(Of PrintState) = PageStates()
+            Dim anchor As Integer = d.Anchor
+            Dim caret As Integer = d.Caret
+            Dim current As TDoc = _cur
+            _cur = d
+            For k = Math.Min(tocLines.Count, headings.Count) - 1 To 0 Step -1
+                Dim page As Integer = starts.FindLastIndex(Function(s) s.Line < headings(k) OrElse (s.Line = headings(k) AndAlso s.Row = 0)) + 1
+                Dim tabAt As Integer = d.S.LastIndexOf(vbTab(0), d.MarkAt(tocLines(k)), d.MarkAt(tocLines(k)) - d.Starts(tocLines(k)))
+                If tabAt >= 0 AndAlso d.S.Substring(tabAt + 1, d.MarkAt(tocLines(k)) - tabAt - 1) <> page.ToString() Then
+                    ReplaceRun(d, tabAt + 1, d.MarkAt(tocLines(k)), page.ToString(), False)
+                End If
+            Next
+            _cur = current
+            d.Anchor = Math.Min(anchor, d.S.Length - 1)
+            d.Caret = Math.Min(caret, d.S.Length - 1)
         End Sub
 #End Region
     End Class

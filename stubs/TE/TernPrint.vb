@@ -146,6 +146,8 @@ Namespace SubSystems.TE
         ''' <summary>Draws the next page; True while pages remain.</summary>
         Private Function PrintPage(g As Graphics, page As Rectangle, r As Rectangle, st As PrintState) As Boolean
             Dim y As Single = r.Top, d = _body, first = True
+            ' True while the page holds only empty paragraphs: a page break then starts no new page.
+            Dim blank As Boolean = True
             st.Page += 1
             If Not _pageBack.IsEmpty Then
                 Using b As New SolidBrush(_pageBack)
@@ -156,7 +158,7 @@ Namespace SubSystems.TE
             PrintBand(g, _ftr, r, r.Bottom + (page.Bottom - r.Bottom) / 2.0F - 8, st)
             While st.Line < d.Lines
                 Dim mf = MarkFmt(d, st.Line)
-                If Not first AndAlso st.Row = 0 AndAlso (mf.PageBreak OrElse mf.SectBreak) Then Return True
+                If Not first AndAlso st.Row = 0 AndAlso (mf.SectBreak OrElse (mf.PageBreak AndAlso Not blank)) Then Return True
                 If st.Row = 0 AndAlso Not first Then y += mf.SpBefore / 14.4F
                 Dim rows = Layout(g, d, st.Line, r.Width, st)
                 For k = st.Row To rows.Count - 1
@@ -164,6 +166,7 @@ Namespace SubSystems.TE
                     DrawRow(g, rows(k), r.Left, y, st)
                     y += rows(k).H
                     first = False
+                    blank = blank AndAlso rows(k).Items.Count = 0
                 Next
                 y += mf.SpAfter / 14.4F
                 st.Line += 1 : st.Row = 0

@@ -202,8 +202,10 @@ Namespace SubSystems.TE
             For line = 0 To d.Lines - 1
                 Dim f = _fmts(d.F(d.MarkAt(line)))
                 If f.List > 0 Then
-                    If Not counts.ContainsKey(f.List) Then counts(f.List) = New Integer(8) {}
-                    Dim c = counts(f.List), lv = Math.Max(0, Math.Min(8, f.Level))
+                    ' The paragraphs of every override of one list number on together.
+                    Dim list As Integer = If(f.List <= _listOr.Count, _listOr(f.List - 1), -f.List)
+                    If Not counts.ContainsKey(list) Then counts(list) = New Integer(8) {}
+                    Dim c = counts(list), lv = Math.Max(0, Math.Min(8, f.Level))
                     c(lv) += 1
                     For k = lv + 1 To 8
                         c(k) = 0

@@ -266,7 +266,7 @@ Namespace SubSystems.TE
                 If rtf Is Nothing AndAlso txt Is Nothing AndAlso img Is Nothing Then Return
                 If d.SelA < d.SelB Then Delete(d, d.SelA, d.SelB - d.SelA)
                 If rtf IsNot Nothing Then
-                    InsertRtfBuf(rtf)
+                    InsertRtf(d, d.Caret, rtf, False)
                 ElseIf txt IsNot Nothing Then
                     InsertTerText(txt)
                 Else

@@ -15,7 +15,7 @@ Public Class CompileTests
             mf.compileHandbookToolStripButton.PerformClick()
         End Using
         Dim text As String = EditorTests.TextOf(mf)
-        Assert.That(text, Does.Contain("Table of Contents").And.Contain("Human Resources" & vbTab & "2" & vbLf & "Code of Conduct" & vbTab & "3"))
+        Assert.That(text, Does.Contain("Table of Contents").And.Contain("Human Resources" & vbTab & "3" & vbLf & "Code of Conduct" & vbTab & "4"))
         Assert.That(text, Does.Contain("Acme Pty Ltd").And.Contain("All staff act honestly").And.Contain("Workplace Safety" & vbLf & vbLf & "Description"))
         Assert.AreEqual(25, mf.TableLayoutPanel1.RowStyles(0).Height, "the compiled view")
         Assert.IsFalse(mf.PageSetupToolStripMenuItem.Enabled)

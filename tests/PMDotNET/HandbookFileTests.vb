@@ -141,6 +141,21 @@ Public Class HandbookFileTests
         Assert.AreEqual("Code of Conduct and Ethics", mf.TreeControl1.Nodes(0).Nodes(0).Nodes(0).Text)
         Dim log As String = Path.Combine(CommonAppDataProductDir, "Data", "PolicyLog", mf.PMFile.DatabaseGuid, "4", "1.0.0.1.rtf")
         Assert.That(File.ReadAllText(log), Does.Contain("3. Keep a copy."))
+        ' Opened again and saved unchanged three times, the policy keeps its paragraphs.
+        Dim documents As New List(Of String)
+        For i As Integer = 1 To 3
+            mf.TreeControl1.SelectedNode = mf.TreeControl1.Nodes(0).Nodes(0).Nodes(1)
+            Dialogs.Pump(200)
+            mf.TreeControl1.SelectedNode = mf.TreeControl1.Nodes(0).Nodes(0).Nodes(0)
+            Dialogs.Pump(200)
+            mf.Tern1.TerSetModify(True)
+            Using New Dialogs(Dialogs.Reply(DialogResult.Yes), Dialogs.Reply(DialogResult.Yes))
+                mf.SaveToolStripMenuItem.PerformClick()
+            End Using
+            PM.PumpUntil(Function() Not mf.Tern1.TerIsModified, 5000)
+            documents.Add(PolicyDocument(mf))
+        Next
+        Assert.AreEqual(1, documents.Distinct().Count(), String.Join(" | ", documents))
     End Sub
 
     ''' <summary>B2: Save As copies the handbook and goes on in the copy.</summary>

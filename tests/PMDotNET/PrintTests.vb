@@ -76,7 +76,12 @@ Public Class PrintTests
             Assert.AreEqual("Print: Print", d.Seen.Single())
         End Using
         Dim text As String = PdfText(printed)
-        Assert.That(text, Does.Contain("1.1 Workplace Safety"))
+        Dim printedPages() As String = text.Split(ChrW(12))
+        ' The contents on the page after the cover; headings numbered on through the handbook, each on the page the contents give.
+        Assert.That(printedPages(1), Does.Contain("Table of Contents").And.Contain("Leave 5").And.Contain("Health and Safety 6"))
+        Assert.That(printedPages(4), Does.Contain("1.2 Leave"))
+        Assert.That(printedPages(5), Does.Contain("2 Health and Safety"))
+        Assert.That(printedPages(6), Does.Contain("2.1 Workplace Safety"))
         Assert.That(text, Does.Contain("Copyright. All Rights Reserved. Acme Pty Ltd - Page 8"))
 
         mf.PrintPreviewToolStripMenuItem.PerformClick()
