@@ -46,24 +46,26 @@ Namespace Microsoft.Office.Interop.Excel
         End Sub
     End Class
 
-    Public Class ApplicationClass : Inherits Application : End Class
+    Public Class ApplicationClass
+        Inherits Application
+    End Class
 
     Public Class Workbooks
         Private ReadOnly _app As Application
         Friend ReadOnly List As New List(Of Workbook)
 
-        Friend Sub New(app As Application)
+        Friend Sub New(ByVal app As Application)
             _app = app
         End Sub
 
-        Public Function Open(Filename As String, Optional UpdateLinks As Object = Nothing) As Workbook
-            Dim wb As New Global.Old.Excel9.Interop.Workbook
-            wb.App = _app
-            Using f As FileStream = File.OpenRead(Filename)
-                wb.Load(XDocument.Load(f).Root)
+        Public Function Open(ByVal Filename As String, Optional ByVal UpdateLinks As Object = Nothing) As Workbook
+            Dim book As New Global.Old.Excel9.Interop.Workbook
+            book.App = _app
+            Using stream As FileStream = File.OpenRead(Filename)
+                book.Load(XDocument.Load(stream).Root)
             End Using
-            List.Add(wb)
-            Return wb
+            List.Add(book)
+            Return book
         End Function
     End Class
 
@@ -89,76 +91,80 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
-        Public ReadOnly Property Windows(Index As Integer) As Window
+        Public ReadOnly Property Windows(ByVal Index As Integer) As Window
             Get
                 Return New Window(Me)
             End Get
         End Property
 
-        Public Sub SaveAs(Filename As String)
-            Dim x As XElement = <workbook tabs=<%= Tabs %> active=<%= Worksheets.List.IndexOf(Active) + 1 %>>
-                                    <%= From ws In Worksheets.List Select ws.ToXml() %>
-                                </workbook>
-            Using f As FileStream = File.Create(Filename)
-                x.Save(f)
+        Public Sub SaveAs(ByVal Filename As String)
+            Dim bookXml As XElement = <workbook tabs=<%= Tabs %> active=<%= Worksheets.List.IndexOf(Active) + 1 %>>
+                                          <%= From sheet In Worksheets.List Select sheet.ToXml() %>
+                                      </workbook>
+            Using stream As FileStream = File.Create(Filename)
+                bookXml.Save(stream)
             End Using
         End Sub
 
-        Public Sub Close(Optional SaveChanges As Object = Nothing)
+        Public Sub Close(Optional ByVal SaveChanges As Object = Nothing)
             App.Workbooks.List.Remove(Me)
         End Sub
 
-        Friend Sub Load(x As XElement)
-            Tabs = CBool(x.Attribute("tabs"))
-            For Each s As XElement In x.<sheet>
-                Dim ws As Worksheet = NewSheet(s.@name)
-                ws.Visible = CInt(s.@visible)
-                ws.Gridlines = CBool(s.Attribute("gridlines"))
-                ws.Headings = CBool(s.Attribute("headings"))
-                ws.IsProtected = CBool(s.Attribute("protected"))
-                For Each c As XElement In s.<col>
-                    ws.Widths(CInt(c.@c)) = CDbl(c.Attribute("width"))
+        Friend Sub Load(ByVal bookXml As XElement)
+            Tabs = CBool(bookXml.Attribute("tabs"))
+            For Each sheetXml As XElement In bookXml.<sheet>
+                Dim sheet As Worksheet = NewSheet(sheetXml.@name)
+                sheet.Visible = CInt(sheetXml.@visible)
+                sheet.Gridlines = CBool(sheetXml.Attribute("gridlines"))
+                sheet.Headings = CBool(sheetXml.Attribute("headings"))
+                sheet.IsProtected = CBool(sheetXml.Attribute("protected"))
+                For Each columnXml As XElement In sheetXml.<col>
+                    sheet.Widths(CInt(columnXml.@c)) = CDbl(columnXml.Attribute("width"))
                 Next
-                For Each c As XElement In s.<cell>
-                    Dim cell As Font = ws.Cells(CInt(c.@r), CInt(c.@c)).Cell()
-                    Select Case c.@t
-                        Case "n" : cell.Value = CDbl(c)
-                        Case "b" : cell.Value = CBool(c)
-                        Case "d" : cell.Value = CDate(c)
-                        Case Else : cell.Value = c.Value
+                For Each cellXml As XElement In sheetXml.<cell>
+                    Dim cell As Font = sheet.Cells(CInt(cellXml.@r), CInt(cellXml.@c)).Cell()
+                    Select Case cellXml.@t
+                        Case "n"
+                            cell.Value = CDbl(cellXml)
+                        Case "b"
+                            cell.Value = CBool(cellXml)
+                        Case "d"
+                            cell.Value = CDate(cellXml)
+                        Case Else
+                            cell.Value = cellXml.Value
                     End Select
-                    cell.Name = c.@font
-                    If c.@size IsNot Nothing Then cell.Size = CDbl(c.Attribute("size"))
-                    If c.@italic IsNot Nothing Then cell.Italic = CBool(c.Attribute("italic"))
-                    cell.Link = c.@link
+                    cell.Name = cellXml.@font
+                    If cellXml.@size IsNot Nothing Then cell.Size = CDbl(cellXml.Attribute("size"))
+                    If cellXml.@italic IsNot Nothing Then cell.Italic = CBool(cellXml.Attribute("italic"))
+                    cell.Link = cellXml.@link
                 Next
-                For Each o As XElement In s.<ole>
-                    ws.OLEObjects.NewObject(o.Value, CDbl(o.Attribute("left")), CDbl(o.Attribute("top")),
-                                            CDbl(o.Attribute("width")), CDbl(o.Attribute("height"))).Locked = CBool(o.Attribute("locked"))
+                For Each oleXml As XElement In sheetXml.<ole>
+                    sheet.OLEObjects.NewObject(oleXml.Value, CDbl(oleXml.Attribute("left")), CDbl(oleXml.Attribute("top")),
+                                               CDbl(oleXml.Attribute("width")), CDbl(oleXml.Attribute("height"))).Locked = CBool(oleXml.Attribute("locked"))
                 Next
-                Worksheets.List.Add(ws)
+                Worksheets.List.Add(sheet)
             Next
-            Active = Worksheets.List(CInt(x.@active) - 1)
+            Active = Worksheets.List(CInt(bookXml.@active) - 1)
         End Sub
 
-        Friend Function NewSheet(name As String) As Worksheet
-            Dim ws As New Global.Old.Excel9.Interop.Worksheet
-            ws.Book = Me
-            ws.NameValue = name
-            Return ws
+        Friend Function NewSheet(ByVal name As String) As Worksheet
+            Dim sheet As New Global.Old.Excel9.Interop.Worksheet
+            sheet.Book = Me
+            sheet.NameValue = name
+            Return sheet
         End Function
 
-        Friend Function NameTaken(name As String, Optional except As Worksheet = Nothing) As Boolean
-            Return Worksheets.List.Exists(Function(ws) ws IsNot except AndAlso String.Compare(ws.Name, name, True) = 0)
+        Friend Function NameTaken(ByVal name As String, Optional ByVal except As Worksheet = Nothing) As Boolean
+            Return Worksheets.List.Exists(Function(sheet) sheet IsNot except AndAlso String.Compare(sheet.Name, name, True) = 0)
         End Function
     End Class
 
     Public Class Sheets
-        Private ReadOnly _wb As Workbook
+        Private ReadOnly _book As Workbook
         Friend ReadOnly List As New List(Of Worksheet)
 
-        Friend Sub New(wb As Workbook)
-            _wb = wb
+        Friend Sub New(ByVal book As Workbook)
+            _book = book
         End Sub
 
         Public ReadOnly Property Count As Integer
@@ -168,10 +174,10 @@ Namespace Microsoft.Office.Interop.Excel
         End Property
 
         ''' <summary>A sheet by its 1-based index or by its name, compared without regard to case.</summary>
-        Default Public ReadOnly Property Item(Index As Object) As Worksheet
+        Default Public ReadOnly Property Item(ByVal Index As Object) As Worksheet
             Get
                 If TypeOf Index Is String Then
-                    Dim found As Worksheet = List.Find(Function(ws) String.Compare(ws.Name, CStr(Index), True) = 0)
+                    Dim found As Worksheet = List.Find(Function(sheet) String.Compare(sheet.Name, CStr(Index), True) = 0)
                     If found Is Nothing Then Throw New ArgumentException("There is no sheet named " & CStr(Index) & ".")
                     Return found
                 End If
@@ -180,62 +186,62 @@ Namespace Microsoft.Office.Interop.Excel
         End Property
 
         ''' <summary>Adds a new empty sheet before Before, after After, or else before the active sheet.</summary>
-        Public Function Add(Optional Before As Object = Nothing, Optional After As Object = Nothing) As Worksheet
-            Dim n As Integer = List.Count + 1
-            Do While _wb.NameTaken("Sheet" & n)
-                n += 1
+        Public Function Add(Optional ByVal Before As Object = Nothing, Optional ByVal After As Object = Nothing) As Worksheet
+            Dim number As Integer = List.Count + 1
+            Do While _book.NameTaken("Sheet" & number)
+                number += 1
             Loop
-            Dim ws As Worksheet = _wb.NewSheet("Sheet" & n)
-            Insert(ws, Before, After)
-            Return ws
+            Dim sheet As Worksheet = _book.NewSheet("Sheet" & number)
+            Insert(sheet, Before, After)
+            Return sheet
         End Function
 
-        Friend Sub Insert(ws As Worksheet, Before As Object, After As Object)
-            Dim at As Integer
+        Friend Sub Insert(ByVal sheet As Worksheet, ByVal Before As Object, ByVal After As Object)
+            Dim position As Integer
             If Before IsNot Nothing Then
-                at = List.IndexOf(CType(Before, Worksheet))
+                position = List.IndexOf(CType(Before, Worksheet))
             ElseIf After IsNot Nothing Then
-                at = List.IndexOf(CType(After, Worksheet)) + 1
+                position = List.IndexOf(CType(After, Worksheet)) + 1
             Else
-                at = Math.Max(List.IndexOf(_wb.Active), 0)
+                position = Math.Max(List.IndexOf(_book.Active), 0)
             End If
-            List.Insert(at, ws)
-            _wb.Active = ws
+            List.Insert(position, sheet)
+            _book.Active = sheet
         End Sub
     End Class
 
     ''' <summary>The workbook's window: the gridline and heading switches act on the active sheet.</summary>
     Public Class Window
-        Private ReadOnly _wb As Workbook
+        Private ReadOnly _book As Workbook
 
-        Friend Sub New(wb As Workbook)
-            _wb = wb
+        Friend Sub New(ByVal book As Workbook)
+            _book = book
         End Sub
 
         Public Property DisplayGridlines As Boolean
             Get
-                Return _wb.Active.Gridlines
+                Return _book.Active.Gridlines
             End Get
-            Set(value As Boolean)
-                _wb.Active.Gridlines = value
+            Set(ByVal value As Boolean)
+                _book.Active.Gridlines = value
             End Set
         End Property
 
         Public Property DisplayHeadings As Boolean
             Get
-                Return _wb.Active.Headings
+                Return _book.Active.Headings
             End Get
-            Set(value As Boolean)
-                _wb.Active.Headings = value
+            Set(ByVal value As Boolean)
+                _book.Active.Headings = value
             End Set
         End Property
 
         Public Property DisplayWorkbookTabs As Boolean
             Get
-                Return _wb.Tabs
+                Return _book.Tabs
             End Get
-            Set(value As Boolean)
-                _wb.Tabs = value
+            Set(ByVal value As Boolean)
+                _book.Tabs = value
             End Set
         End Property
     End Class
@@ -261,7 +267,7 @@ Namespace Microsoft.Office.Interop.Excel
             Get
                 Return NameValue
             End Get
-            Set(value As String)
+            Set(ByVal value As String)
                 If Book.NameTaken(value, Me) Then Throw New ArgumentException("Cannot rename a sheet to the same name as another sheet.")
                 NameValue = value
             End Set
@@ -270,7 +276,7 @@ Namespace Microsoft.Office.Interop.Excel
         ''' <summary>All the cells, indexed from A1: Cells(row, column).</summary>
         Public ReadOnly Property Cells As Range
             Get
-                Return New Global.Old.Excel9.Interop.Range With {.Sheet = Me, .R = 1, .C = 1}
+                Return New Global.Old.Excel9.Interop.Range With {.Sheet = Me, .Row = 1, .Column = 1}
             End Get
         End Property
 
@@ -289,44 +295,48 @@ Namespace Microsoft.Office.Interop.Excel
             If Book.Active Is Me Then Book.Active = Book.Worksheets.List.FirstOrDefault()
         End Sub
 
-        Public Sub Protect(Optional Password As Object = Nothing)
+        Public Sub Protect(Optional ByVal Password As Object = Nothing)
             IsProtected = True
         End Sub
 
         ''' <summary>Copies the sheet, cells and embedded objects, before Before or after After; the copy becomes active.</summary>
-        Public Sub Copy(Optional Before As Object = Nothing, Optional After As Object = Nothing)
-            Dim n As Integer = 2
-            Do While Book.NameTaken(Name & " (" & n & ")")
-                n += 1
+        Public Sub Copy(Optional ByVal Before As Object = Nothing, Optional ByVal After As Object = Nothing)
+            Dim number As Integer = 2
+            Do While Book.NameTaken(Name & " (" & number & ")")
+                number += 1
             Loop
-            Dim ws As Worksheet = Book.NewSheet(Name & " (" & n & ")")
-            ws.Visible = Visible
-            ws.Gridlines = Gridlines
-            ws.Headings = Headings
-            For Each w As KeyValuePair(Of Integer, Double) In Widths
-                ws.Widths.Add(w.Key, w.Value)
+            Dim copySheet As Worksheet = Book.NewSheet(Name & " (" & number & ")")
+            copySheet.Visible = Visible
+            copySheet.Gridlines = Gridlines
+            copySheet.Headings = Headings
+            For Each columnWidth As KeyValuePair(Of Integer, Double) In Widths
+                copySheet.Widths.Add(columnWidth.Key, columnWidth.Value)
             Next
-            For Each c As Font In CellMap.Values
-                Dim cell As Font = ws.Cells(c.R, c.C).Cell()
-                cell.Value = c.Value : cell.Name = c.Name : cell.Size = c.Size : cell.Italic = c.Italic : cell.Link = c.Link
+            For Each sourceCell As Font In CellMap.Values
+                Dim cell As Font = copySheet.Cells(sourceCell.Row, sourceCell.Column).Cell()
+                cell.Value = sourceCell.Value
+                cell.Name = sourceCell.Name
+                cell.Size = sourceCell.Size
+                cell.Italic = sourceCell.Italic
+                cell.Link = sourceCell.Link
             Next
-            For Each o As OLEObject In OLEObjects.List
-                ws.OLEObjects.NewObject(o.Doc.Rtf, o.Left, o.Top, o.Width, o.Height).Locked = o.Locked
+            For Each embedded As OLEObject In OLEObjects.List
+                copySheet.OLEObjects.NewObject(embedded.Doc.Rtf, embedded.Left, embedded.Top, embedded.Width, embedded.Height).Locked = embedded.Locked
             Next
-            Book.Worksheets.Insert(ws, Before, After)
+            Book.Worksheets.Insert(copySheet, Before, After)
         End Sub
 
         Friend Function ToXml() As XElement
             Return <sheet name=<%= Name %> visible=<%= CInt(Visible) %> gridlines=<%= Gridlines %> headings=<%= Headings %> protected=<%= IsProtected %>>
-                       <%= From w In Widths Select <col c=<%= w.Key %> width=<%= w.Value %>/> %>
-                       <%= From c In CellMap.Values Where c.Value IsNot Nothing OrElse c.Link IsNot Nothing
-                           Select <cell r=<%= c.R %> c=<%= c.C %> t=<%= TypeCode(c.Value) %> font=<%= c.Name %> size=<%= c.Size %> italic=<%= c.Italic %> link=<%= c.Link %>><%= c.Value %></cell> %>
-                       <%= From o In OLEObjects.List
-                           Select <ole left=<%= o.Left %> top=<%= o.Top %> width=<%= o.Width %> height=<%= o.Height %> locked=<%= o.Locked %>><%= o.Doc.Rtf %></ole> %>
+                       <%= From columnWidth In Widths Select <col c=<%= columnWidth.Key %> width=<%= columnWidth.Value %>/> %>
+                       <%= From cell In CellMap.Values Where cell.Value IsNot Nothing OrElse cell.Link IsNot Nothing
+                           Select <cell r=<%= cell.Row %> c=<%= cell.Column %> t=<%= TypeCode(cell.Value) %> font=<%= cell.Name %> size=<%= cell.Size %> italic=<%= cell.Italic %> link=<%= cell.Link %>><%= cell.Value %></cell> %>
+                       <%= From embedded In OLEObjects.List
+                           Select <ole left=<%= embedded.Left %> top=<%= embedded.Top %> width=<%= embedded.Width %> height=<%= embedded.Height %> locked=<%= embedded.Locked %>><%= embedded.Doc.Rtf %></ole> %>
                    </sheet>
         End Function
 
-        Private Shared Function TypeCode(value As Object) As String
+        Private Shared Function TypeCode(ByVal value As Object) As String
             If TypeOf value Is Double Then Return "n"
             If TypeOf value Is Boolean Then Return "b"
             If TypeOf value Is Date Then Return "d"
@@ -340,19 +350,19 @@ Namespace Microsoft.Office.Interop.Excel
     ''' </summary>
     Public Class Range
         Friend Sheet As Worksheet
-        Friend R As Integer
-        Friend C As Integer
+        Friend Row As Integer
+        Friend Column As Integer
         Public Property NumberFormat As Object
 
-        Default Public ReadOnly Property Item(RowIndex As Object, Optional ColumnIndex As Object = Nothing) As Range
+        Default Public ReadOnly Property Item(ByVal RowIndex As Object, Optional ByVal ColumnIndex As Object = Nothing) As Range
             Get
-                Return New Global.Old.Excel9.Interop.Range With {.Sheet = Sheet, .R = R + CInt(RowIndex) - 1, .C = C + If(ColumnIndex Is Nothing, 1, CInt(ColumnIndex)) - 1}
+                Return New Global.Old.Excel9.Interop.Range With {.Sheet = Sheet, .Row = Row + CInt(RowIndex) - 1, .Column = Column + If(ColumnIndex Is Nothing, 1, CInt(ColumnIndex)) - 1}
             End Get
         End Property
 
         Friend Function Cell() As Font
-            Dim key As String = R & "," & C
-            If Not Sheet.CellMap.ContainsKey(key) Then Sheet.CellMap(key) = New Font With {.R = R, .C = C}
+            Dim key As String = Row & "," & Column
+            If Not Sheet.CellMap.ContainsKey(key) Then Sheet.CellMap(key) = New Font With {.Row = Row, .Column = Column}
             Return Sheet.CellMap(key)
         End Function
 
@@ -361,7 +371,7 @@ Namespace Microsoft.Office.Interop.Excel
             Get
                 Return Cell().Value
             End Get
-            Set(value As Object)
+            Set(ByVal value As Object)
                 If value Is Nothing OrElse TypeOf value Is DBNull Then
                     value = Nothing
                 ElseIf Not (TypeOf value Is String OrElse TypeOf value Is Boolean OrElse TypeOf value Is Date) AndAlso IsNumeric(value) Then
@@ -379,18 +389,18 @@ Namespace Microsoft.Office.Interop.Excel
 
         Public Property ColumnWidth As Double
             Get
-                Return If(Sheet.Widths.ContainsKey(C), Sheet.Widths(C), 8.43)
+                Return If(Sheet.Widths.ContainsKey(Column), Sheet.Widths(Column), 8.43)
             End Get
-            Set(value As Double)
-                Sheet.Widths(C) = value
+            Set(ByVal value As Double)
+                Sheet.Widths(Column) = value
             End Set
         End Property
     End Class
 
     ''' <summary>A cell's font; the stand-in keeps the cell's value and hyperlink beside it.</summary>
     Public Class Font
-        Friend R As Integer
-        Friend C As Integer
+        Friend Row As Integer
+        Friend Column As Integer
         Friend Value As Object
         Friend Link As String
         Public Property Name As String
@@ -400,7 +410,7 @@ Namespace Microsoft.Office.Interop.Excel
 
     Public Class Hyperlinks
         ''' <summary>Links the Anchor cell to Address, or to SubAddress inside the workbook (kept as #SubAddress).</summary>
-        Public Sub Add(Anchor As Object, Address As String, Optional SubAddress As Object = Nothing, Optional ScreenTip As Object = Nothing, Optional TextToDisplay As Object = Nothing)
+        Public Sub Add(ByVal Anchor As Object, ByVal Address As String, Optional ByVal SubAddress As Object = Nothing, Optional ByVal ScreenTip As Object = Nothing, Optional ByVal TextToDisplay As Object = Nothing)
             Dim cell As Font = CType(Anchor, Range).Cell()
             cell.Link = Address & If(SubAddress Is Nothing, "", "#" & CStr(SubAddress))
             If TextToDisplay IsNot Nothing Then cell.Value = CStr(TextToDisplay)
@@ -409,31 +419,31 @@ Namespace Microsoft.Office.Interop.Excel
 
     ''' <summary>A sheet's embedded objects (also its Shapes), indexed from 1.</summary>
     Public Class OLEObjects
-        Private ReadOnly _ws As Worksheet
+        Private ReadOnly _sheet As Worksheet
         Friend ReadOnly List As New List(Of OLEObject)
 
-        Friend Sub New(ws As Worksheet)
-            _ws = ws
+        Friend Sub New(ByVal sheet As Worksheet)
+            _sheet = sheet
         End Sub
 
-        Default Public ReadOnly Property Item(Index As Object) As OLEObject
+        Default Public ReadOnly Property Item(ByVal Index As Object) As OLEObject
             Get
                 Return List(CInt(Index) - 1)
             End Get
         End Property
 
         ''' <summary>Embeds a Word document holding the RTF file Filename (empty without one).</summary>
-        Public Function Add(Optional ClassType As Object = Nothing, Optional Filename As Object = Nothing, Optional Link As Object = Nothing, Optional DisplayAsIcon As Object = Nothing) As OLEObject
-            Dim o As OLEObject = NewObject(Nothing, 0, 0, 150, 100)
-            If Filename IsNot Nothing Then o.Doc.Rtf = File.ReadAllText(CStr(Filename))
-            Return o
+        Public Function Add(Optional ByVal ClassType As Object = Nothing, Optional ByVal Filename As Object = Nothing, Optional ByVal Link As Object = Nothing, Optional ByVal DisplayAsIcon As Object = Nothing) As OLEObject
+            Dim embedded As OLEObject = NewObject(Nothing, 0, 0, 150, 100)
+            If Filename IsNot Nothing Then embedded.Doc.Rtf = File.ReadAllText(CStr(Filename))
+            Return embedded
         End Function
 
-        Friend Function NewObject(rtf As String, left As Double, top As Double, width As Double, height As Double) As OLEObject
-            Dim o As New Global.Old.Excel9.Interop.OLEObject With {.Sheet = _ws, .Left = left, .Top = top, .Width = width, .Height = height}
-            If rtf IsNot Nothing Then o.Doc.Rtf = rtf
-            List.Add(o)
-            Return o
+        Friend Function NewObject(ByVal rtf As String, ByVal left As Double, ByVal top As Double, ByVal width As Double, ByVal height As Double) As OLEObject
+            Dim embedded As New Global.Old.Excel9.Interop.OLEObject With {.Sheet = _sheet, .Left = left, .Top = top, .Width = width, .Height = height}
+            If rtf IsNot Nothing Then embedded.Doc.Rtf = rtf
+            List.Add(embedded)
+            Return embedded
         End Function
     End Class
 
@@ -445,7 +455,9 @@ Namespace Microsoft.Office.Interop.Excel
     End Class
 
     ''' <summary>An embedded Word document.</summary>
-    Public Class OLEObject : Inherits Shape
+    Public Class OLEObject
+        Inherits Shape
+
         Friend Sheet As Worksheet
         Friend ReadOnly Doc As New Global.Old.Word9.Interop.Document
         Public Property Locked As Boolean = True
@@ -464,7 +476,7 @@ Namespace Microsoft.Office.Interop.Excel
         End Property
 
         ''' <summary>Opens the document in the Word that the Excel application hosts.</summary>
-        Public Sub Verb(Optional verbCode As XlOLEVerb = XlOLEVerb.xlVerbOpen)
+        Public Sub Verb(Optional ByVal verbCode As XlOLEVerb = XlOLEVerb.xlVerbOpen)
             Doc.Open(Sheet.Book.App.Word)
         End Sub
 
@@ -482,11 +494,11 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
-        Public Sub IncrementLeft(Increment As Double)
+        Public Sub IncrementLeft(ByVal Increment As Double)
             Shape.Left += Increment
         End Sub
 
-        Public Sub IncrementTop(Increment As Double)
+        Public Sub IncrementTop(ByVal Increment As Double)
             Shape.Top += Increment
         End Sub
     End Class

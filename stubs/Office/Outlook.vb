@@ -28,11 +28,11 @@ Namespace Microsoft.Office.Interop.Outlook
     Public Class Application
         Private ReadOnly _session As New _NameSpace
 
-        Public Function CreateItem(ItemType As OlItemType) As Object
+        Public Function CreateItem(ByVal ItemType As OlItemType) As Object
             Return New MailItem With {.Session = _session}
         End Function
 
-        Public Function GetNamespace(Type As String) As _NameSpace
+        Public Function GetNamespace(ByVal Type As String) As _NameSpace
             Return _session
         End Function
     End Class
@@ -47,14 +47,14 @@ Namespace Microsoft.Office.Interop.Outlook
             Next
         End Sub
 
-        Public Sub Logon(Optional Profile As Object = Nothing, Optional Password As Object = Nothing, Optional ShowDialog As Object = Nothing, Optional NewSession As Object = Nothing)
+        Public Sub Logon(Optional ByVal Profile As Object = Nothing, Optional ByVal Password As Object = Nothing, Optional ByVal ShowDialog As Object = Nothing, Optional ByVal NewSession As Object = Nothing)
         End Sub
 
-        Public Function GetDefaultFolder(FolderType As OlDefaultFolders) As MAPIFolder
+        Public Function GetDefaultFolder(ByVal FolderType As OlDefaultFolders) As MAPIFolder
             Dim folder As New MAPIFolder
-            Dim dir As String = FolderPath(If(FolderType = OlDefaultFolders.olFolderInbox, "Inbox", "Sent Items"))
-            For Each f As String In Directory.GetFiles(dir, "*.eml").OrderBy(Function(n) File.GetLastWriteTimeUtc(n))
-                folder.Items.List.Add(MailItem.Load(f, Me))
+            Dim folderDirectory As String = FolderPath(If(FolderType = OlDefaultFolders.olFolderInbox, "Inbox", "Sent Items"))
+            For Each mailFile As String In Directory.GetFiles(folderDirectory, "*.eml").OrderBy(Function(fileName) File.GetLastWriteTimeUtc(fileName))
+                folder.Items.List.Add(MailItem.Load(mailFile, Me))
             Next
             Return folder
         End Function
@@ -66,7 +66,7 @@ Namespace Microsoft.Office.Interop.Outlook
             End Get
         End Property
 
-        Friend Function FolderPath(name As String) As String
+        Friend Function FolderPath(ByVal name As String) As String
             Return Directory.CreateDirectory(Path.Combine(Root, name)).FullName
         End Function
     End Class
@@ -84,7 +84,7 @@ Namespace Microsoft.Office.Interop.Outlook
             End Get
         End Property
 
-        Default Public ReadOnly Property Item(Index As Object) As Object
+        Default Public ReadOnly Property Item(ByVal Index As Object) As Object
             Get
                 Return List(CInt(Index) - 1)
             End Get
@@ -114,15 +114,15 @@ Namespace Microsoft.Office.Interop.Outlook
         ''' <summary>One recipient for each address in To (separated by ; or ,).</summary>
         Public ReadOnly Property Recipients As Recipients
             Get
-                Dim list As New Recipients
-                For Each a As String In [To].Split({";"c, ","c}, StringSplitOptions.RemoveEmptyEntries)
-                    list.List.Add(New Recipient(a.Trim()))
+                Dim recipientList As New Recipients
+                For Each address As String In [To].Split({";"c, ","c}, StringSplitOptions.RemoveEmptyEntries)
+                    recipientList.List.Add(New Recipient(address.Trim()))
                 Next
-                Return list
+                Return recipientList
             End Get
         End Property
 
-        Public Sub Display(Optional Modal As Object = Nothing)
+        Public Sub Display(Optional ByVal Modal As Object = Nothing)
             Write("Outbox")
         End Sub
 
@@ -140,66 +140,75 @@ Namespace Microsoft.Office.Interop.Outlook
 
         ''' <summary>Removes the item's files from its folders.</summary>
         Public Sub Delete()
-            For Each f As String In _files
-                If File.Exists(f) Then File.Delete(f)
-                If Directory.Exists(Path.ChangeExtension(f, Nothing)) Then Directory.Delete(Path.ChangeExtension(f, Nothing), True)
+            For Each mailFile As String In _files
+                If File.Exists(mailFile) Then File.Delete(mailFile)
+                If Directory.Exists(Path.ChangeExtension(mailFile, Nothing)) Then Directory.Delete(Path.ChangeExtension(mailFile, Nothing), True)
             Next
             _files.Clear()
         End Sub
 
-        Private Sub Write(folder As String)
+        Private Sub Write(ByVal folder As String)
             Dim file As String = Path.Combine(Session.FolderPath(folder), _id & ".eml")
-            Dim html As Boolean = BodyFormat = OlBodyFormat.olFormatHTML
+            Dim isHtml As Boolean = BodyFormat = OlBodyFormat.olFormatHTML
             Dim text As New Text.StringBuilder
             text.AppendLine("From: " & If(SenderEmailAddress = "", Session.CurrentUser.Address, SenderEmailAddress))
             text.AppendLine("To: " & [To]).AppendLine("Subject: " & Subject)
             If SentOn <> Nothing Then text.AppendLine("Date: " & SentOn.ToUniversalTime().ToString("r"))
             text.AppendLine("X-Message-Class: " & MessageClass)
-            text.AppendLine("Content-Type: " & If(html, "text/html", "text/plain") & "; charset=utf-8")
+            text.AppendLine("Content-Type: " & If(isHtml, "text/html", "text/plain") & "; charset=utf-8")
             If Attachments.List.Count > 0 Then
-                Dim dir As String = Directory.CreateDirectory(Path.ChangeExtension(file, Nothing)).FullName
-                For Each a As String In Attachments.List
-                    IO.File.Copy(a, Path.Combine(dir, Path.GetFileName(a)), True)
-                    text.AppendLine("X-Attachment: " & Path.GetFileName(a))
+                Dim attachmentDirectory As String = Directory.CreateDirectory(Path.ChangeExtension(file, Nothing)).FullName
+                For Each attachment As String In Attachments.List
+                    IO.File.Copy(attachment, Path.Combine(attachmentDirectory, Path.GetFileName(attachment)), True)
+                    text.AppendLine("X-Attachment: " & Path.GetFileName(attachment))
                 Next
             End If
-            text.AppendLine().Append(If(html, HTMLBody, Body))
+            text.AppendLine().Append(If(isHtml, HTMLBody, Body))
             IO.File.WriteAllText(file, text.ToString())
             If Not _files.Contains(file) Then _files.Add(file)
         End Sub
 
-        Friend Shared Function Load(file As String, session As _NameSpace) As MailItem
+        Friend Shared Function Load(ByVal file As String, ByVal session As _NameSpace) As MailItem
             Dim item As New MailItem With {.Session = session}
             item._files.Add(file)
             Dim lines() As String = IO.File.ReadAllLines(file)
-            Dim i As Integer = 0
-            Do While i < lines.Length AndAlso lines(i) <> ""
-                Dim at As Integer = lines(i).IndexOf(":"c)
-                Dim value As String = If(at < 0, "", lines(i).Substring(at + 1).Trim())
-                Select Case If(at < 0, "", lines(i).Substring(0, at).ToLowerInvariant())
-                    Case "from" : item.SenderEmailAddress = If(value.Contains("<"), value.Split("<"c, ">"c)(1), value)
-                    Case "to" : item.To = value
-                    Case "subject" : item.Subject = value
-                    Case "date" : item.SentOn = Date.Parse(value, CultureInfo.InvariantCulture)
-                    Case "x-message-class" : item.MessageClass = value
-                    Case "content-type" : If value.StartsWith("text/html") Then item.BodyFormat = OlBodyFormat.olFormatHTML
-                    Case "x-attachment" : item.Attachments.List.Add(Path.Combine(Path.ChangeExtension(file, Nothing), value))
+            Dim lineIndex As Integer = 0
+            Do While lineIndex < lines.Length AndAlso lines(lineIndex) <> ""
+                Dim colonAt As Integer = lines(lineIndex).IndexOf(":"c)
+                Dim value As String = If(colonAt < 0, "", lines(lineIndex).Substring(colonAt + 1).Trim())
+                Select Case If(colonAt < 0, "", lines(lineIndex).Substring(0, colonAt).ToLowerInvariant())
+                    Case "from"
+                        item.SenderEmailAddress = If(value.Contains("<"), value.Split("<"c, ">"c)(1), value)
+                    Case "to"
+                        item.To = value
+                    Case "subject"
+                        item.Subject = value
+                    Case "date"
+                        item.SentOn = Date.Parse(value, CultureInfo.InvariantCulture)
+                    Case "x-message-class"
+                        item.MessageClass = value
+                    Case "content-type"
+                        If value.StartsWith("text/html") Then item.BodyFormat = OlBodyFormat.olFormatHTML
+                    Case "x-attachment"
+                        item.Attachments.List.Add(Path.Combine(Path.ChangeExtension(file, Nothing), value))
                 End Select
-                i += 1
+                lineIndex += 1
             Loop
-            Dim body As String = String.Join(vbCrLf, lines.Skip(i + 1))
+            Dim body As String = String.Join(vbCrLf, lines.Skip(lineIndex + 1))
             If item.BodyFormat = OlBodyFormat.olFormatHTML Then item.HTMLBody = body Else item.Body = body
             Return item
         End Function
     End Class
 
-    Public Class MailItem : Inherits _MailItem : End Class
+    Public Class MailItem
+        Inherits _MailItem
+    End Class
 
     Public Class Attachments
         Friend ReadOnly List As New List(Of String)
 
         ''' <summary>Attaches the file Source; it is copied when the item is written.</summary>
-        Public Sub Add(Source As Object, Optional Type As Object = Nothing, Optional Position As Object = Nothing, Optional DisplayName As Object = Nothing)
+        Public Sub Add(ByVal Source As Object, Optional ByVal Type As Object = Nothing, Optional ByVal Position As Object = Nothing, Optional ByVal DisplayName As Object = Nothing)
             List.Add(CStr(Source))
         End Sub
     End Class
@@ -207,7 +216,7 @@ Namespace Microsoft.Office.Interop.Outlook
     Public Class Recipients
         Friend ReadOnly List As New List(Of Recipient)
 
-        Default Public ReadOnly Property Item(Index As Object) As Recipient
+        Default Public ReadOnly Property Item(ByVal Index As Object) As Recipient
             Get
                 Return List(CInt(Index) - 1)
             End Get
@@ -218,7 +227,7 @@ Namespace Microsoft.Office.Interop.Outlook
     Public Class AddressEntry
         Public ReadOnly Property Address As String
 
-        Public Sub New(address As String)
+        Public Sub New(ByVal address As String)
             Me.Address = address
         End Sub
 
@@ -234,8 +243,10 @@ Namespace Microsoft.Office.Interop.Outlook
         End Function
     End Class
 
-    Public Class Recipient : Inherits AddressEntry
-        Public Sub New(address As String)
+    Public Class Recipient
+        Inherits AddressEntry
+
+        Public Sub New(ByVal address As String)
             MyBase.New(address)
         End Sub
 

@@ -32,23 +32,25 @@ Namespace Microsoft.Office.Interop.Word
         End Sub
 
         ''' <summary>Closes every open document; the content of documents embedded in a workbook stays there.</summary>
-        Public Sub Quit(Optional SaveChanges As Object = Nothing, Optional OriginalFormat As Object = Nothing, Optional RouteDocument As Object = Nothing)
+        Public Sub Quit(Optional ByVal SaveChanges As Object = Nothing, Optional ByVal OriginalFormat As Object = Nothing, Optional ByVal RouteDocument As Object = Nothing)
             Documents.List.Clear()
             ActiveDocument = Nothing
         End Sub
     End Class
 
-    Public Class ApplicationClass : Inherits Application : End Class
+    Public Class ApplicationClass
+        Inherits Application
+    End Class
 
     Public Class Documents
         Private ReadOnly _app As Application
         Friend ReadOnly List As New List(Of Document)
 
-        Friend Sub New(app As Application)
+        Friend Sub New(ByVal app As Application)
             _app = app
         End Sub
 
-        Public Function Add(Optional Template As Object = Nothing, Optional NewTemplate As Object = Nothing, Optional DocumentType As Object = Nothing, Optional Visible As Object = Nothing) As Document
+        Public Function Add(Optional ByVal Template As Object = Nothing, Optional ByVal NewTemplate As Object = Nothing, Optional ByVal DocumentType As Object = Nothing, Optional ByVal Visible As Object = Nothing) As Document
             Dim doc As New Global.Old.Word9.Interop.Document
             doc.Open(_app)
             Return doc
@@ -67,7 +69,7 @@ Namespace Microsoft.Office.Interop.Word
         End Property
 
         ''' <summary>Opens the document in app and makes it the active one, with the cursor at its end.</summary>
-        Friend Sub Open(app As Application)
+        Friend Sub Open(ByVal app As Application)
             Me.App = app
             If Not app.Documents.List.Contains(Me) Then app.Documents.List.Add(Me)
             app.ActiveDocument = Me
@@ -80,11 +82,11 @@ Namespace Microsoft.Office.Interop.Word
             App.Selection.Whole = True
         End Sub
 
-        Public Sub SaveAs(FileName As Object, Optional FileFormat As Object = Nothing)
+        Public Sub SaveAs(ByVal FileName As Object, Optional ByVal FileFormat As Object = Nothing)
             File.WriteAllText(CStr(FileName), Rtf)
         End Sub
 
-        Public Sub Close(Optional SaveChanges As Object = Nothing, Optional OriginalFormat As Object = Nothing, Optional RouteDocument As Object = Nothing)
+        Public Sub Close(Optional ByVal SaveChanges As Object = Nothing, Optional ByVal OriginalFormat As Object = Nothing, Optional ByVal RouteDocument As Object = Nothing)
             App.Documents.List.Remove(Me)
             If App.ActiveDocument Is Me Then App.ActiveDocument = Nothing
         End Sub
@@ -104,26 +106,26 @@ Namespace Microsoft.Office.Interop.Word
         ''' <summary>Puts the clipboard's RTF (or its text) in place of the selection.</summary>
         Public Sub Paste()
             Dim doc As Document = App.ActiveDocument
-            Dim clip As String = If(TryCast(Clipboard.GetData(DataFormats.Rtf), String), TextToRtf(Clipboard.GetText()))
+            Dim clipboardRtf As String = If(TryCast(Clipboard.GetData(DataFormats.Rtf), String), TextToRtf(Clipboard.GetText()))
             If Whole OrElse doc.Rtf = Document.EmptyRtf Then
-                doc.Rtf = clip
+                doc.Rtf = clipboardRtf
             Else
-                Using box As New RichTextBox With {.Rtf = doc.Rtf}
-                    box.Select(box.TextLength, 0)
-                    box.SelectedRtf = clip
-                    doc.Rtf = box.Rtf
+                Using rtfBox As New RichTextBox With {.Rtf = doc.Rtf}
+                    rtfBox.Select(rtfBox.TextLength, 0)
+                    rtfBox.SelectedRtf = clipboardRtf
+                    doc.Rtf = rtfBox.Rtf
                 End Using
             End If
             Whole = False
         End Sub
 
-        Private Shared Function TextToRtf(text As String) As String
+        Private Shared Function TextToRtf(ByVal text As String) As String
             text = Regex.Replace(text, "[\\{}]", "\$0").Replace(vbCrLf, vbLf).Replace(vbLf, "\par ")
-            Return "{\rtf1\ansi " & Regex.Replace(text, "[^\x00-\x7F]", Function(m) "\u" & (AscW(m.Value) - If(AscW(m.Value) > 32767, 65536, 0)) & "?") & "}"
+            Return "{\rtf1\ansi " & Regex.Replace(text, "[^\x00-\x7F]", Function(match) "\u" & (AscW(match.Value) - If(AscW(match.Value) > 32767, 65536, 0)) & "?") & "}"
         End Function
 
         ''' <summary>Gives every paragraph of the selected document the RTF paragraph control word name with value.</summary>
-        Friend Sub SetParagraphWord(name As String, value As Integer)
+        Friend Sub SetParagraphWord(ByVal name As String, ByVal value As Integer)
             Dim doc As Document = App.ActiveDocument
             doc.Rtf = Regex.Replace(doc.Rtf, "\\" & name & "-?\d+", "\" & name & value)
             doc.Rtf = Regex.Replace(doc.Rtf, "\\pard(?![a-z])", "\pard\" & name & value)
@@ -132,28 +134,28 @@ Namespace Microsoft.Office.Interop.Word
 
     ''' <summary>Paragraph spacing of the selection, in points (LineSpacingRule: 0 single, 1 one and a half, 2 double).</summary>
     Public Class ParagraphFormat
-        Private ReadOnly _sel As Selection
+        Private ReadOnly _selection As Selection
 
-        Friend Sub New(sel As Selection)
-            _sel = sel
+        Friend Sub New(ByVal selection As Selection)
+            _selection = selection
         End Sub
 
         Public WriteOnly Property LineSpacingRule As Integer
-            Set(value As Integer)
-                _sel.SetParagraphWord("slmult", If(value = 0, 0, 1))
-                _sel.SetParagraphWord("sl", If(value = 0, 0, 240 + 120 * value))
+            Set(ByVal value As Integer)
+                _selection.SetParagraphWord("slmult", If(value = 0, 0, 1))
+                _selection.SetParagraphWord("sl", If(value = 0, 0, 240 + 120 * value))
             End Set
         End Property
 
         Public WriteOnly Property SpaceBefore As Single
-            Set(value As Single)
-                _sel.SetParagraphWord("sb", CInt(value * 20))
+            Set(ByVal value As Single)
+                _selection.SetParagraphWord("sb", CInt(value * 20))
             End Set
         End Property
 
         Public WriteOnly Property SpaceAfter As Single
-            Set(value As Single)
-                _sel.SetParagraphWord("sa", CInt(value * 20))
+            Set(ByVal value As Single)
+                _selection.SetParagraphWord("sa", CInt(value * 20))
             End Set
         End Property
     End Class
