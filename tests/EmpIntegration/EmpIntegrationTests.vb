@@ -37,17 +37,11 @@ Public Class EmpIntegrationTests
             "CreatedBy BIT, ModifiedBy BIT, ApprovedBy BIT, Deleted BIT)")
         For Each r As String In rows
             Dim v() As String = r.Split(","c)
-            db.ExecuteNonQuery(String.Format("INSERT INTO EmployeeTree (EmployeeTreeID, GroupName, FirstName, LastName, Email, PNodeID, NodeType, NodeOrder, Depth) VALUES ({0}, '{1}', '{2}', '{3}', '{2}@example.com', {4}, '{5}', {6}, 1)", v))
+            PM.Rows(file, "INSERT INTO EmployeeTree (EmployeeTreeID, GroupName, FirstName, LastName, Email, PNodeID, NodeType, NodeOrder, Depth) VALUES (?, ?, ?, ?, ?, ?, ?, ?, 1)",
+                    CInt(v(0)), v(1), v(2), v(3), v(2) & "@example.com", CInt(v(4)), v(5), CInt(v(6)))
         Next
         db.Connection.Close()
         Return file
-    End Function
-
-    Private Function Rows(ByVal file As String, ByVal where As String) As DataTable
-        Dim db As New clsDatabase(file, "ADMIN", "")
-        Dim dt As DataTable = db.ExecuteReader("SELECT * FROM EmployeeTree WHERE " & where)
-        db.Connection.Close()
-        Return dt
     End Function
 
     ''' <summary>Shows Form1 and loads both files through its Search buttons and file dialogs.</summary>
@@ -84,10 +78,10 @@ Public Class EmpIntegrationTests
             f.btnAdd.PerformClick()
             Assert.That(d.Seen.Last(), Does.EndWith("Finish"))
         End Using
-        Dim sales As DataTable = Rows(_dest, "GroupName = 'Sales' AND PNodeID = 1")
+        Dim sales As DataTable = PM.Rows(_dest, "SELECT * FROM EmployeeTree WHERE GroupName = 'Sales' AND PNodeID = 1")
         Assert.AreEqual(1, sales.Rows.Count)
-        Assert.AreEqual(1, Rows(_dest, "LastName = 'Smith' AND PNodeID = " & sales.Rows(0)("EmployeeTreeID")).Rows.Count)
-        Assert.AreEqual(1, Rows(_dest, "LastName = 'Jones' AND PNodeID = 1").Rows.Count)
+        Assert.AreEqual(1, PM.Rows(_dest, "SELECT * FROM EmployeeTree WHERE LastName = 'Smith' AND PNodeID = ?", sales.Rows(0)("EmployeeTreeID")).Rows.Count)
+        Assert.AreEqual(1, PM.Rows(_dest, "SELECT * FROM EmployeeTree WHERE LastName = 'Jones' AND PNodeID = 1").Rows.Count)
         Assert.AreEqual(3, f.tvDest.Nodes(0).Nodes.Count, "the destination tree is shown again")
     End Sub
 
@@ -111,10 +105,10 @@ Public Class EmpIntegrationTests
             Invoke(f.tvDest, "OnDragDrop", drag)
             Assert.That(d.Seen.First(), Does.Contain("under Team"))
         End Using
-        Dim salesRows As DataTable = Rows(_dest, "GroupName = 'Sales' AND PNodeID = 2")
+        Dim salesRows As DataTable = PM.Rows(_dest, "SELECT * FROM EmployeeTree WHERE GroupName = 'Sales' AND PNodeID = 2")
         Assert.AreEqual(1, salesRows.Rows.Count)
-        Assert.AreEqual(1, Rows(_dest, "LastName = 'Smith' AND PNodeID = " & salesRows.Rows(0)("EmployeeTreeID")).Rows.Count)
-        Assert.AreEqual(1, Rows(_dest, "LastName = 'Jones' AND PNodeID = 2").Rows.Count, "both selected nodes are copied")
+        Assert.AreEqual(1, PM.Rows(_dest, "SELECT * FROM EmployeeTree WHERE LastName = 'Smith' AND PNodeID = ?", salesRows.Rows(0)("EmployeeTreeID")).Rows.Count)
+        Assert.AreEqual(1, PM.Rows(_dest, "SELECT * FROM EmployeeTree WHERE LastName = 'Jones' AND PNodeID = 2").Rows.Count, "both selected nodes are copied")
     End Sub
 
     ''' <summary>A drag at the middle of the node's label, in screen coordinates as Windows Forms gives them.</summary>
@@ -142,7 +136,7 @@ Public Class EmpIntegrationTests
             Invoke(f.tvDest, "OnDragDrop", drag)
             Assert.That(d.Seen.Single(), Does.Contain("Can not copy under Employee"))
         End Using
-        Assert.AreEqual(2, Rows(_dest, "1 = 1").Rows.Count)
+        Assert.AreEqual(2, PM.Rows(_dest, "SELECT * FROM EmployeeTree").Rows.Count)
     End Sub
 
     <Test>
@@ -157,10 +151,10 @@ Public Class EmpIntegrationTests
             f.btnAdd.PerformClick()
             Assert.That(d.Seen.Last(), Does.EndWith("Finish"))
         End Using
-        Assert.AreEqual(1, Rows(_dest, "LastName = 'Brown' AND FirstName = 'Carl' AND PNodeID = 2").Rows.Count)
-        Dim warehouse As DataTable = Rows(_dest, "GroupName = 'Warehouse' AND PNodeID = 1")
+        Assert.AreEqual(1, PM.Rows(_dest, "SELECT * FROM EmployeeTree WHERE LastName = 'Brown' AND FirstName = 'Carl' AND PNodeID = 2").Rows.Count)
+        Dim warehouse As DataTable = PM.Rows(_dest, "SELECT * FROM EmployeeTree WHERE GroupName = 'Warehouse' AND PNodeID = 1")
         Assert.AreEqual(1, warehouse.Rows.Count, "a missing group is created under the root")
-        Assert.AreEqual(1, Rows(_dest, "LastName = 'Green' AND PNodeID = " & warehouse.Rows(0)("EmployeeTreeID")).Rows.Count)
+        Assert.AreEqual(1, PM.Rows(_dest, "SELECT * FROM EmployeeTree WHERE LastName = 'Green' AND PNodeID = ?", warehouse.Rows(0)("EmployeeTreeID")).Rows.Count)
         Assert.AreEqual("DONE", f.wbv.ActiveWorksheet.Cells(1, 4).Value)
         Assert.AreEqual("DONE - Add Group", f.wbv.ActiveWorksheet.Cells(2, 4).Value)
     End Sub

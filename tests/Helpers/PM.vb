@@ -1,5 +1,6 @@
 Imports System.Reflection
 Imports Policies_Manual_DotNET
+Imports Crownwood.DotNetMagic.Controls
 
 ''' <summary>
 ''' Starts 002 as Sub Main and the splash do, with the shared data folders in a new temporary
@@ -119,4 +120,39 @@ Public Class PM
             Threading.Thread.Sleep(10)
         Loop
     End Sub
+
+    ''' <summary>
+    ''' Runs the SQL on that database file through a connection of the program's clsDatabase, the
+    ''' values filling its ? placeholders in turn; the rows it returns.
+    ''' </summary>
+    Public Shared Function Rows(ByVal file As String, ByVal sql As String, ByVal ParamArray values() As Object) As DataTable
+        Dim connection As Common.DbConnection = New clsDatabase(file, "ADMIN", "").Connection
+        Dim command As Common.DbCommand = connection.CreateCommand()
+        command.CommandText = sql
+        For Each value As Object In values
+            Dim parameter As Common.DbParameter = command.CreateParameter()
+            parameter.Value = value
+            command.Parameters.Add(parameter)
+        Next
+        Dim result As New DataTable
+        connection.Open()
+        Try
+            Using reader As Common.DbDataReader = command.ExecuteReader()
+                result.Load(reader)
+            End Using
+        Finally
+            connection.Close()
+        End Try
+        Return result
+    End Function
+
+    ''' <summary>The first node, at any depth, with that text.</summary>
+    Public Shared Function FindNode(ByVal nodes As NodeCollection, ByVal text As String) As Node
+        For Each n As Node In nodes
+            If n.Text = text Then Return n
+            Dim deeper As Node = FindNode(n.Nodes, text)
+            If deeper IsNot Nothing Then Return deeper
+        Next
+        Return Nothing
+    End Function
 End Class

@@ -41,7 +41,7 @@ Public Class EditorTests
         SetStatus(mf, "In Progress")
         Assert.IsFalse(mf.Tern1.ReadOnlyMode)
         mf.SaveToolStripMenuItem.PerformClick()
-        Assert.AreEqual(2, CInt(Db().ExecuteReader("SELECT StatusID FROM PolicyTree WHERE PolicyName = 'Code of Conduct'").Rows(0)(0)))
+        Assert.AreEqual(2, CInt(PM.Rows(mf.PMFile.PmFilePath, "SELECT StatusID FROM PolicyTree WHERE PolicyName = 'Code of Conduct'").Rows(0)(0)))
     End Sub
 
     <Test>
@@ -94,7 +94,7 @@ Public Class EditorTests
         Using d As New Dialogs(Dialogs.Reply(DialogResult.Yes))
             mf.SaveToolStripMenuItem.PerformClick()
         End Using
-        Dim row As DataRow = Db().ExecuteReader("SELECT * FROM PolicyText WHERE PolicyTreeID = 4").Rows(0)
+        Dim row As DataRow = PM.Rows(mf.PMFile.PmFilePath, "SELECT * FROM PolicyText WHERE PolicyTreeID = 4").Rows(0)
         Assert.That(CStr(row("Description")), Does.Contain("DejaVu Serif;").And.Contain("\fs28\b\i\ul\cf1 honestly}"))
         Assert.That(CStr(row("Purpose")), Does.Contain("\fs32\strike\cf1 To set}"))
         Assert.IsTrue(CBool(row("BodyTextStyleModified")))
@@ -212,7 +212,7 @@ Public Class EditorTests
         PM.PumpUntil(Function() mf.TreeControl1.Enabled, 5000)
         Assert.IsFalse(mf.Panel5.Visible)
         Assert.That(mf.Tern1.Data, Does.Contain("{\f1\fs22\cf1 All staff act honestly, treat"))
-        Assert.IsFalse(CBool(Db().ExecuteReader("SELECT BodyTextStyleModified FROM PolicyText WHERE PolicyTreeID = 4").Rows(0)(0)))
+        Assert.IsFalse(CBool(PM.Rows(mf.PMFile.PmFilePath, "SELECT BodyTextStyleModified FROM PolicyText WHERE PolicyTreeID = 4").Rows(0)(0)))
     End Sub
 
     <Test>
@@ -234,7 +234,7 @@ Public Class EditorTests
         Dim mf As MainForm = PM.StartWithNewHandbook("Staff Handbook", True)
         Dim bar As ButtonWithStyle = Dialogs.Find(Of ButtonWithStyle)(mf, Function(b) "Policy Tree".Equals(b.Tag))
         PM.CallPrivate(bar, "OnClick", EventArgs.Empty)
-        mf.TreeControl1.SelectedNode = FindNode(mf.TreeControl1.Nodes, name)
+        mf.TreeControl1.SelectedNode = PM.FindNode(mf.TreeControl1.Nodes, name)
         PM.PumpUntil(Function() mf.TreeControl1.Enabled, 5000)
         Return mf
     End Function
@@ -244,15 +244,6 @@ Public Class EditorTests
         Dim mf As MainForm = OpenPolicy("Code of Conduct")
         SetStatus(mf, "In Progress")
         Return mf
-    End Function
-
-    Private Shared Function FindNode(ByVal nodes As NodeCollection, ByVal name As String) As Node
-        For Each n As Node In nodes
-            If n.Text = name Then Return n
-            Dim deeper As Node = FindNode(n.Nodes, name)
-            If deeper IsNot Nothing Then Return deeper
-        Next
-        Return Nothing
     End Function
 
     Private Shared Sub SetStatus(ByVal mf As MainForm, ByVal status As String)
@@ -307,10 +298,6 @@ Public Class EditorTests
         t.Data = mf.Tern1.Data
         t.TerCommand(625)
         Return t.TerGetTextSel().Replace(vbCrLf, vbLf)
-    End Function
-
-    Friend Shared Function Db() As clsDatabase
-        Return New clsDatabase(Path.Combine(PM.Root, "Staff Handbook.pm"), "ADMIN", "")
     End Function
 #End Region
 End Class

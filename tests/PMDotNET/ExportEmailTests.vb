@@ -36,10 +36,6 @@ Public Class ExportEmailTests
         Return If(Directory.Exists(Folder(folderName)), Directory.GetFiles(Folder(folderName), "*.eml"), New String() {})
     End Function
 
-    Private Shared Function Rows(ByVal mf As MainForm, ByVal sql As String) As DataRowCollection
-        Return mf.PMFile.Database.ExecuteReader(sql).Rows
-    End Function
-
     ''' <summary>The Export wizard with these policies ticked, saved as Exp.xls in the test's folder.</summary>
     Private Shared Function Export(ByVal mf As MainForm, ByVal ParamArray policies() As String) As String
         Dim xls As String = Path.Combine(PM.Root, "Exp.xls")
@@ -134,7 +130,7 @@ Public Class ExportEmailTests
         ' The workbook edited outside the program.
         File.WriteAllText(xls, File.ReadAllText(xls).Replace("two weeks", "three weeks").Replace("Raise any concern", "Report any concern"))
         Assert.That(Import(mf, xls).Last(), Does.EndWith(": Imported successfully!"))
-        Dim text As Func(Of Integer, String) = Function(id) CStr(Rows(mf, "SELECT Document FROM PolicyText WHERE PolicyTreeID = " & id)(0)(0))
+        Dim text As Func(Of Integer, String) = Function(id) CStr(PM.Rows(mf.PMFile.PmFilePath, "SELECT Document FROM PolicyText WHERE PolicyTreeID = ?", id).Rows(0)(0))
         Assert.That(text(5), Does.Contain("three weeks ahead"))
         Assert.That(text(4), Does.Contain("Report any concern"))
         Assert.That(text(6), Does.Contain("Report hazards"))
@@ -171,10 +167,10 @@ Public Class ExportEmailTests
         End Using
         Dim mail As String = File.ReadAllText(Mails("Outbox").Single())
         Assert.That(mail, Does.Contain("To: ann@acme.example"))
-        Assert.That(mail, Does.Contain("Subject: [" & CStr(Rows(mf, "SELECT UniqueID FROM SentEmail")(0)(0)) & "][Agreed]"))
+        Assert.That(mail, Does.Contain("Subject: [" & CStr(PM.Rows(mf.PMFile.PmFilePath, "SELECT UniqueID FROM SentEmail").Rows(0)(0)) & "][Agreed]"))
         Assert.That(File.ReadAllText(Path.Combine(Path.ChangeExtension(Mails("Outbox")(0), Nothing), "Compiled Policies.rtf")), Does.Contain("Workplace Safety"))
-        Assert.AreEqual("ann@acme.example", Rows(mf, "SELECT EmailedAddress FROM SentEmailEmployeeTree")(0)(0))
-        Assert.AreEqual(3, Rows(mf, "SELECT * FROM SentEmailPolicyTree").Count)
+        Assert.AreEqual("ann@acme.example", PM.Rows(mf.PMFile.PmFilePath, "SELECT EmailedAddress FROM SentEmailEmployeeTree").Rows(0)(0))
+        Assert.AreEqual(3, PM.Rows(mf.PMFile.PmFilePath, "SELECT * FROM SentEmailPolicyTree").Rows.Count)
     End Sub
 
     <Test>
@@ -185,8 +181,8 @@ Public Class ExportEmailTests
         Dim attached As String = File.ReadAllText(Path.Combine(Path.ChangeExtension(mail, Nothing), "Compiled Policies.rtf"))
         Assert.That(attached, Does.Contain("two weeks ahead"))
         Assert.That(attached, Does.Not.Contain("Workplace Safety"))
-        Assert.AreEqual("Leave", Rows(mf, "SELECT EmailedPolicyName FROM SentEmailPolicyTree").Cast(Of DataRow).Single()(0))
-        Assert.AreEqual(1, Rows(mf, "SELECT * FROM EmployeeTreePolicyTree").Count)
+        Assert.AreEqual("Leave", PM.Rows(mf.PMFile.PmFilePath, "SELECT EmailedPolicyName FROM SentEmailPolicyTree").Rows.Cast(Of DataRow).Single()(0))
+        Assert.AreEqual(1, PM.Rows(mf.PMFile.PmFilePath, "SELECT * FROM EmployeeTreePolicyTree").Rows.Count)
     End Sub
 
     <Test>
@@ -227,8 +223,8 @@ Public Class ExportEmailTests
         Assert.AreEqual("Agreed", byEmployee)
         Assert.AreEqual("Ann Smith ann@acme.example 1.0.0.0 Agreed", policyLog)
         Assert.AreEqual("Leave 1.0.0.0 1.0.0.0 ann@acme.example", employeeLog)
-        Assert.IsFalse(IsDBNull(Rows(mf, "SELECT EmailedDate FROM SentEmail")(0)(0)))
-        Assert.AreEqual(2, Rows(mf, "SELECT Confirmation FROM EmployeeTreePolicyTree")(0)(0))
+        Assert.IsFalse(IsDBNull(PM.Rows(mf.PMFile.PmFilePath, "SELECT EmailedDate FROM SentEmail").Rows(0)(0)))
+        Assert.AreEqual(2, PM.Rows(mf.PMFile.PmFilePath, "SELECT Confirmation FROM EmployeeTreePolicyTree").Rows(0)(0))
     End Sub
 
     <Test>
@@ -251,7 +247,7 @@ Public Class ExportEmailTests
             Assert.AreEqual("", Errors(d))
         End Using
         Assert.AreEqual(2, Mails("Outbox").Length)
-        Assert.AreEqual(2, Rows(mf, "SELECT * FROM SentEmailPolicyTree WHERE EmailedPolicyName = 'Leave'").Count)
+        Assert.AreEqual(2, PM.Rows(mf.PMFile.PmFilePath, "SELECT * FROM SentEmailPolicyTree WHERE EmailedPolicyName = 'Leave'").Rows.Count)
     End Sub
 
     ''' <summary>The items of a log form's second list, once its timer has filled it; closes the form.</summary>

@@ -25,10 +25,6 @@ Public Class FormsTests
         Return mf.PolicyTree.CurPolicyTreeId
     End Function
 
-    Private Shared Function Row(ByVal db As clsDatabase, ByVal sql As String) As DataRow
-        Return db.ExecuteReader(sql).Rows(0)
-    End Function
-
     ''' <summary>An answer to FrmInputHyperlink.</summary>
     Private Shared Function Hyperlink(ByVal desc As String, ByVal link As String) As Action(Of Form)
         Return Dialogs.Fill(Sub(f)
@@ -53,18 +49,8 @@ Public Class FormsTests
     <Test>
     Public Sub RemoveAllPoliciesOnlyFlagsThemOnceOneWasEmailed()
         Dim mf As MainForm = PM.StartWithNewHandbook("Staff Handbook", True)
-        Dim conn = mf.PMFile.Database.Connection
-        conn.Open()
-        Dim cmd = conn.CreateCommand()
-        cmd.CommandText = "INSERT INTO SentEmail (UniqueID, EmailedDate) VALUES ('1', ?)"
-        Dim value = cmd.CreateParameter()
-        value.Value = Date.Today
-        cmd.Parameters.Add(value)
-        cmd.ExecuteNonQuery()
-        cmd.CommandText = "INSERT INTO SentEmailPolicyTree (SentEmailID, PolicyTreeID) VALUES (1, ?)"
-        value.Value = CType(mf.TreeControl1.Nodes(0).Nodes(1).Nodes(0).Tag, PolicyTree.TNodeInfo).PolicyTreeID
-        cmd.ExecuteNonQuery()
-        conn.Close()
+        PM.Rows(mf.PMFile.PmFilePath, "INSERT INTO SentEmail (UniqueID, EmailedDate) VALUES ('1', ?)", Date.Today)
+        PM.Rows(mf.PMFile.PmFilePath, "INSERT INTO SentEmailPolicyTree (SentEmailID, PolicyTreeID) VALUES (1, ?)", CType(mf.TreeControl1.Nodes(0).Nodes(1).Nodes(0).Tag, PolicyTree.TNodeInfo).PolicyTreeID)
         Using d As New Dialogs(Dialogs.Fill(Sub(f) DirectCast(f, RemoveAllPoliciesForm).removeButton.PerformClick(), "Close"))
             mf.RemoveAllPoliciesToolStripMenuItem.PerformClick()
         End Using
@@ -80,7 +66,7 @@ Public Class FormsTests
         Using d As New Dialogs(Dialogs.Fill(Sub(f) DirectCast(f, PolicyVersioningForm).RadioButton1.Checked = True, "OK"))
             mf.PolicyVersionControlToolStripMenuItem.PerformClick()
         End Using
-        Assert.IsTrue(CBool(Row(mf.PMFile.Database, "SELECT * FROM PolicyVersionControlMode")("ModeOn")))
+        Assert.IsTrue(CBool(PM.Rows(mf.PMFile.PmFilePath, "SELECT * FROM PolicyVersionControlMode").Rows(0)("ModeOn")))
     End Sub
 
     ''' <summary>B1: with version control on, Save asks first, and a major change raises the major version.</summary>
@@ -91,15 +77,15 @@ Public Class FormsTests
             mf.PolicyVersionControlToolStripMenuItem.PerformClick()
         End Using
         Dim id As Integer = EditablePolicy(mf)
-        Dim sql As String = "SELECT * FROM PolicyTree WHERE PolicyTreeID = " & id
-        Dim major As Integer = CInt(Row(mf.PMFile.Database, sql)("PolicyMajor"))
+        Dim sql As String = "SELECT * FROM PolicyTree WHERE PolicyTreeID = ?"
+        Dim major As Integer = CInt(PM.Rows(mf.PMFile.PmFilePath, sql, id).Rows(0)("PolicyMajor"))
         mf.Tern1.SetTerCursorPos(1, 0, True)
         mf.Tern1.InsertTerText("Revised. ")
         Using d As New Dialogs(Dialogs.Fill(Sub(f) DirectCast(f, SavePolicyWarningForm).CheckBox1.Checked = True, "Yes"))
             mf.SaveToolStripMenuItem.PerformClick()
         End Using
-        Assert.AreEqual(major + 1, CInt(Row(mf.PMFile.Database, sql)("PolicyMajor")))
-        Assert.That(Row(mf.PMFile.Database, "SELECT * FROM PolicyText WHERE PolicyTreeID = " & id)("Description"), Does.Contain("Revised."))
+        Assert.AreEqual(major + 1, CInt(PM.Rows(mf.PMFile.PmFilePath, sql, id).Rows(0)("PolicyMajor")))
+        Assert.That(PM.Rows(mf.PMFile.PmFilePath, "SELECT * FROM PolicyText WHERE PolicyTreeID = ?", id).Rows(0)("Description"), Does.Contain("Revised."))
     End Sub
 
     ''' <summary>D6: a hyperlink inserted, then edited, is saved in the policy text.</summary>
@@ -118,7 +104,7 @@ Public Class FormsTests
         Using d As New Dialogs(Dialogs.Reply(DialogResult.Yes))
             mf.SaveToolStripMenuItem.PerformClick()
         End Using
-        Dim text As String = Row(mf.PMFile.Database, "SELECT * FROM PolicyText WHERE PolicyTreeID = " & id)("Description").ToString
+        Dim text As String = PM.Rows(mf.PMFile.PmFilePath, "SELECT * FROM PolicyText WHERE PolicyTreeID = ?", id).Rows(0)("Description").ToString
         Assert.That(text, Does.Contain("HYPERLINK ""https://ombudsman.example/"""))
         Assert.That(text, Does.Contain("Fair Work Ombudsman"))
     End Sub
@@ -132,7 +118,7 @@ Public Class FormsTests
         End Using
         Assert.AreEqual("Add New Procedure", mf.AddNewPolicyToolStripMenuItem.Text)
         Assert.AreEqual("Procedure Version Control...", mf.PolicyVersionControlToolStripMenuItem.Text)
-        Assert.AreEqual("Procedure", Row(GlobalINIInst.GlobalINIDBInst, "SELECT * FROM Terminology WHERE TerminologyID = 3")("Singular"))
+        Assert.AreEqual("Procedure", PM.Rows(GlobalINIInst.GlobalINIDBInst.DataSourcePath, "SELECT * FROM Terminology WHERE TerminologyID = 3").Rows(0)("Singular"))
     End Sub
 
     ''' <summary>J1: the employee editor's Settings make the e-mail address optional.</summary>
@@ -149,7 +135,7 @@ Public Class FormsTests
                                Dialogs.Fill(Sub(f) DirectCast(f, EditEmployeeDetailsSettingsForm).CheckBox3.Checked = False, "OK"))
             mf.EditEmployeesToolStripMenuItem.PerformClick()
         End Using
-        Dim setting As DataRow = Row(GlobalINIInst.GlobalINIDBInst, "SELECT * FROM EmployeeDetailsSetting")
+        Dim setting As DataRow = PM.Rows(GlobalINIInst.GlobalINIDBInst.DataSourcePath, "SELECT * FROM EmployeeDetailsSetting").Rows(0)
         Assert.IsFalse(CBool(setting("Email")))
         Assert.IsTrue(CBool(setting("FName")))
     End Sub
@@ -170,7 +156,7 @@ Public Class FormsTests
         Using d As New Dialogs(Dialogs.Fill(Sub(f) DirectCast(f, ReconfigureHandbookForm).RadioButton2.Checked = True, "OK"))
             mf.ReconfigureHandbookToolStripMenuItem.PerformClick()
         End Using
-        Assert.IsFalse(CBool(Row(GlobalINIInst.GlobalINIDBInst, "SELECT * FROM ConfigureHandbook")("UseWizard")))
+        Assert.IsFalse(CBool(PM.Rows(GlobalINIInst.GlobalINIDBInst.DataSourcePath, "SELECT * FROM ConfigureHandbook").Rows(0)("UseWizard")))
         Dim shown As Form = Nothing
         Using d As New Dialogs(Sub(f)
                                    shown = f
@@ -189,7 +175,7 @@ Public Class FormsTests
         Using d As New Dialogs(Dialogs.Fill(Sub(f) DirectCast(f, OptionEmailBodyTextForm).bodyTextBox.Text = "Dear staff of <COMPANY>, please read.", "OK"))
             mf.EmailBodyTextToolStripMenuItem.PerformClick()
         End Using
-        Assert.AreEqual("Dear staff of <COMPANY>, please read.", Row(mf.PMFile.Database, "SELECT * FROM EmailBodyText")("BodyText"))
+        Assert.AreEqual("Dear staff of <COMPANY>, please read.", PM.Rows(mf.PMFile.PmFilePath, "SELECT * FROM EmailBodyText").Rows(0)("BodyText"))
     End Sub
 
     ''' <summary>J9: the tree background image turned on is stored and shown behind the policy tree.</summary>
@@ -200,7 +186,7 @@ Public Class FormsTests
             mf.TreeViewBackgroundToolStripMenuItem.PerformClick()
             Assert.AreEqual(1, d.Seen.Count, String.Join(" | ", d.Seen))
         End Using
-        Assert.IsTrue(CBool(Row(GlobalINIInst.GlobalINIDBInst, "SELECT * FROM TreeBackGroundImage")("Display")))
+        Assert.IsTrue(CBool(PM.Rows(GlobalINIInst.GlobalINIDBInst.DataSourcePath, "SELECT * FROM TreeBackGroundImage").Rows(0)("Display")))
         Assert.IsNotNull(mf.TreeControl1.BackgroundImage)
     End Sub
 

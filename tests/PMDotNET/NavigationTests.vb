@@ -51,7 +51,7 @@ Public Class NavigationTests
         Using New Dialogs(Dialogs.Fill(Sub(f) Dialogs.Find(Of TextBox)(f, Function(t) True).Text = "risks", "OK"))
             mf.btnReplace.PerformClick()
         End Using
-        Dim doc As String = CStr(New clsDatabase(mf.PMFile.PmFilePath, "ADMIN", "").ExecuteReader("SELECT Document FROM PolicyText WHERE PolicyTreeID = 6").Rows(0)(0))
+        Dim doc As String = CStr(PM.Rows(mf.PMFile.PmFilePath, "SELECT Document FROM PolicyText WHERE PolicyTreeID = 6").Rows(0)(0))
         Assert.That(doc, Does.Contain("Report risks and incidents"))
         Assert.That(doc, Does.Not.Contain("hazards"))
     End Sub
@@ -61,18 +61,8 @@ Public Class NavigationTests
     Public Sub ArrangeByGroupsThePoliciesByWhomToApplyTagsAndAuthor()
         Dim mf As MainForm = StartSample()
         ' Leave (id 5) is written by Bob Jones and no longer applies to the employee list's top group, All.
-        Dim conn = New clsDatabase(mf.PMFile.PmFilePath, "ADMIN", "").Connection
-        conn.Open()
-        Dim cmd = conn.CreateCommand()
-        Dim value = cmd.CreateParameter()
-        cmd.Parameters.Add(value)
-        value.Value = 5
-        cmd.CommandText = "DELETE FROM PolicyTreeEmployeeTree WHERE PolicyTreeID = ?"
-        cmd.ExecuteNonQuery()
-        value.Value = "Bob Jones"
-        cmd.CommandText = "UPDATE PolicyTree SET CreatedBy = ? WHERE PolicyTreeID = 5"
-        cmd.ExecuteNonQuery()
-        conn.Close()
+        PM.Rows(mf.PMFile.PmFilePath, "DELETE FROM PolicyTreeEmployeeTree WHERE PolicyTreeID = ?", 5)
+        PM.Rows(mf.PMFile.PmFilePath, "UPDATE PolicyTree SET CreatedBy = ? WHERE PolicyTreeID = 5", "Bob Jones")
         Side(mf, "Arrange By")
         Assert.AreEqual("No tag is assigned...", Arranged(mf, 2))
         Assert.AreEqual("All", Arranged(mf, 1))

@@ -39,19 +39,6 @@ Public Class PublishTests
         Return ds
     End Function
 
-    Private Shared Function Rows(ByVal mf As MainForm, ByVal sql As String) As DataTable
-        Return New clsDatabase(mf.PMFile.PmFilePath, "ADMIN", "").ExecuteReader(sql)
-    End Function
-
-    Private Shared Function Find(ByVal nodes As NodeCollection, ByVal text As String) As Node
-        For Each n As Node In nodes
-            If n.Text = text Then Return n
-            Dim deeper As Node = Find(n.Nodes, text)
-            If deeper IsNot Nothing Then Return deeper
-        Next
-        Return Nothing
-    End Function
-
     ''' <summary>Lets a progress window run its work.</summary>
     Private Shared Sub Wait(ByVal f As Form)
     End Sub
@@ -70,7 +57,7 @@ Public Class PublishTests
                          p.txtPwd.Text = "anna"
                          p.btnLogonKPIDash.PerformClick()
                          p.btnNext.PerformClick()
-                         p.tcDoc.SelectedNode = Find(p.tcDoc.Nodes, category)
+                         p.tcDoc.SelectedNode = PM.FindNode(p.tcDoc.Nodes, category)
                          p.btnChoosePolicy.PerformClick()
                          If thenDo IsNot Nothing Then thenDo(p)
                      End Sub)
@@ -90,11 +77,11 @@ Public Class PublishTests
     Public Sub PublishTheHandbookPutsItsPoliciesOnTheServerAndMapsTheirIds()
         Dim mf As MainForm = StartPublished()
         Dim docs As DataTable = Store().Tables("docs")
-        Dim map As DataTable = Rows(mf, "SELECT * FROM Dashboard_map_tree WHERE CompanyID = 'C1' AND TemplateID = 0")
+        Dim map As DataTable = PM.Rows(mf.PMFile.PmFilePath, "SELECT * FROM Dashboard_map_tree WHERE CompanyID = 'C1' AND TemplateID = 0")
         Assert.AreEqual(6, map.Rows.Count)
         For Each policy As String In {"Code of Conduct", "Leave", "Workplace Safety"}
             Dim doc As DataRow = docs.Select("doctitle = '" & policy & "'").Single()
-            Dim id As Integer = CInt(Rows(mf, "SELECT PolicyTreeID FROM PolicyTree WHERE PolicyName = '" & policy & "'").Rows(0)(0))
+            Dim id As Integer = CInt(PM.Rows(mf.PMFile.PmFilePath, "SELECT PolicyTreeID FROM PolicyTree WHERE PolicyName = ?", policy).Rows(0)(0))
             Assert.AreEqual(CInt(doc("docid")), CInt(map.Select("PolicyTreeID = " & id).Single()("DashboardID")))
             Assert.That(PrintTests.PdfText(Path.Combine(_data, "docs", doc("docid") & ".pdf")), Does.Contain("Policy" & vbLf & policy))
         Next
@@ -125,7 +112,7 @@ Public Class PublishTests
     Public Sub RepublishThePolicyUpdatesTheServersCopy()
         Dim mf As MainForm = StartPublished()
         Dim id As Integer = DashboardIDs(mf, "Leave")(0)
-        mf.TreeControl1.SelectedNode = Find(mf.TreeControl1.Nodes, "Leave")
+        mf.TreeControl1.SelectedNode = PM.FindNode(mf.TreeControl1.Nodes, "Leave")
         Dialogs.Pump(200)
         mf.policyNoTextBox.Text = "HR-099"
         PM.CallPrivate(mf.policyNoTextBox, "OnLostFocus", EventArgs.Empty)
@@ -138,14 +125,14 @@ Public Class PublishTests
 
     ''' <summary>The server's item ids of these policies or headings, as the handbook maps them.</summary>
     Private Shared Function DashboardIDs(ByVal mf As MainForm, ByVal ParamArray names() As String) As List(Of Integer)
-        Return names.Select(Function(n) CInt(Rows(mf, "SELECT m.DashboardID FROM Dashboard_map_tree m INNER JOIN PolicyTree p ON p.PolicyTreeID = m.PolicyTreeID WHERE p.PolicyName = '" & n & "'").Rows(0)(0))).ToList()
+        Return names.Select(Function(n) CInt(PM.Rows(mf.PMFile.PmFilePath, "SELECT m.DashboardID FROM Dashboard_map_tree m INNER JOIN PolicyTree p ON p.PolicyTreeID = m.PolicyTreeID WHERE p.PolicyName = ?", n).Rows(0)(0))).ToList()
     End Function
 
     <Test>
     Public Sub DeletingAPublishedPolicyOrHeadingDeletesItOnTheServer()
         Dim mf As MainForm = StartPublished()
         Dim ids As List(Of Integer) = DashboardIDs(mf, "Code of Conduct", "Leave", "Health and Safety", "Workplace Safety")
-        mf.TreeControl1.SelectedNode = Find(mf.TreeControl1.Nodes, "Code of Conduct")
+        mf.TreeControl1.SelectedNode = PM.FindNode(mf.TreeControl1.Nodes, "Code of Conduct")
         Using d As New Dialogs(Dialogs.Reply(DialogResult.Yes))
             mf.DeleteThePolicyToolStripMenuItem1.PerformClick()
             Assert.AreEqual(1, d.Seen.Count, String.Join(" | ", d.Seen))
@@ -153,9 +140,9 @@ Public Class PublishTests
         Dim docs As DataTable = Store().Tables("docs")
         Assert.AreEqual(0, docs.Select("docid = " & ids(0)).Length, "the policy is still on the server")
         Assert.AreEqual(1, docs.Select("docid = " & ids(1)).Length)
-        Assert.AreEqual(0, Rows(mf, "SELECT * FROM Dashboard_map_tree WHERE DashboardID = " & ids(0)).Rows.Count)
+        Assert.AreEqual(0, PM.Rows(mf.PMFile.PmFilePath, "SELECT * FROM Dashboard_map_tree WHERE DashboardID = ?", ids(0)).Rows.Count)
 
-        mf.TreeControl1.SelectedNode = Find(mf.TreeControl1.Nodes, "Health and Safety")
+        mf.TreeControl1.SelectedNode = PM.FindNode(mf.TreeControl1.Nodes, "Health and Safety")
         Using d As New Dialogs(Dialogs.Reply(DialogResult.Yes))
             mf.DeleteTheHeadingToolStripMenuItem1.PerformClick()
             Assert.AreEqual(1, d.Seen.Count, String.Join(" | ", d.Seen))
@@ -249,11 +236,11 @@ Public Class PublishTests
                                         End Sub
         Using New Dialogs(notify, AddressOf Wait)
             mf.NotificationViaEmailToolStripMenuItem.PerformClick()
-            PM.PumpUntil(Function() Rows(mf, "SELECT * FROM EmployeeTreePolicyTree").Rows.Count > 0, 60000)
+            PM.PumpUntil(Function() PM.Rows(mf.PMFile.PmFilePath, "SELECT * FROM EmployeeTreePolicyTree").Rows.Count > 0, 60000)
         End Using
         Dim mail As String = File.ReadAllText(Directory.GetFiles(Path.Combine(PM.Root, "Outlook", "Sent Items"), "*.eml").Single())
         Assert.That(mail, Does.Contain("frmDesktopApproval.aspx?xcode="))
-        Dim sent As DataTable = Rows(mf, "SELECT * FROM SentEmail")
+        Dim sent As DataTable = PM.Rows(mf.PMFile.PmFilePath, "SELECT * FROM SentEmail")
         File.WriteAllText(Path.Combine(_data, "approvals.xml"), "<approvals><approval id=""7"" company=""C1"" application=""" & gbProdType.ToString() & """ dbfile=""" & mf.PMFile.DatabaseGuid &
                           """ uniqueid=""" & sent.Rows(0)("UniqueID").ToString() & """ agreedby=""ann@acme.example"" agreests=""Y"" /></approvals>")
         Using d As New Dialogs(Later(Sub(f)
@@ -263,7 +250,7 @@ Public Class PublishTests
             mf.ViewComplianceByPoliciesToolStripMenuItem.PerformClick()
             Assert.AreEqual(1, d.Seen.Count, String.Join(" | ", d.Seen))
         End Using
-        Dim confirmations As DataTable = Rows(mf, "SELECT Confirmation FROM EmployeeTreePolicyTree")
+        Dim confirmations As DataTable = PM.Rows(mf.PMFile.PmFilePath, "SELECT Confirmation FROM EmployeeTreePolicyTree")
         Assert.AreEqual(3, confirmations.Rows.Count)
         Assert.IsTrue(confirmations.Rows.Cast(Of DataRow)().All(Function(r) CInt(r(0)) = 2))
         Assert.That(File.ReadAllText(Path.Combine(_data, "approvals.xml")), Does.Contain("desktop=""Y"""))

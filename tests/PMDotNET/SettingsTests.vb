@@ -9,11 +9,6 @@ Public Class SettingsTests
         PM.Finish()
     End Sub
 
-    ''' <summary>The handbook's rows, read through a connection of its own.</summary>
-    Private Shared Function Rows(ByVal mf As MainForm, ByVal sql As String) As DataTable
-        Return New clsDatabase(mf.PMFile.PmFilePath, "ADMIN", "").ExecuteReader(sql)
-    End Function
-
     <Test>
     Public Sub EditEmployeesAddsAnEmployeeAndStoresTheListInTheHandbook()
         Dim mf As MainForm = PM.StartWithNewHandbook()
@@ -30,7 +25,7 @@ Public Class SettingsTests
         End Using
         Assert.AreEqual(1, BradanorCommData.EmpListDb.ExecuteReader("SELECT * FROM EmployeeTree WHERE FirstName = 'Bob' AND LastName = 'Jones' AND Email = 'bob@acme.example'").Rows.Count)
         Dim kpd() As Byte = File.ReadAllBytes(Path.Combine(mf.PMFile.EmployeeDbFilePath, mf.PMFile.EmployeeDbFileName))
-        Dim kept() As Byte = CType(Rows(mf, "SELECT DbFileBinary FROM EmployeeDatabase").Rows(0)(0), Byte())
+        Dim kept() As Byte = CType(PM.Rows(mf.PMFile.PmFilePath, "SELECT DbFileBinary FROM EmployeeDatabase").Rows(0)(0), Byte())
         CollectionAssert.AreEqual(kpd, kept.Take(kpd.Length), "the employee database kept in the handbook")
     End Sub
 
@@ -45,7 +40,7 @@ Public Class SettingsTests
                                             End Sub, "OK"))
             mf.EditTagsToolStripMenuItem.PerformClick()
         End Using
-        Assert.AreEqual(1, Rows(mf, "SELECT * FROM Tags WHERE TagName = 'Safety'").Rows.Count)
+        Assert.AreEqual(1, PM.Rows(mf.PMFile.PmFilePath, "SELECT * FROM Tags WHERE TagName = 'Safety'").Rows.Count)
     End Sub
 
     <Test>
@@ -82,7 +77,7 @@ Public Class SettingsTests
             Dim mf As MainForm = PM.Start(PM.CompanyDetails(), AddressOf PM.CloseUserGuide, PM.NewHandbook("Client Handbook"), PM.CompanyDetails("Client Co"), PM.FirstEmployee())
             PM.PumpUntil(Function() mf.PMFile IsNot Nothing, 20000)
             Assert.That(PM.Seen(3), Does.StartWith("Client Company Details"))
-            Assert.AreEqual("Client Co", Rows(mf, "SELECT BusiEntityName FROM ClientDetails").Rows(0)(0))
+            Assert.AreEqual("Client Co", PM.Rows(mf.PMFile.PmFilePath, "SELECT BusiEntityName FROM ClientDetails").Rows(0)(0))
             Assert.AreEqual("Acme Pty Ltd", GlobalINIInst.GlobalINIDBInst.ExecuteReader("SELECT BusiEntityName FROM CompanyDetails").Rows(0)(0))
         Finally
             PSettingsINIFileName = "PSettings.ini"
@@ -109,12 +104,12 @@ Public Class SettingsTests
                                             End Sub, "Save"))
             mf.NotificationGeneralToolStripMenuItem.PerformClick()
         End Using
-        Dim sent As DataTable = Rows(mf, "SELECT * FROM SentEmail")
+        Dim sent As DataTable = PM.Rows(mf.PMFile.PmFilePath, "SELECT * FROM SentEmail")
         Assert.AreEqual(1, sent.Rows.Count)
         Assert.AreEqual("Staff room", sent.Rows(0)("aWhere"))
-        Assert.AreEqual("Ann Smith", Rows(mf, "SELECT EmailedName FROM SentEmailEmployeeTree").Rows(0)(0))
-        Assert.AreEqual("Leave", Rows(mf, "SELECT EmailedPolicyName FROM SentEmailPolicyTree").Rows(0)(0))
-        Assert.AreEqual(2, CInt(Rows(mf, "SELECT Confirmation FROM EmployeeTreePolicyTree").Rows(0)(0)), "agreed")
+        Assert.AreEqual("Ann Smith", PM.Rows(mf.PMFile.PmFilePath, "SELECT EmailedName FROM SentEmailEmployeeTree").Rows(0)(0))
+        Assert.AreEqual("Leave", PM.Rows(mf.PMFile.PmFilePath, "SELECT EmailedPolicyName FROM SentEmailPolicyTree").Rows(0)(0))
+        Assert.AreEqual(2, CInt(PM.Rows(mf.PMFile.PmFilePath, "SELECT Confirmation FROM EmployeeTreePolicyTree").Rows(0)(0)), "agreed")
     End Sub
 
     <Test>

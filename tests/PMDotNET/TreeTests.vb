@@ -20,7 +20,7 @@ Public Class TreeTests
     ''' <summary>Selects the tree node with that text, as a click on it does.</summary>
     Private Shared Sub Pick(ByVal mf As MainForm, ByVal text As String)
         Settle(mf)
-        mf.TreeControl1.SelectedNode = Find(mf.TreeControl1.Nodes, text)
+        mf.TreeControl1.SelectedNode = PM.FindNode(mf.TreeControl1.Nodes, text)
         Settle(mf)
     End Sub
 
@@ -30,28 +30,14 @@ Public Class TreeTests
         PM.PumpUntil(Function() mf.TreeControl1.Enabled, 5000)
     End Sub
 
-    Private Shared Function Find(ByVal nodes As NodeCollection, ByVal text As String) As Node
-        For Each n As Node In nodes
-            If n.Text = text Then Return n
-            Dim deeper As Node = Find(n.Nodes, text)
-            If deeper IsNot Nothing Then Return deeper
-        Next
-        Return Nothing
-    End Function
-
-    ''' <summary>The handbook's rows, read through a connection of its own.</summary>
-    Private Shared Function Rows(ByVal mf As MainForm, ByVal sql As String) As DataTable
-        Return New clsDatabase(mf.PMFile.PmFilePath, "ADMIN", "").ExecuteReader(sql)
-    End Function
-
     Private Shared Function Policy(ByVal mf As MainForm, ByVal name As String) As DataRow
-        Dim dt As DataTable = Rows(mf, "SELECT * FROM PolicyTree WHERE PolicyName = '" & name & "'")
+        Dim dt As DataTable = PM.Rows(mf.PMFile.PmFilePath, "SELECT * FROM PolicyTree WHERE PolicyName = ?", name)
         Return If(dt.Rows.Count = 0, Nothing, dt.Rows(0))
     End Function
 
     ''' <summary>The children of a node as the tree shows them, "a, b, c".</summary>
     Private Shared Function Shown(ByVal mf As MainForm, ByVal text As String) As String
-        Return String.Join(", ", Find(mf.TreeControl1.Nodes, text).Nodes.Cast(Of Node)().Select(Function(n) n.Text))
+        Return String.Join(", ", PM.FindNode(mf.TreeControl1.Nodes, text).Nodes.Cast(Of Node)().Select(Function(n) n.Text))
     End Function
 
     ''' <summary>Answers in turn the dialogs opened inside the answer to outer, leaving outer open.</summary>
@@ -90,14 +76,14 @@ Public Class TreeTests
     End Sub
 
     Private Shared Function Text(ByVal mf As MainForm, ByVal name As String) As DataRow
-        Return Rows(mf, "SELECT * FROM PolicyText WHERE PolicyTreeID = " & CInt(Policy(mf, name)("PolicyTreeID"))).Rows(0)
+        Return PM.Rows(mf.PMFile.PmFilePath, "SELECT * FROM PolicyText WHERE PolicyTreeID = ?", CInt(Policy(mf, name)("PolicyTreeID"))).Rows(0)
     End Function
 
     ''' <summary>The SelectResourceForm (or ResetPolicyForm) answer: the resource library's Leave, once its tree is read.</summary>
     Private Shared Sub ChooseLeave(ByVal f As Form)
         Dim tree As TreeControl = Dialogs.Find(Of TreeControl)(f, Function(t) t.Name = "TreeControl1")
-        PM.PumpUntil(Function() Find(tree.Nodes, "Leave") IsNot Nothing, 5000)
-        tree.SelectedNode = Find(tree.Nodes, "Leave")
+        PM.PumpUntil(Function() PM.FindNode(tree.Nodes, "Leave") IsNot Nothing, 5000)
+        tree.SelectedNode = PM.FindNode(tree.Nodes, "Leave")
         PM.CallPrivate(tree, "OnClick", EventArgs.Empty)
         Dialogs.Click(f, "OK")
     End Sub
@@ -181,7 +167,7 @@ Public Class TreeTests
         Assert.AreEqual("PN0001", r("PolicyNo"))
         Assert.AreEqual(2, CInt(r("StatusID")))
         Assert.IsTrue(IsDBNull(Text(mf, "First Aid")("Description")))
-        Assert.AreEqual(1, Rows(mf, "SELECT * FROM PolicyTreeEmployeeTree WHERE PolicyTreeID = " & CInt(r("PolicyTreeID"))).Rows.Count)
+        Assert.AreEqual(1, PM.Rows(mf.PMFile.PmFilePath, "SELECT * FROM PolicyTreeEmployeeTree WHERE PolicyTreeID = ?", CInt(r("PolicyTreeID"))).Rows.Count)
         Assert.AreEqual("Workplace Safety, First Aid", Shown(mf, "Health and Safety"))
     End Sub
 
@@ -206,7 +192,7 @@ Public Class TreeTests
             Assert.AreEqual(1, d.Seen.Count, String.Join(" | ", d.Seen))
         End Using
         Assert.IsNull(Policy(mf, "Code of Conduct"))
-        Assert.AreEqual(0, Rows(mf, "SELECT * FROM PolicyText WHERE PolicyTreeID = 4").Rows.Count)
+        Assert.AreEqual(0, PM.Rows(mf.PMFile.PmFilePath, "SELECT * FROM PolicyText WHERE PolicyTreeID = 4").Rows.Count)
         Assert.AreEqual(1, CInt(Policy(mf, "Leave")("NodeOrder")))
         Assert.AreEqual("Leave", Shown(mf, "Human Resources"))
     End Sub
@@ -219,8 +205,8 @@ Public Class TreeTests
             mf.DeleteTheHeadingToolStripMenuItem1.PerformClick()
             Assert.AreEqual(1, d.Seen.Count, String.Join(" | ", d.Seen))
         End Using
-        Assert.AreEqual(0, Rows(mf, "SELECT * FROM PolicyTree WHERE PolicyTreeID IN (2, 4, 5)").Rows.Count)
-        Assert.AreEqual(0, Rows(mf, "SELECT * FROM PolicyText WHERE PolicyTreeID IN (4, 5)").Rows.Count)
+        Assert.AreEqual(0, PM.Rows(mf.PMFile.PmFilePath, "SELECT * FROM PolicyTree WHERE PolicyTreeID IN (2, 4, 5)").Rows.Count)
+        Assert.AreEqual(0, PM.Rows(mf.PMFile.PmFilePath, "SELECT * FROM PolicyText WHERE PolicyTreeID IN (4, 5)").Rows.Count)
         Assert.AreEqual(1, CInt(Policy(mf, "Health and Safety")("NodeOrder")))
         Assert.AreEqual("Health and Safety", Shown(mf, "Staff Handbook"))
     End Sub
@@ -335,12 +321,12 @@ Public Class TreeTests
         Using New Dialogs(toggle)
             mf.whomToApplyButton.PerformClick()
         End Using
-        Assert.AreEqual(0, Rows(mf, "SELECT * FROM PolicyTreeEmployeeTree WHERE PolicyTreeID = 5").Rows.Count)
+        Assert.AreEqual(0, PM.Rows(mf.PMFile.PmFilePath, "SELECT * FROM PolicyTreeEmployeeTree WHERE PolicyTreeID = 5").Rows.Count)
         Assert.AreEqual("", mf.whomToApplyTextBox.Text)
         Using New Dialogs(toggle)
             mf.whomToApplyButton.PerformClick()
         End Using
-        Assert.AreEqual(1, Rows(mf, "SELECT * FROM PolicyTreeEmployeeTree WHERE PolicyTreeID = 5 AND EmployeeTreeID = 1").Rows.Count)
+        Assert.AreEqual(1, PM.Rows(mf.PMFile.PmFilePath, "SELECT * FROM PolicyTreeEmployeeTree WHERE PolicyTreeID = 5 AND EmployeeTreeID = 1").Rows.Count)
         Assert.AreEqual("Entire Organisation", mf.whomToApplyTextBox.Text)
     End Sub
 
@@ -358,7 +344,7 @@ Public Class TreeTests
             mf.tagButton.PerformClick()
         End Using
         Assert.AreEqual("QA/Legislation", mf.tagsTextBox.Text)
-        Dim tags As DataTable = Rows(mf, "SELECT TagName FROM PolicyTreeTags INNER JOIN Tags ON PolicyTreeTags.TagsID = Tags.TagsID WHERE PolicyTreeID = 5 ORDER BY TagName")
+        Dim tags As DataTable = PM.Rows(mf.PMFile.PmFilePath, "SELECT TagName FROM PolicyTreeTags INNER JOIN Tags ON PolicyTreeTags.TagsID = Tags.TagsID WHERE PolicyTreeID = 5 ORDER BY TagName")
         Assert.AreEqual("Legislation, QA", String.Join(", ", tags.Rows.Cast(Of DataRow)().Select(Function(t) CStr(t(0)))))
     End Sub
 
@@ -382,7 +368,7 @@ Public Class TreeTests
             mf.AddNewHeadingToolStripMenuItem.PerformClick()
         End Using
         Assert.That(String.Join(" | ", seen), Does.Contain("Please, type Heading name.").And.Contain("title already exists!"))
-        Assert.AreEqual(6, Rows(mf, "SELECT * FROM PolicyTree").Rows.Count)
+        Assert.AreEqual(6, PM.Rows(mf.PMFile.PmFilePath, "SELECT * FROM PolicyTree").Rows.Count)
         Pick(mf, "Leave")
         Using d As New Dialogs(Dialogs.Reply(DialogResult.OK))
             mf.RenameThePolicyToolStripMenuItem1.PerformClick()
