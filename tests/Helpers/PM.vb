@@ -155,4 +155,16 @@ Public Class PM
         Next
         Return Nothing
     End Function
+
+    ''' <summary>
+    ''' Makes that file a script that notes the path it was started by; returns the file it notes
+    ''' it in. Mono's Process.Start runs a program found at the target it is handed, so the script
+    ''' shows what the program handed on.
+    ''' </summary>
+    Public Shared Function NotingScript(ByVal script As String) As String
+        Dim noted As String = Path.Combine(Root, Guid.NewGuid().ToString("N") & ".noted")
+        File.WriteAllText(script, "#!/bin/sh" & vbLf & "printf '%s' ""$0"" > '" & noted & ".part' && mv '" & noted & ".part' '" & noted & "'" & vbLf)
+        Process.Start("chmod", "+x """ & script & """").WaitForExit()
+        Return noted
+    End Function
 End Class

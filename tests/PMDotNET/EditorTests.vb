@@ -166,14 +166,28 @@ Public Class EditorTests
         Assert.That(mf.Tern1.Data, Does.Contain("Inserted from a file.").And.Contain("{\pict\pngblip\picwgoal300\pichgoal150"))
     End Sub
 
+    ''' <summary>
+    ''' Only the web address is handed on, as an http address. Mono's Process.Start runs it as a
+    ''' program, a path in the working folder, where a script that notes it stands (PM.NotingScript);
+    ''' any other target handed on would find no program and throw.
+    ''' </summary>
     <Test>
     Public Sub DoubleClickingALinkOpensOnlyAWebAddress()
         Dim mf As MainForm = OpenEditablePolicy()
         SelectInView(mf, "To set out", 0)
         mf.Tern1.TerInsertHyperlink("the files", "\\server\policies\manual.doc", 0)
         mf.Tern1.TerInsertHyperlink("our site", "www.example.com", 0)
-        Assert.IsFalse(FollowLink(mf, "the files"))
-        Assert.IsTrue(FollowLink(mf, "our site"))
+        Dim noted As String = PM.NotingScript(Path.Combine(Directory.CreateDirectory(Path.Combine(PM.Root, "http:")).FullName, "www.example.com"))
+        Dim folder As String = Environment.CurrentDirectory
+        Environment.CurrentDirectory = PM.Root
+        Try
+            FollowLink(mf, "the files")
+            FollowLink(mf, "our site")
+        Finally
+            Environment.CurrentDirectory = folder
+        End Try
+        PM.PumpUntil(Function() File.Exists(noted), 5000)
+        Assert.AreEqual(Path.Combine(PM.Root, "http://www.example.com"), File.ReadAllText(noted))
     End Sub
 
     <Test>
@@ -276,17 +290,11 @@ Public Class EditorTests
         PM.CallPrivate(mf.StyleToolStripComboBox, "OnDropDownClosed", EventArgs.Empty)
     End Sub
 
-    ''' <summary>Double-clicks the link's text; True when the program asked the system to open it. Mono here has no
-    ''' program for web addresses, so its Process.Start throws, and that shows the attempt.</summary>
-    Private Shared Function FollowLink(ByVal mf As MainForm, ByVal text As String) As Boolean
+    ''' <summary>Double-clicks the link's text.</summary>
+    Private Shared Sub FollowLink(ByVal mf As MainForm, ByVal text As String)
         SelectInView(mf, text, 0)
-        Try
-            PM.CallPrivate(View(mf), "OnDoubleClick", EventArgs.Empty)
-        Catch ex As Reflection.TargetInvocationException When TypeOf ex.InnerException Is ComponentModel.Win32Exception
-            Return True
-        End Try
-        Return False
-    End Function
+        PM.CallPrivate(View(mf), "OnDoubleClick", EventArgs.Empty)
+    End Sub
 
     Private Shared Sub RightClick(ByVal mf As MainForm)
         PM.CallPrivate(mf.Tern1, "OnMouseClick", New MouseEventArgs(MouseButtons.Right, 1, 20, 20, 0))

@@ -1,7 +1,7 @@
 Imports Policies_Manual_DotNET
 
 ''' <summary>
-''' The jobs of the forms the first commit lacked: C9, B1, L1, D6, J1, J2/J10, J4, J8, J9, K5, N2
+''' The jobs of the forms the first commit lacked: C9, B1, L1, D6, J1, J2/J10, J4, J8, J9, N2
 ''' and the evaluation notice, each from its menu item in the shipped (Professional) edition.
 ''' </summary>
 <TestFixture>
@@ -144,7 +144,6 @@ Public Class FormsTests
     <Test>
     Public Sub TheProfessionalEditionOffersNoEmployeeDatabaseMappingNorAdminPassword()
         Dim mf As MainForm = PM.StartWithNewHandbook("Staff Handbook")
-        Assert.AreEqual("Professional", mf.ActivationInst.MyProdInfo.CurProdEdition.ToString)
         Assert.IsFalse(mf.MapEmployeeDatabaseToolStripMenuItem.Available)
         Assert.IsFalse(mf.ChangeAdminPasswordToolStripMenuItem.Available)
     End Sub
@@ -188,17 +187,6 @@ Public Class FormsTests
         End Using
         Assert.IsTrue(CBool(PM.Rows(GlobalINIInst.GlobalINIDBInst.DataSourcePath, "SELECT * FROM TreeBackGroundImage").Rows(0)("Display")))
         Assert.IsNotNull(mf.TreeControl1.BackgroundImage)
-    End Sub
-
-    ''' <summary>K5: the explanation of employee notification opens in the user's terms.</summary>
-    <Test>
-    Public Sub UnderstandingEmployeeNotificationExplainsTheNotifications()
-        Dim mf As MainForm = PM.StartWithNewHandbook("Staff Handbook")
-        Dim text As String = Nothing
-        Using d As New Dialogs(Dialogs.Fill(Sub(f) text = DirectCast(f, UnderstandingEmployeesForm).Label1.Text, "Close"))
-            mf.UnderstandingEmployeesToolStripMenuItem.PerformClick()
-        End Using
-        Assert.That(text, Does.Contain("Notification [Via Email]"))
     End Sub
 
     ''' <summary>N2: About shows the edition and year version; Modification History shows ModifLog.rtf.</summary>

@@ -129,13 +129,23 @@ Public Class SettingsTests
         Assert.IsFalse(File.Exists(page), "the page goes when the guide closes")
     End Sub
 
-    ''' <summary>N1: Help › Help hands the shipped help file to the system to open. Mono here has no program for
-    ''' documents, so its Process.Start throws, and that shows the attempt.</summary>
+    ''' <summary>N1: Help › Help hands the shipped help file to the system to open; while the test runs, the
+    ''' file is a script that notes the path it was started by (PM.NotingScript).</summary>
     <Test>
     Public Sub HelpOpensTheHelpFile()
         Dim mf As MainForm = PM.StartWithNewHandbook()
-        Assert.IsTrue(File.Exists(Path.Combine(Application.StartupPath, ProdHelpFile)), "the help file ships beside the exe")
-        Assert.Throws(Of ComponentModel.Win32Exception)(Sub() mf.helpPdfToolStripMenuItem.PerformClick())
+        Dim help As String = Path.Combine(Application.StartupPath, ProdHelpFile), kept As String = Path.Combine(PM.Root, ProdHelpFile)
+        Assert.IsTrue(File.Exists(help), "the help file ships beside the exe")
+        File.Move(help, kept)
+        Try
+            Dim noted As String = PM.NotingScript(help)
+            mf.helpPdfToolStripMenuItem.PerformClick()
+            PM.PumpUntil(Function() File.Exists(noted), 5000)
+            Assert.AreEqual(help, File.ReadAllText(noted))
+        Finally
+            File.Delete(help)
+            File.Move(kept, help)
+        End Try
     End Sub
 
     <Test>

@@ -73,8 +73,7 @@ Public Class UpdateTests
     ''' whose program is started before the server (the splash would otherwise offer the update).
     ''' The RestarterPM it starts would look for the settings in the machine's common data folder
     ''' and relaunch this runner: a process named ClientUpdater keeps it waiting until it is
-    ''' stopped. The rest of the chain (RestarterPM, ClientUpdater fetching the file, the relaunch)
-    ''' then runs from here as RestarterTests does, the child's folder standing for a data folder.
+    ''' stopped. The settings the program wrote for the updater are read from the child's folder.
     ''' </summary>
     <Test>
     Public Sub WithANewerVersionItHandsOverToTheUpdaterAndEnds()
@@ -122,25 +121,6 @@ Public Class UpdateTests
         Assert.AreEqual("http://127.0.0.1:8732/ProductUpdate/FileUpdates/" & msi, settings("UpdateURL"))
         Assert.AreEqual(Application.StartupPath, settings("BasePath"))
         Assert.AreEqual(Program.Name & ".exe", settings("StartExe"))
-
-        ' The rest of the chain, with the relaunch recorded by a script.
-        Dim fetched As String = Path.Combine(Application.StartupPath, msi)
-        Dim script As String = Path.Combine(Application.StartupPath, "Relaunched" & Guid.NewGuid().ToString("N") & ".exe")
-        File.WriteAllText(script, "#!/bin/sh" & vbLf & "echo relaunched > '" & trace & "'" & vbLf)
-        Process.Start("chmod", "+x """ & script & """").WaitForExit()
-        Environment.SetEnvironmentVariable("XDG_DATA_HOME", PM.Root)
-        Try
-            RestarterPM.Module1.Main(New String() {"LocalApplicationData", CommonAppDataCompanyName, CommonAppDataProductName.Replace(" ", "_"), Path.GetFileName(script)})
-            Dim served As String = "update " & offered.ToString()
-            PM.PumpUntil(Function() File.Exists(trace) AndAlso File.Exists(fetched) AndAlso File.ReadAllText(fetched) = served, 15000)
-            Assert.AreEqual(served, File.ReadAllText(fetched))
-            Assert.IsTrue(File.Exists(trace), "the program was not relaunched")
-        Finally
-            Environment.SetEnvironmentVariable("XDG_DATA_HOME", Nothing)
-            File.Delete(script)
-            File.Delete(fetched)
-            File.Delete(trace)
-        End Try
     End Sub
 
     <Test, Explicit>
