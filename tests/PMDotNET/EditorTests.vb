@@ -41,7 +41,7 @@ Public Class EditorTests
         SetStatus(mf, "In Progress")
         Assert.IsFalse(mf.Tern1.ReadOnlyMode)
         mf.SaveToolStripMenuItem.PerformClick()
-        Assert.AreEqual(2, CInt(Db().ExecuteReader("SELECT StatusID FROM PolicyTree WHERE PolicyName = 'Code of Conduct'").Rows(0)(0)))
+        Assert.AreEqual(2, CInt(PM.Rows(mf.PMFile.PmFilePath, "SELECT StatusID FROM PolicyTree WHERE PolicyName = 'Code of Conduct'").Rows(0)(0)))
     End Sub
 
     <Test>
@@ -94,7 +94,7 @@ Public Class EditorTests
         Using d As New Dialogs(Dialogs.Reply(DialogResult.Yes))
             mf.SaveToolStripMenuItem.PerformClick()
         End Using
-        Dim row As DataRow = Db().ExecuteReader("SELECT * FROM PolicyText WHERE PolicyTreeID = 4").Rows(0)
+        Dim row As DataRow = PM.Rows(mf.PMFile.PmFilePath, "SELECT * FROM PolicyText WHERE PolicyTreeID = 4").Rows(0)
         Assert.That(CStr(row("Description")), Does.Contain("DejaVu Serif;").And.Contain("\fs28\b\i\ul\cf1 honestly}"))
         Assert.That(CStr(row("Purpose")), Does.Contain("\fs32\strike\cf1 To set}"))
         Assert.IsTrue(CBool(row("BodyTextStyleModified")))
@@ -166,14 +166,28 @@ Public Class EditorTests
         Assert.That(mf.Tern1.Data, Does.Contain("Inserted from a file.").And.Contain("{\pict\pngblip\picwgoal300\pichgoal150"))
     End Sub
 
+    ''' <summary>
+    ''' Only the web address is handed on, as an http address. Mono's Process.Start runs it as a
+    ''' program, a path in the working folder, where a script that notes it stands (PM.NotingScript);
+    ''' any other target handed on would find no program and throw.
+    ''' </summary>
     <Test>
     Public Sub DoubleClickingALinkOpensOnlyAWebAddress()
         Dim mf As MainForm = OpenEditablePolicy()
         SelectInView(mf, "To set out", 0)
         mf.Tern1.TerInsertHyperlink("the files", "\\server\policies\manual.doc", 0)
         mf.Tern1.TerInsertHyperlink("our site", "www.example.com", 0)
-        Assert.IsFalse(FollowLink(mf, "the files"))
-        Assert.IsTrue(FollowLink(mf, "our site"))
+        Dim noted As String = PM.NotingScript(Path.Combine(Directory.CreateDirectory(Path.Combine(PM.Root, "http:")).FullName, "www.example.com"))
+        Dim folder As String = Environment.CurrentDirectory
+        Environment.CurrentDirectory = PM.Root
+        Try
+            FollowLink(mf, "the files")
+            FollowLink(mf, "our site")
+        Finally
+            Environment.CurrentDirectory = folder
+        End Try
+        PM.PumpUntil(Function() File.Exists(noted), 5000)
+        Assert.AreEqual(Path.Combine(PM.Root, "http://www.example.com"), File.ReadAllText(noted))
     End Sub
 
     <Test>
@@ -212,7 +226,7 @@ Public Class EditorTests
         PM.PumpUntil(Function() mf.TreeControl1.Enabled, 5000)
         Assert.IsFalse(mf.Panel5.Visible)
         Assert.That(mf.Tern1.Data, Does.Contain("{\f1\fs22\cf1 All staff act honestly, treat"))
-        Assert.IsFalse(CBool(Db().ExecuteReader("SELECT BodyTextStyleModified FROM PolicyText WHERE PolicyTreeID = 4").Rows(0)(0)))
+        Assert.IsFalse(CBool(PM.Rows(mf.PMFile.PmFilePath, "SELECT BodyTextStyleModified FROM PolicyText WHERE PolicyTreeID = 4").Rows(0)(0)))
     End Sub
 
     <Test>
@@ -234,7 +248,7 @@ Public Class EditorTests
         Dim mf As MainForm = PM.StartWithNewHandbook("Staff Handbook", True)
         Dim bar As ButtonWithStyle = Dialogs.Find(Of ButtonWithStyle)(mf, Function(b) "Policy Tree".Equals(b.Tag))
         PM.CallPrivate(bar, "OnClick", EventArgs.Empty)
-        mf.TreeControl1.SelectedNode = FindNode(mf.TreeControl1.Nodes, name)
+        mf.TreeControl1.SelectedNode = PM.FindNode(mf.TreeControl1.Nodes, name)
         PM.PumpUntil(Function() mf.TreeControl1.Enabled, 5000)
         Return mf
     End Function
@@ -244,15 +258,6 @@ Public Class EditorTests
         Dim mf As MainForm = OpenPolicy("Code of Conduct")
         SetStatus(mf, "In Progress")
         Return mf
-    End Function
-
-    Private Shared Function FindNode(ByVal nodes As NodeCollection, ByVal name As String) As Node
-        For Each n As Node In nodes
-            If n.Text = name Then Return n
-            Dim deeper As Node = FindNode(n.Nodes, name)
-            If deeper IsNot Nothing Then Return deeper
-        Next
-        Return Nothing
     End Function
 
     Private Shared Sub SetStatus(ByVal mf As MainForm, ByVal status As String)
@@ -285,17 +290,11 @@ Public Class EditorTests
         PM.CallPrivate(mf.StyleToolStripComboBox, "OnDropDownClosed", EventArgs.Empty)
     End Sub
 
-    ''' <summary>Double-clicks the link's text; True when the program asked the system to open it. Mono here has no
-    ''' program for web addresses, so its Process.Start throws, and that shows the attempt.</summary>
-    Private Shared Function FollowLink(ByVal mf As MainForm, ByVal text As String) As Boolean
+    ''' <summary>Double-clicks the link's text.</summary>
+    Private Shared Sub FollowLink(ByVal mf As MainForm, ByVal text As String)
         SelectInView(mf, text, 0)
-        Try
-            PM.CallPrivate(View(mf), "OnDoubleClick", EventArgs.Empty)
-        Catch ex As Reflection.TargetInvocationException When TypeOf ex.InnerException Is ComponentModel.Win32Exception
-            Return True
-        End Try
-        Return False
-    End Function
+        PM.CallPrivate(View(mf), "OnDoubleClick", EventArgs.Empty)
+    End Sub
 
     Private Shared Sub RightClick(ByVal mf As MainForm)
         PM.CallPrivate(mf.Tern1, "OnMouseClick", New MouseEventArgs(MouseButtons.Right, 1, 20, 20, 0))
@@ -307,10 +306,6 @@ Public Class EditorTests
         t.Data = mf.Tern1.Data
         t.TerCommand(625)
         Return t.TerGetTextSel().Replace(vbCrLf, vbLf)
-    End Function
-
-    Friend Shared Function Db() As clsDatabase
-        Return New clsDatabase(Path.Combine(PM.Root, "Staff Handbook.pm"), "ADMIN", "")
     End Function
 #End Region
 End Class
