@@ -38,25 +38,12 @@ Public Class HandbookFileTests
         Dim legacy As String = Path.Combine(PM.Root, "Old.pm"), converted As String = Path.Combine(PM.Root, "Converted.WFP")
         Dim rtf As String = "{\rtf1 Wear your badge.\par }"
         File.WriteAllBytes(legacy, {})
-        Dim conn = New clsDatabase(legacy, "ADMIN", "").Connection
-        conn.Open()
-        Dim cmd = conn.CreateCommand()
-        cmd.CommandText = "CREATE TABLE StatusMap (Status INTEGER)"
-        cmd.ExecuteNonQuery()
-        cmd.CommandText = "CREATE TABLE Procedures (RecordID INTEGER, ChildOf INTEGER, [Procedure] TEXT, [Level] INTEGER, CreatedDate DATETIME, ModifiedDate DATETIME, " &
-            "CreatedBy TEXT, ModifiedBy TEXT, ApprovedBy TEXT, Status INTEGER, Description BLOB, Purpose BLOB, Scope BLOB, Document BLOB)"
-        cmd.ExecuteNonQuery()
-        cmd.CommandText = "INSERT INTO Procedures (RecordID, ChildOf, [Procedure], [Level], Status, Document) VALUES (?, ?, ?, ?, 0, ?)"
+        PM.Rows(legacy, "CREATE TABLE StatusMap (Status INTEGER)")
+        PM.Rows(legacy, "CREATE TABLE Procedures (RecordID INTEGER, ChildOf INTEGER, [Procedure] TEXT, [Level] INTEGER, CreatedDate DATETIME, ModifiedDate DATETIME, " &
+            "CreatedBy TEXT, ModifiedBy TEXT, ApprovedBy TEXT, Status INTEGER, Description BLOB, Purpose BLOB, Scope BLOB, Document BLOB)")
         For Each row As Object() In {New Object() {1, 0, "Old Handbook", 1, DBNull.Value}, New Object() {2, 1, "Staff", 2, DBNull.Value}, New Object() {3, 2, "Badges", 3, Text.Encoding.Unicode.GetBytes(rtf)}}
-            cmd.Parameters.Clear()
-            For Each v As Object In row
-                Dim p = cmd.CreateParameter()
-                p.Value = v
-                cmd.Parameters.Add(p)
-            Next
-            cmd.ExecuteNonQuery()
+            PM.Rows(legacy, "INSERT INTO Procedures (RecordID, ChildOf, [Procedure], [Level], Status, Document) VALUES (?, ?, ?, ?, 0, ?)", row)
         Next
-        conn.Close()
         Dim wizard As Action(Of Form) = Sub(f)
                                             Dim w As PmDbConvWizardForm = DirectCast(f, PmDbConvWizardForm)
                                             w.nextButton.PerformClick()
@@ -74,7 +61,7 @@ Public Class HandbookFileTests
             mf.OpenToolStripMenuItem.PerformClick()
         End Using
         Assert.AreEqual(converted, mf.PMFile.PmFilePath)
-        Dim rows As DataTable = New clsDatabase(converted, "ADMIN", "").ExecuteReader("SELECT t.PolicyName, t.PolicyNo, t.NodeType, p.PolicyName AS Parent, x.Document FROM (PolicyTree t LEFT JOIN PolicyTree p ON t.PNodeID = p.PolicyTreeID) LEFT JOIN PolicyText x ON x.PolicyTreeID = t.PolicyTreeID ORDER BY t.Depth")
+        Dim rows As DataTable = PM.Rows(converted, "SELECT t.PolicyName, t.PolicyNo, t.NodeType, p.PolicyName AS Parent, x.Document FROM (PolicyTree t LEFT JOIN PolicyTree p ON t.PNodeID = p.PolicyTreeID) LEFT JOIN PolicyText x ON x.PolicyTreeID = t.PolicyTreeID ORDER BY t.Depth")
         Assert.AreEqual(3, rows.Rows.Count)
         Assert.AreEqual({"Badges", "PN0001", "Policy", "Staff", rtf}, rows.Rows(2).ItemArray)
         Assert.AreEqual("Old Handbook", rows.Rows(1)("Parent"))
@@ -92,7 +79,7 @@ Public Class HandbookFileTests
             mf.OpenToolStripMenuItem.PerformClick()
             Assert.AreEqual(1, d.Seen.Count, String.Join(" | ", d.Seen))
         End Using
-        Dim employees As DataTable = New clsDatabase(empDb, "ADMIN", "").ExecuteReader("SELECT * FROM EmployeeTree WHERE Email = 'ann@acme.example'")
+        Dim employees As DataTable = PM.Rows(empDb, "SELECT * FROM EmployeeTree WHERE Email = ?", "ann@acme.example")
         Assert.AreEqual(1, employees.Rows.Count)
         Assert.IsFalse(mf.TmpPanel.Visible, "the handbook is open")
     End Sub
@@ -109,7 +96,7 @@ Public Class HandbookFileTests
             Assert.That(d.Seen(1), Does.Contain("is older than the backup copy"))
         End Using
         Assert.AreEqual("old", File.ReadAllText(Path.Combine(folder, "BackUp", Path.GetFileNameWithoutExtension(name) & "_bak.kpd_bak")))
-        Assert.AreEqual(1, New clsDatabase(Path.Combine(folder, name), "ADMIN", "").ExecuteReader("SELECT * FROM EmployeeTree WHERE LastName = 'Smith'").Rows.Count)
+        Assert.AreEqual(1, PM.Rows(Path.Combine(folder, name), "SELECT * FROM EmployeeTree WHERE LastName = ?", "Smith").Rows.Count)
     End Sub
 
     ''' <summary>A7: Exit asks to save the edited policy; Cancel keeps the window, No closes it unsaved.</summary>
@@ -134,7 +121,7 @@ Public Class HandbookFileTests
     Public Sub SaveWritesThePolicyRaisesItsVersionAndLogsIt()
         Dim mf As MainForm = OpenSamplePolicy()
         SaveAnEditWithVersionControl(mf)
-        Dim row As DataRow = New clsDatabase(mf.PMFile.PmFilePath, "ADMIN", "").ExecuteReader("SELECT * FROM PolicyTree WHERE PolicyTreeID = 4").Rows(0)
+        Dim row As DataRow = PM.Rows(mf.PMFile.PmFilePath, "SELECT * FROM PolicyTree WHERE PolicyTreeID = ?", 4).Rows(0)
         Assert.AreEqual("Code of Conduct and Ethics", row("PolicyName"))
         Assert.AreEqual("1.0.0.1", String.Join(".", row("PolicyMajor"), row("PolicyMinor"), row("PolicyBuild"), row("PolicyRevision")))
         Assert.That(PolicyDocument(mf), Does.Contain("3. Keep a copy."))
@@ -170,7 +157,7 @@ Public Class HandbookFileTests
         End Using
         Assert.AreEqual(copy, mf.PMFile.PmFilePath)
         Assert.That(mf.Text, Does.Contain(copy))
-        Assert.AreEqual(6, New clsDatabase(copy, "ADMIN", "").ExecuteReader("SELECT * FROM PolicyTree").Rows.Count)
+        Assert.AreEqual(6, PM.Rows(copy, "SELECT * FROM PolicyTree").Rows.Count)
     End Sub
 
     ''' <summary>L2: the policy log lists the saved versions, and a version shows its text.</summary>
@@ -229,7 +216,7 @@ Public Class HandbookFileTests
     End Sub
 
     Private Function PolicyDocument(ByVal mf As MainForm) As String
-        Return CStr(New clsDatabase(mf.PMFile.PmFilePath, "ADMIN", "").ExecuteReader("SELECT Document FROM PolicyText WHERE PolicyTreeID = 4").Rows(0)(0))
+        Return CStr(PM.Rows(mf.PMFile.PmFilePath, "SELECT Document FROM PolicyText WHERE PolicyTreeID = ?", 4).Rows(0)(0))
     End Function
 
     ' The New/Open dialog's Open tab: "Other Files..." and the file dialog answered with the path.
