@@ -9,25 +9,9 @@ Public Class FrmChangePassword
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         Dim oConn As OleDb.OleDbConnection = Nothing
-        Dim oReader As OleDb.OleDbDataReader = Nothing
-        Dim adminPwd As String = Nothing
 
         Try
-            oConn = oDB.Connection
-            oConn.Open()
-            Dim oComm As OleDb.OleDbCommand = oConn.CreateCommand()
-            oComm.CommandText = "SELECT UserPWD FROM mstUserID WHERE UserID = @UserID"
-            oComm.Parameters.Add("@UserID", OleDb.OleDbType.VarChar).Value = "ADMIN"
-            oReader = oComm.ExecuteReader()
-            ' No ADMIN row leaves adminPwd Nothing, which matches no typed password.
-            If oReader.Read Then
-                If IsDBNull(oReader(0)) Then
-                    adminPwd = String.Empty
-                Else
-                    adminPwd = oReader(0).ToString
-                End If
-            End If
-            oReader.Close()
+            Dim adminPwd As String = frmLogon.ReadAdminPassword(oDB)
 
             If Not String.Equals(adminPwd, txtOldPwd.Text) Then
                 MessageBox.Show("The current password is not correct.", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
@@ -43,7 +27,9 @@ Public Class FrmChangePassword
                 Return
             End If
 
-            oComm.Parameters.Clear()
+            oConn = oDB.Connection
+            oConn.Open()
+            Dim oComm As OleDb.OleDbCommand = oConn.CreateCommand()
             oComm.CommandText = "UPDATE mstUserID SET UserPWD = @UserPWD WHERE UserID = @UserID"
             oComm.Parameters.Add("@UserPWD", OleDb.OleDbType.VarChar).Value = txtNewPwd.Text
             oComm.Parameters.Add("@UserID", OleDb.OleDbType.VarChar).Value = "ADMIN"

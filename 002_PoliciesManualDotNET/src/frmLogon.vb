@@ -6,7 +6,12 @@
 Public Class frmLogon
     Public oDB As clsDatabase
 
-    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
+    ''' <summary>
+    ''' UserPWD of the ADMIN row of mstUserID in oDB: String.Empty where it is NULL, Nothing where
+    ''' there is no ADMIN row. An error reading it is thrown to the caller, the connection closed.
+    ''' FrmChangePassword reads the current password through it too.
+    ''' </summary>
+    Friend Shared Function ReadAdminPassword(ByVal oDB As clsDatabase) As String
         Dim oConn As OleDb.OleDbConnection = Nothing
         Dim oReader As OleDb.OleDbDataReader = Nothing
         Dim adminPwd As String = Nothing
@@ -27,13 +32,22 @@ Public Class frmLogon
                 End If
             End If
             oReader.Close()
-        Catch ex As Exception
-            MessageBox.Show(ex.Message, "Error in btnOK_Click", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
-            Return
         Finally
             If oConn IsNot Nothing AndAlso oConn.State <> ConnectionState.Closed Then
                 oConn.Close()
             End If
+        End Try
+        Return adminPwd
+    End Function
+
+    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
+        Dim adminPwd As String = Nothing
+
+        Try
+            adminPwd = ReadAdminPassword(oDB)
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error in btnOK_Click", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+            Return
         End Try
 
         If String.Equals(adminPwd, txtPassword.Text) Then
