@@ -15,8 +15,7 @@ Partial Public Class MainForm
     ''' points it at this machine (a path from the program's folder).
     ''' </summary>
     Friend Function PDF995SettingsFile() As String
-        Dim setting As System.Configuration.KeyValueConfigurationElement = System.Configuration.ConfigurationManager.OpenExeConfiguration(GetType(MainForm).Assembly.Location).AppSettings.Settings("PDF995SettingsFile")
-        Return Path.Combine(Application.StartupPath, If(setting IsNot Nothing, setting.Value, "C:\pdf995\res\pdf995.ini"))
+        Return Path.Combine(Application.StartupPath, AppSetting("PDF995SettingsFile", "C:\pdf995\res\pdf995.ini"))
     End Function
 
     ''' <summary>

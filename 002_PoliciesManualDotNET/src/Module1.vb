@@ -134,6 +134,16 @@ Module Module1
 #End Region
 
     ''' <summary>
+    ''' The value of the key among the appSettings of this program's .config file, or fixedValue
+    ''' where the key is missing. The file is found from this assembly's path, not from the running
+    ''' process, so the same settings hold wherever PMDotNET's code runs.
+    ''' </summary>
+    Friend Function AppSetting(ByVal key As String, ByVal fixedValue As String) As String
+        Dim setting As System.Configuration.KeyValueConfigurationElement = System.Configuration.ConfigurationManager.OpenExeConfiguration(GetType(Module1).Assembly.Location).AppSettings.Settings(key)
+        Return If(setting IsNot Nothing, setting.Value, fixedValue)
+    End Function
+
+    ''' <summary>
     ''' A second copy brings the running one to the front and ends. Otherwise the main form is
     ''' built first, because the splash reads its activation object, and the splash runs the
     ''' message loop: it shows the main form, and closing the main form closes the splash.

@@ -8,8 +8,8 @@ Imports System.Windows.Forms
 Public Class clsOnlineUpdateClient
     ' The update addresses are the UpdateURL and FileUpdateURL settings of this program's .config
     ' file, which point at this machine; the fixed addresses stand only for a missing setting.
-    Private Shared ReadOnly UpdateURL As String = UpdateSetting("UpdateURL", "http://updates.example/ProductUpdate/Update.asp")
-    Private Shared ReadOnly FileUpdateURL As String = UpdateSetting("FileUpdateURL", "http://updates.example/ProductUpdate/FileUpdates")
+    Private Shared ReadOnly UpdateURL As String = AppSetting("UpdateURL", "http://updates.example/ProductUpdate/Update.asp")
+    Private Shared ReadOnly FileUpdateURL As String = AppSetting("FileUpdateURL", "http://updates.example/ProductUpdate/FileUpdates")
     Public Event endall()
     Private wClient As System.Net.WebClient
     Private t As String
@@ -58,11 +58,6 @@ Public Class clsOnlineUpdateClient
         Process.Start(Path.GetDirectoryName(Application.ExecutablePath) + "\RestarterPM.exe", RestartInst)
         RaiseEvent endall()
     End Sub
-
-    Private Shared Function UpdateSetting(ByVal key As String, ByVal fixedAddress As String) As String
-        Dim setting As System.Configuration.KeyValueConfigurationElement = System.Configuration.ConfigurationManager.OpenExeConfiguration(GetType(clsOnlineUpdateClient).Assembly.Location).AppSettings.Settings(key)
-        Return If(setting IsNot Nothing, setting.Value, fixedAddress)
-    End Function
 
     Private Sub SetUpdateCheckDate()
         Try

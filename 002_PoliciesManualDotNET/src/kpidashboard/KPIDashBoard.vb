@@ -78,8 +78,7 @@ Namespace kpidashboard
             ' first address and any later change of address. The address is the KPIDashboardUrl
             ' setting of this program's .config file, which points at this machine; the fixed
             ' address stands only for a missing setting.
-            Dim setting As System.Configuration.KeyValueConfigurationElement = System.Configuration.ConfigurationManager.OpenExeConfiguration(GetType(KPIDashBoard).Assembly.Location).AppSettings.Settings("KPIDashboardUrl")
-            Me.Url = If(setting IsNot Nothing, setting.Value, "https://www.kpi-service.example/kpidashboard.asmx")
+            Me.Url = AppSetting("KPIDashboardUrl", "https://www.kpi-service.example/kpidashboard.asmx")
             ' Neither the setting's 127.0.0.1 address nor the fixed https one (port 443) names the
             ' host localhost, so IsLocalFileSystemWebService returns False and the Else branch
             ' runs. The first branch is taken only for a localhost address on port 1024 or higher.
