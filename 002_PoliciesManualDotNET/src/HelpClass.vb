@@ -381,7 +381,7 @@ Public Class INIAccess
         ' Keeps only the characters the API reported. A return of 0 (a missing key with an empty
         ' default) gives "". A missing key with a non-empty default returns that default.
         If x > 0 Then INIRead = sPadStr.Substring(0, x) _
-                    Else : INIRead = ""
+                    Else INIRead = ""
     End Function
 
     Public Shadows Function INIRead(ByVal INIPath As String, ByVal SectionName As String, ByVal KeyName As String) As String
