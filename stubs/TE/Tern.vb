@@ -22,21 +22,21 @@ Namespace SubSystems.TE
         Public Event Preprocess(sender As Object, actionType As Integer, actionId As Integer)
         Public Event Action(sender As Object, actionType As Integer, actionId As Integer)
 
-        Private ReadOnly _fmts As New List(Of Fmt)
-        Private ReadOnly _fmtIx As New Dictionary(Of String, Integer)
-        Private ReadOnly _styles As New List(Of TStyle) From {New TStyle With {.Name = "Normal", .F = New Fmt}}
-        Private ReadOnly _pics As New List(Of Pic)
-        Private ReadOnly _lists As New List(Of String()), _listOr As New List(Of Integer), _listNames As New List(Of String)
+        Private ReadOnly _formats As New List(Of Fmt)
+        Private ReadOnly _formatIndexes As New Dictionary(Of String, Integer)
+        Private ReadOnly _styles As New List(Of TStyle) From {New TStyle With {.Name = "Normal", .Format = New Fmt}}
+        Private ReadOnly _pictures As New List(Of Pic)
+        Private ReadOnly _lists As New List(Of String()), _listOverrides As New List(Of Integer), _listNames As New List(Of String)
         Private ReadOnly _messages As New Dictionary(Of Integer, String)
-        Private _body As New TDoc, _hdr As New TDoc, _ftr As New TDoc, _cur As TDoc = _body
-        Private _insFmt As Integer = -1, _editStyle As Integer = -1, _editOld As Fmt
-        Private _colSel As List(Of Integer()), _lastTable, _nextTable As Integer
+        Private _body As New TDoc, _header As New TDoc, _footer As New TDoc, _current As TDoc = _body
+        Private _insertFormat As Integer = -1, _editStyle As Integer = -1, _editStyleBefore As Fmt
+        Private _columnSelection As List(Of Integer()), _lastTable, _nextTable As Integer
         Private _modified, _ignore, _linkDblClick As Boolean, _undoArmed As Boolean = True
         Private _undo As New List(Of TDoc), _redo As New List(Of TDoc)
         Private _zoom As Integer = 100, _outFormat As Integer = 2
         Private _linkStyle As Integer = 1, _linkColor As Color = Color.Blue, _pageBack As Color = Color.Empty
 
-        Private WithEvents _rtb As New RichTextBox With {.Dock = DockStyle.Fill, .BorderStyle = BorderStyle.None, .HideSelection = False,
+        Private WithEvents _textBox As New RichTextBox With {.Dock = DockStyle.Fill, .BorderStyle = BorderStyle.None, .HideSelection = False,
             .DetectUrls = False, .AcceptsTab = True, .AllowDrop = True}
         Private WithEvents _timer As New Timer With {.Interval = 100}
         Private _rendering, _viewDirty, _selDirty As Boolean
@@ -45,9 +45,9 @@ Namespace SubSystems.TE
         Private _preview As FlowLayoutPanel
 
         Public Sub New()
-            _fmts.Add(New Fmt) : _fmtIx(_fmts(0).Key()) = 0
+            _formats.Add(New Fmt) : _formatIndexes(_formats(0).Key()) = 0
             BackColor = SystemColors.Window
-            Controls.Add(_rtb)
+            Controls.Add(_textBox)
         End Sub
 
         Protected Overrides Sub Dispose(disposing As Boolean)
@@ -83,35 +83,35 @@ Namespace SubSystems.TE
 
         Public Property WordWrap As Boolean
             Get
-                Return _rtb.WordWrap
+                Return _textBox.WordWrap
             End Get
             Set(value As Boolean)
-                _rtb.WordWrap = value
+                _textBox.WordWrap = value
             End Set
         End Property
         Public Property HorzScrollBar As Boolean
             Get
-                Return (_rtb.ScrollBars And RichTextBoxScrollBars.Horizontal) <> 0
+                Return (_textBox.ScrollBars And RichTextBoxScrollBars.Horizontal) <> 0
             End Get
             Set(value As Boolean)
-                _rtb.ScrollBars = If(value, _rtb.ScrollBars Or RichTextBoxScrollBars.Horizontal, _rtb.ScrollBars And Not RichTextBoxScrollBars.Horizontal)
+                _textBox.ScrollBars = If(value, _textBox.ScrollBars Or RichTextBoxScrollBars.Horizontal, _textBox.ScrollBars And Not RichTextBoxScrollBars.Horizontal)
             End Set
         End Property
         Public Property VertScrollBar As Boolean
             Get
-                Return (_rtb.ScrollBars And RichTextBoxScrollBars.Vertical) <> 0
+                Return (_textBox.ScrollBars And RichTextBoxScrollBars.Vertical) <> 0
             End Get
             Set(value As Boolean)
-                _rtb.ScrollBars = If(value, _rtb.ScrollBars Or RichTextBoxScrollBars.Vertical, _rtb.ScrollBars And Not RichTextBoxScrollBars.Vertical)
+                _textBox.ScrollBars = If(value, _textBox.ScrollBars Or RichTextBoxScrollBars.Vertical, _textBox.ScrollBars And Not RichTextBoxScrollBars.Vertical)
             End Set
         End Property
         Public Property ReadOnlyMode As Boolean
             Get
-                Return _rtb.ReadOnly
+                Return _textBox.ReadOnly
             End Get
             Set(value As Boolean)
-                _rtb.ReadOnly = value
-                _rtb.BackColor = BackColor
+                _textBox.ReadOnly = value
+                _textBox.BackColor = BackColor
             End Set
         End Property
         ''' <summary>Setting a command number runs it, as TerCommand does.</summary>
@@ -157,7 +157,7 @@ Namespace SubSystems.TE
             If zoom > 0 Then
                 _zoom = Math.Max(10, Math.Min(400, zoom))
                 Try
-                    _rtb.ZoomFactor = _zoom / 100.0F
+                    _textBox.ZoomFactor = _zoom / 100.0F
                 Catch
                 End Try
             End If
@@ -165,7 +165,7 @@ Namespace SubSystems.TE
         End Function
         Public Sub TerSetPageBkColor(c As Color)
             _pageBack = c
-            _rtb.BackColor = c
+            _textBox.BackColor = c
         End Sub
         Public Function TerGetParam(id As Integer) As Integer
             Return If(id = 4, _styles.Count, 0)
@@ -187,13 +187,13 @@ Namespace SubSystems.TE
 #Region "Model plumbing"
         Friend Function Intern(f As Fmt) As Integer
             Dim k = f.Key(), i As Integer
-            If _fmtIx.TryGetValue(k, i) Then Return i
-            _fmts.Add(f) : _fmtIx(k) = _fmts.Count - 1
-            Return _fmts.Count - 1
+            If _formatIndexes.TryGetValue(k, i) Then Return i
+            _formats.Add(f) : _formatIndexes(k) = _formats.Count - 1
+            Return _formats.Count - 1
         End Function
         Friend Function AddPic(p As Pic) As Integer
-            _pics.Add(p)
-            Return _pics.Count
+            _pictures.Add(p)
+            Return _pictures.Count
         End Function
         Friend Function NewTableId() As Integer
             _nextTable += 1
@@ -204,7 +204,7 @@ Namespace SubSystems.TE
             If id >= 0 Then Return id
             Dim s = f.CharOnly()
             s.TakePara(f)
-            _styles.Add(New TStyle With {.Name = name, .F = s})
+            _styles.Add(New TStyle With {.Name = name, .Format = s})
             Return _styles.Count - 1
         End Function
 
@@ -213,20 +213,20 @@ Namespace SubSystems.TE
             Return s.Replace(ChrW(0), "").Replace(vbCrLf, vbLf).Replace(vbCr, vbLf)
         End Function
         Private Function MarkFmt(d As TDoc, line As Integer) As Fmt
-            Return _fmts(d.F(d.MarkAt(line)))
+            Return _formats(d.Formats(d.MarkAt(line)))
         End Function
         ''' <summary>Position of (line, col), col clamped to the line and its line feed.</summary>
         Private Shared Function RC(d As TDoc, line As Integer, col As Integer) As Integer
-            If line >= d.Lines Then Return d.S.Length - 1
+            If line >= d.Lines Then Return d.Text.Length - 1
             Dim s = d.LineStart(line)
             Return s + Math.Max(0, Math.Min(col, d.MarkAt(line) + 1 - s))
         End Function
         ''' <summary>The character format that typed or inserted text takes at the caret.</summary>
         Private Function InsFmt(d As TDoc) As Integer
-            If _insFmt >= 0 AndAlso d Is _cur Then Return _insFmt
-            Dim p = Math.Min(d.Caret, d.S.Length - 1)
-            Dim src = If(p > 0 AndAlso d.S(p - 1) <> LF, d.F(p - 1), d.F(p))
-            Return Intern(_fmts(src).CharOnly())
+            If _insertFormat >= 0 AndAlso d Is _current Then Return _insertFormat
+            Dim p = Math.Min(d.Caret, d.Text.Length - 1)
+            Dim src = If(p > 0 AndAlso d.Text(p - 1) <> LF, d.Formats(p - 1), d.Formats(p))
+            Return Intern(_formats(src).CharOnly())
         End Function
 
         Private Sub BeginEdit(d As TDoc)
@@ -241,23 +241,23 @@ Namespace SubSystems.TE
             If d Is _body Then _viewDirty = True : Kick()
         End Sub
         Private Sub SetSel(d As TDoc, a As Integer, c As Integer)
-            d.Anchor = Math.Max(0, Math.Min(a, d.S.Length - 1)) : d.Caret = Math.Max(0, Math.Min(c, d.S.Length - 1))
-            _insFmt = -1 : _colSel = Nothing
+            d.Anchor = Math.Max(0, Math.Min(a, d.Text.Length - 1)) : d.Caret = Math.Max(0, Math.Min(c, d.Text.Length - 1))
+            _insertFormat = -1 : _columnSelection = Nothing
             If d Is _body Then _selDirty = True : Kick()
         End Sub
 
         Private Sub RawInsert(d As TDoc, p As Integer, s As String, fl As List(Of Integer))
             BeginEdit(d)
-            d.S = d.S.Insert(p, s) : d.F.InsertRange(p, fl)
+            d.Text = d.Text.Insert(p, s) : d.Formats.InsertRange(p, fl)
             If d.Anchor >= p Then d.Anchor += s.Length
             If d.Caret >= p Then d.Caret += s.Length
             Changed(d)
         End Sub
         Private Sub Delete(d As TDoc, a As Integer, n As Integer)
-            n = Math.Min(n, d.S.Length - 1 - a)
+            n = Math.Min(n, d.Text.Length - 1 - a)
             If n <= 0 OrElse a < 0 Then Return
             BeginEdit(d)
-            d.S = d.S.Remove(a, n) : d.F.RemoveRange(a, n)
+            d.Text = d.Text.Remove(a, n) : d.Formats.RemoveRange(a, n)
             d.Anchor = If(d.Anchor >= a + n, d.Anchor - n, Math.Min(d.Anchor, a))
             d.Caret = If(d.Caret >= a + n, d.Caret - n, Math.Min(d.Caret, a))
             Changed(d)
@@ -269,8 +269,8 @@ Namespace SubSystems.TE
             If text.Length = 0 Then Return
             BeginEdit(d)
             Dim cf = InsFmt(d), mk = d.MarkAt(d.LineOf(p))
-            Dim mf = _fmts(d.F(mk)).Clone()
-            mf.TakeChar(_fmts(cf))
+            Dim mf = _formats(d.Formats(mk)).Clone()
+            mf.TakeChar(_formats(cf))
             Dim m1 = Intern(mf), m2 = m1
             If mf.PageBreak OrElse mf.SectBreak Then
                 Dim g = mf.Clone()
@@ -282,9 +282,9 @@ Namespace SubSystems.TE
                 If ch = LF Then fl.Add(If(first, m1, m2)) : first = False Else fl.Add(cf)
             Next
             If Not first Then
-                Dim old = _fmts(d.F(mk)).Clone()
+                Dim old = _formats(d.Formats(mk)).Clone()
                 If m1 <> m2 Then old.PageBreak = False : old.SectBreak = False
-                d.F(mk) = Intern(old)
+                d.Formats(mk) = Intern(old)
             End If
             RawInsert(d, p, text, fl)
         End Sub
@@ -293,46 +293,46 @@ Namespace SubSystems.TE
             Dim cache As New Dictionary(Of Long, Integer)
             BeginEdit(d)
             For Each r In ranges
-                For i = Math.Max(0, r(0)) To Math.Min(r(1), d.S.Length) - 1
-                    Dim mark = d.S(i) = LF, old = d.F(i), nw As Integer
+                For i = Math.Max(0, r(0)) To Math.Min(r(1), d.Text.Length) - 1
+                    Dim mark = d.Text(i) = LF, old = d.Formats(i), nw As Integer
                     Dim key = CLng(old) * 2 + If(mark, 1, 0)
                     If Not cache.TryGetValue(key, nw) Then
-                        Dim c = _fmts(old).Clone()
+                        Dim c = _formats(old).Clone()
                         act(c, mark)
                         nw = Intern(c) : cache(key) = nw
                     End If
-                    d.F(i) = nw
+                    d.Formats(i) = nw
                 Next
             Next
             Changed(d)
         End Sub
         Private Function SelRanges(d As TDoc) As List(Of Integer())
-            If _colSel IsNot Nothing Then Return _colSel
+            If _columnSelection IsNot Nothing Then Return _columnSelection
             Dim res As New List(Of Integer())
-            If d.SelA < d.SelB Then res.Add({d.SelA, d.SelB})
+            If d.SelStart < d.SelEnd Then res.Add({d.SelStart, d.SelEnd})
             Return res
         End Function
         ''' <summary>Character formatting: the style being edited, else the selection, else the insertion format.</summary>
         Private Sub CharOp(act As Action(Of Fmt))
-            If _editStyle >= 0 Then act(_styles(_editStyle).F) : Return
-            Dim d = _cur, rs = SelRanges(d)
+            If _editStyle >= 0 Then act(_styles(_editStyle).Format) : Return
+            Dim d = _current, rs = SelRanges(d)
             If rs.Count = 0 Then
-                Dim f = _fmts(InsFmt(d)).Clone()
+                Dim f = _formats(InsFmt(d)).Clone()
                 act(f)
-                _insFmt = Intern(f)
+                _insertFormat = Intern(f)
             Else
                 ForRanges(d, rs, Sub(f, m) act(f))
             End If
         End Sub
         ''' <summary>Paragraph formatting: the style being edited, else the paragraphs of the selection or caret.</summary>
         Private Sub ParaOp(act As Action(Of Fmt))
-            If _editStyle >= 0 Then act(_styles(_editStyle).F) : Return
-            Dim d = _cur
+            If _editStyle >= 0 Then act(_styles(_editStyle).Format) : Return
+            Dim d = _current
             ForRanges(d, ParaMarks(d), Sub(f, m) If m Then act(f))
         End Sub
         Private Function ParaMarks(d As TDoc) As List(Of Integer())
             Dim res As New List(Of Integer())
-            For Each r In If(_colSel, New List(Of Integer()) From {New Integer() {d.SelA, d.SelB}})
+            For Each r In If(_columnSelection, New List(Of Integer()) From {New Integer() {d.SelStart, d.SelEnd}})
                 For l = d.LineOf(r(0)) To d.LineOf(Math.Max(r(0), r(1) - 1))
                     Dim m = d.MarkAt(l)
                     res.Add({m, m + 1})
@@ -346,9 +346,9 @@ Namespace SubSystems.TE
         ''' <summary>Replaces the document; a new empty one keeps the page margins of the old.</summary>
         Private Sub Load(text As String)
             Dim old = MarkFmt(_body, 0), f0 As New Fmt With {.MarL = old.MarL, .MarR = old.MarR, .MarT = old.MarT, .MarB = old.MarB}
-            _body = New TDoc : _hdr = New TDoc : _ftr = New TDoc : _cur = _body
-            _body.F(0) = Intern(f0)
-            _undo.Clear() : _redo.Clear() : _insFmt = -1 : _colSel = Nothing : _editStyle = -1
+            _body = New TDoc : _header = New TDoc : _footer = New TDoc : _current = _body
+            _body.Formats(0) = Intern(f0)
+            _undo.Clear() : _redo.Clear() : _insertFormat = -1 : _columnSelection = Nothing : _editStyle = -1
             If Not String.IsNullOrEmpty(text) Then
                 InsertRtfBuf(text, 0, 0)
             End If
@@ -359,28 +359,28 @@ Namespace SubSystems.TE
         End Sub
 
         Public Function GetTerBuffer() As String
-            Return WriteRtf(_body, 0, _body.S.Length, True, False)
+            Return WriteRtf(_body, 0, _body.Text.Length, True, False)
         End Function
         Public Function TerGetRtfSel() As String
-            Return WriteRtf(_cur, _cur.SelA, _cur.SelB, False, False)
+            Return WriteRtf(_current, _current.SelStart, _current.SelEnd, False, False)
         End Function
         Public Function TerGetTextSel() As String
-            Return _cur.S.Substring(_cur.SelA, _cur.SelB - _cur.SelA).Replace(vbLf, vbCrLf)
+            Return _current.Text.Substring(_current.SelStart, _current.SelEnd - _current.SelStart).Replace(vbLf, vbCrLf)
         End Function
 
         Public Sub InsertTerText(text As String, Optional repaint As Boolean = True)
-            InsertPlain(_cur, _cur.Caret, text)
-            _cur.Anchor = _cur.Caret
+            InsertPlain(_current, _current.Caret, text)
+            _current.Anchor = _current.Caret
         End Sub
         Public Sub TerInsertText(text As String, Optional line As Integer = -1, Optional col As Integer = -1, Optional repaint As Boolean = True)
-            If line >= 0 Then SetSel(_cur, RC(_cur, line, col), RC(_cur, line, col))
+            If line >= 0 Then SetSel(_current, RC(_current, line, col), RC(_current, line, col))
             InsertTerText(text, repaint)
         End Sub
         ''' <summary>Inserts an RTF (or plain text) buffer at (line, col), at the caret for -1, at the end for -2.</summary>
         Public Sub InsertRtfBuf(buf As String, Optional line As Integer = -1, Optional col As Integer = -1, Optional repaint As Boolean = True)
             If String.IsNullOrEmpty(buf) Then Return
-            Dim d = _cur
-            Dim p = If(line = -1, d.Caret, If(line < -1, d.S.Length - 1, RC(d, line, col)))
+            Dim d = _current
+            Dim p = If(line = -1, d.Caret, If(line < -1, d.Text.Length - 1, RC(d, line, col)))
             If Not IsRtf(buf) Then SetSel(d, p, p) : InsertTerText(buf) : Return
             InsertRtf(d, p, buf, True)
         End Sub
@@ -388,25 +388,25 @@ Namespace SubSystems.TE
         ''' last paragraph runs on into the paragraph at p, which takes that paragraph's format when it was empty.</summary>
         Private Sub InsertRtf(ByVal d As TDoc, ByVal p As Integer, ByVal buf As String, ByVal endsDocument As Boolean)
             Dim r As New Reader(Me, buf)
-            Dim text As String = r.Body.Sb.ToString()
-            Dim formats As List(Of Integer) = r.Body.F
+            Dim text As String = r.Body.Text.ToString()
+            Dim formats As List(Of Integer) = r.Body.Formats
             If endsDocument AndAlso text.EndsWith(LF) Then
                 BeginEdit(d)
-                If d.S(p) = LF AndAlso (p = 0 OrElse d.S(p - 1) = LF) Then d.F(p) = formats(formats.Count - 1)
+                If d.Text(p) = LF AndAlso (p = 0 OrElse d.Text(p - 1) = LF) Then d.Formats(p) = formats(formats.Count - 1)
                 text = text.Remove(text.Length - 1)
                 formats.RemoveAt(formats.Count - 1)
                 Changed(d)
             End If
             If text.Length > 0 Then RawInsert(d, p, text, formats)
             If d Is _body Then
-                If r.Header IsNot Nothing Then _hdr = ToDoc(r.Header)
-                If r.Footer IsNot Nothing Then _ftr = ToDoc(r.Footer)
+                If r.Header IsNot Nothing Then _header = ToDoc(r.Header)
+                If r.Footer IsNot Nothing Then _footer = ToDoc(r.Footer)
             End If
             SetSel(d, p + text.Length, p + text.Length)
         End Sub
         Private Function ToDoc(t As Reader.Target) As TDoc
-            Dim d As New TDoc With {.S = t.Sb.ToString(), .F = t.F}
-            If Not d.S.EndsWith(LF) Then d.S &= LF : d.F.Add(0)
+            Dim d As New TDoc With {.Text = t.Text.ToString(), .Formats = t.Formats}
+            If Not d.Text.EndsWith(LF) Then d.Text &= LF : d.Formats.Add(0)
             Return d
         End Function
 
@@ -444,7 +444,7 @@ Namespace SubSystems.TE
                         For Each n As System.Xml.XmlNode In run.ChildNodes
                             t.Append(If(n.LocalName = "t", n.InnerText, If(n.LocalName = "tab", vbTab, If(n.LocalName = "br", " ", ""))))
                         Next
-                        _insFmt = Intern(f)
+                        _insertFormat = Intern(f)
                         InsertTerText(t.ToString())
                     Next
                     InsertTerText(vbLf)
@@ -471,7 +471,7 @@ Namespace SubSystems.TE
 
         Public Function TerGetWordCount(Optional kind As Integer = 1) As Integer
             Dim n = 0
-            For Each w In _body.S.Split({" "c, vbTab(0), LF, ChrW(160)}, StringSplitOptions.RemoveEmptyEntries)
+            For Each w In _body.Text.Split({" "c, vbTab(0), LF, ChrW(160)}, StringSplitOptions.RemoveEmptyEntries)
                 If w.Any(Function(c) Char.IsLetterOrDigit(c)) Then n += 1
             Next
             Return n
@@ -480,25 +480,25 @@ Namespace SubSystems.TE
         ''' <summary>Searches (flags: 1 whole word, 2 match case, &amp;H10 backward, &amp;H20 in the selection) and
         ''' returns the position or -1; with flag 4 replaces the text at [start, end] and returns 1 when it did.</summary>
         Public Function TerSearchReplace2(search As String, replace As String, flags As Integer, start As Integer, [end] As Integer) As Integer
-            Dim d = _cur, n = If(search, "").Length
+            Dim d = _current, n = If(search, "").Length
             If n = 0 Then Return -1
             Dim cmp = If((flags And 2) <> 0, StringComparison.Ordinal, StringComparison.OrdinalIgnoreCase)
             Dim match = Function(i As Integer) As Boolean
-                            If i < 0 OrElse i + n > d.S.Length - 1 OrElse String.Compare(d.S, i, search, 0, n, cmp) <> 0 Then Return False
+                            If i < 0 OrElse i + n > d.Text.Length - 1 OrElse String.Compare(d.Text, i, search, 0, n, cmp) <> 0 Then Return False
                             If (flags And 1) = 0 Then Return True
-                            Return (i = 0 OrElse Not Char.IsLetterOrDigit(d.S(i - 1))) AndAlso (i + n >= d.S.Length OrElse Not Char.IsLetterOrDigit(d.S(i + n)))
+                            Return (i = 0 OrElse Not Char.IsLetterOrDigit(d.Text(i - 1))) AndAlso (i + n >= d.Text.Length OrElse Not Char.IsLetterOrDigit(d.Text(i + n)))
                         End Function
             If (flags And 4) <> 0 Then
                 If [end] - start + 1 <> n OrElse Not match(start) Then Return 0
                 SetSel(d, start, start)
-                _insFmt = Intern(_fmts(d.F(start)).CharOnly())
+                _insertFormat = Intern(_formats(d.Formats(start)).CharOnly())
                 Delete(d, start, n)
                 InsertPlain(d, start, replace)
-                _insFmt = -1
+                _insertFormat = -1
                 Return 1
             End If
-            Dim lo = 0, hi = d.S.Length - 1
-            If (flags And &H20) <> 0 AndAlso d.SelA < d.SelB Then lo = d.SelA : hi = d.SelB
+            Dim lo = 0, hi = d.Text.Length - 1
+            If (flags And &H20) <> 0 AndAlso d.SelStart < d.SelEnd Then lo = d.SelStart : hi = d.SelEnd
             If (flags And &H10) <> 0 Then
                 For i = If(start > 0, Math.Min(start - 1, hi - n), hi - n) To lo Step -1
                     If match(i) Then Return i
@@ -514,66 +514,66 @@ Namespace SubSystems.TE
 
 #Region "Cursor and selection"
         Public Sub SetTerCursorPos(Optional line As Integer = -1, Optional col As Integer = 0, Optional repaint As Boolean = True)
-            Dim p = If(line < 0, _cur.S.Length - 1, RC(_cur, line, col))
-            SetSel(_cur, p, p)
+            Dim p = If(line < 0, _current.Text.Length - 1, RC(_current, line, col))
+            SetSel(_current, p, p)
         End Sub
         Public Sub GetTerCursorPos(ByRef line As Integer, ByRef col As Integer)
-            line = _cur.LineOf(_cur.Caret)
-            col = _cur.Caret - _cur.Starts(line)
+            line = _current.LineOf(_current.Caret)
+            col = _current.Caret - _current.Starts(line)
         End Sub
         Public Function TerGetCaretPos() As Integer
-            Return _cur.Caret
+            Return _current.Caret
         End Function
         Public Function TerRowColToAbs(line As Integer, col As Integer) As Integer
-            If line >= _cur.Lines Then Return _cur.S.Length
-            Return _cur.LineStart(line) + Math.Max(0, col)
+            If line >= _current.Lines Then Return _current.Text.Length
+            Return _current.LineStart(line) + Math.Max(0, col)
         End Function
         Public Sub TerAbsToRowCol(pos As Integer, ByRef line As Integer, ByRef col As Integer)
-            pos = Math.Max(0, Math.Min(pos, _cur.S.Length))
-            line = _cur.LineOf(Math.Min(pos, _cur.S.Length - 1))
-            col = pos - _cur.Starts(line)
+            pos = Math.Max(0, Math.Min(pos, _current.Text.Length))
+            line = _current.LineOf(Math.Min(pos, _current.Text.Length - 1))
+            col = pos - _current.Starts(line)
         End Sub
         ''' <summary>Length of the line with its paragraph mark; text gets the line, the mark as a carriage return.</summary>
         Public Function TerGetLine(line As Integer, ByRef text As String, ByRef widths As Integer()) As Integer
-            If line < 0 OrElse line >= _cur.Lines Then text = "" : widths = New Integer() {} : Return 0
-            Dim s = _cur.Starts(line), m = _cur.MarkAt(line)
-            text = _cur.S.Substring(s, m - s) & vbCr
+            If line < 0 OrElse line >= _current.Lines Then text = "" : widths = New Integer() {} : Return 0
+            Dim s = _current.Starts(line), m = _current.MarkAt(line)
+            text = _current.Text.Substring(s, m - s) & vbCr
             widths = New Integer(m - s) {}
             Return m - s + 1
         End Function
         Public Sub SelectTerText(line1 As Integer, col1 As Integer, line2 As Integer, col2 As Integer, Optional repaint As Boolean = True)
-            SetSel(_cur, RC(_cur, line1, col1), RC(_cur, line2, col2))
+            SetSel(_current, RC(_current, line1, col1), RC(_current, line2, col2))
         End Sub
         Public Sub DeselectTerText(Optional repaint As Boolean = True)
-            SetSel(_cur, _cur.Caret, _cur.Caret)
+            SetSel(_current, _current.Caret, _current.Caret)
         End Sub
         Public Sub TerSelectParaText(Optional repaint As Boolean = True)
-            Dim l = _cur.LineOf(_cur.Caret)
-            SetSel(_cur, _cur.Starts(l), _cur.MarkAt(l))
+            Dim l = _current.LineOf(_current.Caret)
+            SetSel(_current, _current.Starts(l), _current.MarkAt(l))
         End Sub
         Public Sub TerGetSelection(ByRef line1 As Integer, ByRef col1 As Integer, ByRef line2 As Integer, ByRef col2 As Integer)
-            TerAbsToRowCol(_cur.Anchor, line1, col1)
-            TerAbsToRowCol(_cur.Caret, line2, col2)
+            TerAbsToRowCol(_current.Anchor, line1, col1)
+            TerAbsToRowCol(_current.Caret, line2, col2)
         End Sub
         ''' <summary>Window position of (line, col): from the view when it is shown, else estimated.</summary>
         Public Sub TerTextPosToPix(kind As Integer, line As Integer, col As Integer, ByRef x As Integer, ByRef y As Integer)
-            Dim p = RC(_cur, line, col)
-            If IsHandleCreated AndAlso Not _viewDirty AndAlso _cur Is _body Then
-                Dim pt = _rtb.GetPositionFromCharIndex(Math.Min(p, _rtb.TextLength))
+            Dim p = RC(_current, line, col)
+            If IsHandleCreated AndAlso Not _viewDirty AndAlso _current Is _body Then
+                Dim pt = _textBox.GetPositionFromCharIndex(Math.Min(p, _textBox.TextLength))
                 x = pt.X : y = pt.Y
             Else
-                x = (p - _cur.LineStart(line)) * 7 : y = Math.Max(0, line) * 16
+                x = (p - _current.LineStart(line)) * 7 : y = Math.Max(0, line) * 16
             End If
         End Sub
         ''' <summary>Finds, from (line, col) on, the next run within a line whose characters have all the style bits.</summary>
         Public Function TerLocateStyle(bits As Integer, ByRef line As Integer, ByRef col As Integer, ByRef length As Integer) As Boolean
-            Dim d = _cur, i = TerRowColToAbs(line, col)
-            While i < d.S.Length AndAlso (d.S(i) = LF OrElse (_fmts(d.F(i)).Bits And bits) <> bits)
+            Dim d = _current, i = TerRowColToAbs(line, col)
+            While i < d.Text.Length AndAlso (d.Text(i) = LF OrElse (_formats(d.Formats(i)).Bits And bits) <> bits)
                 i += 1
             End While
-            If i >= d.S.Length Then Return False
+            If i >= d.Text.Length Then Return False
             Dim j = i
-            While j < d.S.Length AndAlso d.S(j) <> LF AndAlso (_fmts(d.F(j)).Bits And bits) = bits
+            While j < d.Text.Length AndAlso d.Text(j) <> LF AndAlso (_formats(d.Formats(j)).Bits And bits) = bits
                 j += 1
             End While
             TerAbsToRowCol(i, line, col)
@@ -583,7 +583,7 @@ Namespace SubSystems.TE
 
         Public Sub GetTerFields(ByRef f As tc.StrTerField)
             GetTerCursorPos(f.CurLine, f.CurCol)
-            f.TotalLines = _cur.Lines
+            f.TotalLines = _current.Lines
             f.TotalPages = PageStarts().Count
             f.LinkStyle = _linkStyle : f.LinkColor = _linkColor : f.LinkDblClick = _linkDblClick
         End Sub
@@ -608,14 +608,14 @@ Namespace SubSystems.TE
             CharOp(Sub(f) f.Fore = c)
         End Sub
         Public Function TerGetEffectiveFont() As Integer
-            Return InsFmt(_cur)
+            Return InsFmt(_current)
         End Function
         Public Sub GetFontInfo(fontId As Integer, ByRef typeFace As String, ByRef size As Integer, ByRef style As Integer)
-            Dim f = _fmts(Math.Max(0, Math.Min(fontId, _fmts.Count - 1)))
+            Dim f = _formats(Math.Max(0, Math.Min(fontId, _formats.Count - 1)))
             typeFace = f.Font : size = CInt(f.Size) : style = f.Bits And 15
         End Sub
         Public Sub TerGetTextColor(fontId As Integer, ByRef fore As Color, ByRef back As Color)
-            Dim f = _fmts(Math.Max(0, Math.Min(fontId, _fmts.Count - 1)))
+            Dim f = _formats(Math.Max(0, Math.Min(fontId, _formats.Count - 1)))
             fore = If(f.Fore.IsEmpty, Color.Black, f.Fore) : back = If(f.Back.IsEmpty, Color.White, f.Back)
         End Sub
 
@@ -636,7 +636,7 @@ Namespace SubSystems.TE
                                         ByRef tabId As Integer, ByRef styleId As Integer, ByRef cellId As Integer, ByRef parentCellId As Integer,
                                         ByRef shading As Integer, ByRef spaceBefore As Integer, ByRef spaceAfter As Integer, ByRef spaceBetween As Integer,
                                         ByRef flags As Integer, ByRef frameId As Integer, ByRef backColor As Color, ByRef lineSpacing As Integer) As Boolean
-            Dim f = MarkFmt(_cur, line)
+            Dim f = MarkFmt(_current, line)
             leftIndent = f.LeftInd : rightIndent = f.RightInd : firstIndent = f.FirstInd : tabId = 0 : styleId = f.Style
             cellId = f.Table : parentCellId = 0 : shading = 0 : spaceBefore = f.SpBefore : spaceAfter = f.SpAfter
             spaceBetween = f.SpBetween : flags = {1024, 1, 2, 2048}(Math.Max(0, Math.Min(f.Align, 3))) : frameId = 0
@@ -656,7 +656,7 @@ Namespace SubSystems.TE
         End Sub
         Public Sub TerGetBulletInfo(kind As Integer, line As Integer, ByRef isBullet As Boolean, ByRef start As Integer, ByRef listId As Integer,
                                     ByRef symbol As Integer, ByRef attrib As Integer)
-            Dim f = MarkFmt(_cur, line)
+            Dim f = MarkFmt(_current, line)
             isBullet = f.Bullet = 1 : start = If(f.Bullet = 2 OrElse f.List > 0, 1, 0)
             listId = f.List : symbol = If(f.Bullet = 1, 183, 0) : attrib = 0
         End Sub
@@ -674,8 +674,8 @@ Namespace SubSystems.TE
             If listId > 0 AndAlso listId <= _lists.Count AndAlso level >= 0 AndAlso level <= 8 Then _lists(listId - 1)(level) = template
         End Sub
         Public Function TerEditListOr(begin As Boolean, id As Integer, p3 As Boolean, listId As Integer, p5 As Boolean, p6 As Integer) As Integer
-            _listOr.Add(listId)
-            Return _listOr.Count
+            _listOverrides.Add(listId)
+            Return _listOverrides.Count
         End Function
         Public Sub TerSetParaList(p1 As Boolean, p2 As Integer, listOrId As Integer, level As Integer, Optional repaint As Boolean = True)
             ParaOp(Sub(f)
@@ -698,16 +698,16 @@ Namespace SubSystems.TE
             If begin Then
                 If id < 0 Then
                     If Not create Then Return -1
-                    Dim f = _fmts(InsFmt(_cur)).CharOnly()
-                    f.TakePara(MarkFmt(_cur, _cur.LineOf(_cur.Caret)))
-                    _styles.Add(New TStyle With {.Name = name, .F = f})
+                    Dim f = _formats(InsFmt(_current)).CharOnly()
+                    f.TakePara(MarkFmt(_current, _current.LineOf(_current.Caret)))
+                    _styles.Add(New TStyle With {.Name = name, .Format = f})
                     id = _styles.Count - 1
                 End If
-                _editStyle = id : _editOld = _styles(id).F.Clone()
+                _editStyle = id : _editStyleBefore = _styles(id).Format.Clone()
             ElseIf _editStyle >= 0 Then
-                Dim sid = _editStyle, o = _editOld, n = _styles(sid).F
+                Dim sid = _editStyle, o = _editStyleBefore, n = _styles(sid).Format
                 _editStyle = -1
-                For Each d In {_body, _hdr, _ftr}
+                For Each d In {_body, _header, _footer}
                     Dim rs As New List(Of Integer())
                     For l = 0 To d.Lines - 1
                         If MarkFmt(d, l).Style = sid Then rs.Add({d.Starts(l), d.MarkAt(l) + 1})
@@ -726,7 +726,7 @@ Namespace SubSystems.TE
         ''' <summary>Gives the paragraphs of the selection or caret the style: its paragraph and character formats.</summary>
         Public Sub TerSelectParaStyle(id As Integer, Optional repaint As Boolean = True)
             If id < 0 OrElse id >= _styles.Count Then Return
-            Dim s = _styles(id).F, d = _cur, rs As New List(Of Integer())
+            Dim s = _styles(id).Format, d = _current, rs As New List(Of Integer())
             For Each r In ParaMarks(d)
                 Dim l = d.LineOf(r(0))
                 rs.Add({d.Starts(l), r(1)})
@@ -747,7 +747,7 @@ Namespace SubSystems.TE
         End Sub
         ''' <summary>The paragraph at the caret (split off when the caret is inside a line) starts a new page or section.</summary>
         Private Sub Break(sect As Boolean)
-            Dim d = _cur
+            Dim d = _current
             If d.Caret <> d.Starts(d.LineOf(d.Caret)) Then InsertTerText(vbLf)
             Dim l = d.LineOf(d.Caret), sf = MarkFmt(d, SectionStart(d, l))
             ForRanges(d, {New Integer() {d.MarkAt(l), d.MarkAt(l) + 1}}, Sub(f, m)
@@ -840,15 +840,15 @@ Namespace SubSystems.TE
             width = If(land, 15840, 12240) : orient = If(land, 1, 0)
         End Sub
         Public Sub TerPosPage(page As Integer)
-            _cur = _body
+            _current = _body
             Dim p = _body.LineStart(TerGetPageFirstLine(page))
             SetSel(_body, p, p)
         End Sub
         ''' <summary>Moves editing into the header (isHeader) or footer, at its start (pos 0) or end; command 677 returns.</summary>
         Public Sub TerPosHdrFtr(sect As Integer, isHeader As Boolean, pos As Integer, Optional repaint As Boolean = True)
-            _cur = If(isHeader, _hdr, _ftr)
-            Dim p = If(pos = 0, 0, _cur.S.Length - 1)
-            SetSel(_cur, p, p)
+            _current = If(isHeader, _header, _footer)
+            Dim p = If(pos = 0, 0, _current.Text.Length - 1)
+            SetSel(_current, p, p)
         End Sub
         Public Sub TerPosHdrFtrEx(sect As Integer, kind As Char, pos As Integer, Optional repaint As Boolean = True)
             TerPosHdrFtr(sect, kind = ChrW(17), pos, repaint)

@@ -47,8 +47,8 @@ Namespace SubSystems.TE
 
     Friend Class TDoc
         Public Const LF As Char = ChrW(10)
-        Public S As String = LF
-        Public F As New List(Of Integer) From {0}
+        Public Text As String = LF
+        Public Formats As New List(Of Integer) From {0}
         Public Anchor, Caret As Integer
         Private _st As List(Of Integer)
 
@@ -60,10 +60,10 @@ Namespace SubSystems.TE
             Get
                 If _st Is Nothing Then
                     _st = New List(Of Integer) From {0}
-                    Dim i = S.IndexOf(LF)
-                    While i >= 0 AndAlso i < S.Length - 1
+                    Dim i = Text.IndexOf(LF)
+                    While i >= 0 AndAlso i < Text.Length - 1
                         _st.Add(i + 1)
-                        i = S.IndexOf(LF, i + 1)
+                        i = Text.IndexOf(LF, i + 1)
                     End While
                 End If
                 Return _st
@@ -84,17 +84,17 @@ Namespace SubSystems.TE
         ''' <summary>Position of the line feed that ends line l.</summary>
         Function MarkAt(l As Integer) As Integer
             l = Math.Max(0, Math.Min(l, Lines - 1))
-            Return If(l + 1 < Lines, Starts(l + 1) - 1, S.Length - 1)
+            Return If(l + 1 < Lines, Starts(l + 1) - 1, Text.Length - 1)
         End Function
         Function Snapshot() As TDoc
-            Return New TDoc With {.S = S, .F = New List(Of Integer)(F), .Anchor = Anchor, .Caret = Caret}
+            Return New TDoc With {.Text = Text, .Formats = New List(Of Integer)(Formats), .Anchor = Anchor, .Caret = Caret}
         End Function
-        ReadOnly Property SelA As Integer
+        ReadOnly Property SelStart As Integer
             Get
                 Return Math.Min(Anchor, Caret)
             End Get
         End Property
-        ReadOnly Property SelB As Integer
+        ReadOnly Property SelEnd As Integer
             Get
                 Return Math.Max(Anchor, Caret)
             End Get
@@ -102,11 +102,11 @@ Namespace SubSystems.TE
     End Class
 
     Friend Class TStyle
-        Public Name As String, F As Fmt
+        Public Name As String, Format As Fmt
     End Class
 
     Friend Class Pic
-        Public Data As Byte(), Kind As String, W, H As Integer ' Kind: png, jpeg, emf, wmf; W and H in twips
+        Public Data As Byte(), Kind As String, Width, Height As Integer ' Kind: png, jpeg, emf, wmf; Width and Height in twips
         Private _img As Image
         Function Img() As Image
             If _img Is Nothing Then

@@ -4,11 +4,11 @@ Namespace SubSystems.TE
     Partial Public Class Tern
 #Region "Tables"
         Public Sub TerCreateTable(rows As Integer, cols As Integer, Optional repaint As Boolean = True)
-            Dim d = _cur
+            Dim d = _current
             If rows <= 0 OrElse cols <= 0 Then Return
             If d.Caret <> d.Starts(d.LineOf(d.Caret)) Then InsertTerText(vbLf)
             Dim p = d.Caret, id = NewTableId(), mf = MarkFmt(d, d.LineOf(p)).Clone(), fl As New List(Of Integer)
-            mf.TakeChar(_fmts(InsFmt(d)))
+            mf.TakeChar(_formats(InsFmt(d)))
             mf.PageBreak = False : mf.SectBreak = False
             For r = 0 To rows - 1
                 For c = 0 To cols - 1
@@ -34,7 +34,7 @@ Namespace SubSystems.TE
         End Function
         ''' <summary>Moves to the start of cell (row, col) of the table on line table, or of the current table for -1.</summary>
         Public Sub TerPosTable(table As Integer, row As Integer, col As Integer, pos As Integer, Optional repaint As Boolean = True)
-            Dim d = _cur, id = If(table >= 0 AndAlso table < d.Lines, MarkFmt(d, table).Table, 0)
+            Dim d = _current, id = If(table >= 0 AndAlso table < d.Lines, MarkFmt(d, table).Table, 0)
             If id = 0 Then id = CurTable(d)
             For Each l In TableLines(d, id)
                 Dim f = MarkFmt(d, l)
@@ -46,29 +46,29 @@ Namespace SubSystems.TE
             Next
         End Sub
         Public Sub TerGetTablePos(ByRef line As Integer, ByRef rowAlign As Integer, ByRef rowHeight As Integer)
-            Dim ls = TableLines(_cur, CurTable(_cur))
+            Dim ls = TableLines(_current, CurTable(_current))
             line = If(ls.Count > 0, ls(0), -1) : rowAlign = 0 : rowHeight = 0
         End Sub
         Public Sub TerSelectTable(table As Integer, Optional repaint As Boolean = True)
-            Dim ls = TableLines(_cur, CurTable(_cur))
-            If ls.Count > 0 Then SetSel(_cur, _cur.Starts(ls(0)), _cur.MarkAt(ls(ls.Count - 1)) + 1)
+            Dim ls = TableLines(_current, CurTable(_current))
+            If ls.Count > 0 Then SetSel(_current, _current.Starts(ls(0)), _current.MarkAt(ls(ls.Count - 1)) + 1)
         End Sub
         Public Sub TerSelectCellText(Optional repaint As Boolean = True)
-            Dim d = _cur, f = MarkFmt(d, d.LineOf(d.Caret))
+            Dim d = _current, f = MarkFmt(d, d.LineOf(d.Caret))
             If f.Table = 0 Then Return
             Dim cell = TableLines(d, f.Table).FindAll(Function(l) MarkFmt(d, l).Row = f.Row AndAlso MarkFmt(d, l).Col = f.Col)
             SetSel(d, d.Starts(cell(0)), d.MarkAt(cell(cell.Count - 1)))
         End Sub
         ''' <summary>Selects the column of cells under the caret; formats then apply to every cell of it.</summary>
         Public Sub TerSelectCol(Optional repaint As Boolean = True)
-            Dim d = _cur, f = MarkFmt(d, d.LineOf(d.Caret))
+            Dim d = _current, f = MarkFmt(d, d.LineOf(d.Caret))
             If f.Table = 0 Then Return
             Dim rs As New List(Of Integer())
             For Each l In TableLines(d, f.Table)
                 If MarkFmt(d, l).Col = f.Col Then rs.Add({d.Starts(l), d.MarkAt(l) + 1})
             Next
             SetSel(d, rs(0)(0), rs(0)(1))
-            _colSel = rs
+            _columnSelection = rs
         End Sub
         Public Sub TerCellBorder2(cells As Integer, left As Integer, top As Integer, right As Integer, bottom As Integer, p6 As Boolean, Optional repaint As Boolean = True)
             Dim w = Math.Max(Math.Max(left, top), Math.Max(right, bottom))
@@ -78,86 +78,86 @@ Namespace SubSystems.TE
             ParaOp(Sub(f) If f.Table <> 0 Then f.CellWidth = width)
         End Sub
         Public Sub TerPosAfterTable(Optional p1 As Boolean = True, Optional p2 As Boolean = True)
-            Dim ls = TableLines(_cur, CurTable(_cur))
+            Dim ls = TableLines(_current, CurTable(_current))
             If ls.Count = 0 Then Return
-            Dim p = Math.Min(_cur.MarkAt(ls(ls.Count - 1)) + 1, _cur.S.Length - 1)
-            SetSel(_cur, p, p)
+            Dim p = Math.Min(_current.MarkAt(ls(ls.Count - 1)) + 1, _current.Text.Length - 1)
+            SetSel(_current, p, p)
         End Sub
 #End Region
 
 #Region "Fields and links"
         ''' <summary>The run around the caret whose characters share a non-empty key (a link or field).</summary>
         Private Function RunAt(d As TDoc, key As Func(Of Fmt, String), ByRef a As Integer, ByRef b As Integer) As String
-            Dim p = Math.Min(d.Caret, d.S.Length - 1)
-            If key(_fmts(d.F(p))) Is Nothing AndAlso p > 0 Then p -= 1
-            Dim k = key(_fmts(d.F(p)))
+            Dim p = Math.Min(d.Caret, d.Text.Length - 1)
+            If key(_formats(d.Formats(p))) Is Nothing AndAlso p > 0 Then p -= 1
+            Dim k = key(_formats(d.Formats(p)))
             If k Is Nothing Then Return Nothing
             a = p : b = p
-            While a > 0 AndAlso key(_fmts(d.F(a - 1))) = k
+            While a > 0 AndAlso key(_formats(d.Formats(a - 1))) = k
                 a -= 1
             End While
-            While b < d.S.Length AndAlso key(_fmts(d.F(b))) = k
+            While b < d.Text.Length AndAlso key(_formats(d.Formats(b))) = k
                 b += 1
             End While
             Return k
         End Function
         ''' <summary>Replaces [a, b) with text in the format of its first character, less the field or link when drop.</summary>
         Private Sub ReplaceRun(d As TDoc, a As Integer, b As Integer, text As String, drop As Boolean)
-            Dim f = _fmts(d.F(a)).CharOnly(Not drop)
+            Dim f = _formats(d.Formats(a)).CharOnly(Not drop)
             SetSel(d, a, a)
             Delete(d, a, b - a)
-            _insFmt = Intern(f)
+            _insertFormat = Intern(f)
             InsertPlain(d, a, text)
-            _insFmt = -1
+            _insertFormat = -1
             d.Anchor = d.Caret
         End Sub
         ''' <summary>Inserts text with a special format; typing then goes on in the format from before.</summary>
         Private Sub InsertSpecial(text As String, act As Action(Of Fmt))
-            Dim keep = InsFmt(_cur), f = _fmts(keep).Clone()
+            Dim keep = InsFmt(_current), f = _formats(keep).Clone()
             act(f)
-            _insFmt = Intern(f)
+            _insertFormat = Intern(f)
             InsertTerText(text)
-            _insFmt = keep
+            _insertFormat = keep
         End Sub
 
         Public Sub TerInsertField(name As String, text As String, Optional repaint As Boolean = True)
             InsertSpecial(If(String.IsNullOrEmpty(text), name, text), Sub(f) f.Field = name)
         End Sub
         Public Function TerLocateField(kind As Integer, name As String, p3 As Boolean, p4 As Boolean) As Boolean
-            Dim i = _cur.F.FindIndex(Function(x) _fmts(x).Field = name)
-            If i >= 0 Then SetSel(_cur, i, i)
+            Dim i = _current.Formats.FindIndex(Function(x) _formats(x).Field = name)
+            If i >= 0 Then SetSel(_current, i, i)
             Return i >= 0
         End Function
         ''' <summary>Position and text of the field at the caret.</summary>
         Public Function TerGetField(ByRef line As Integer, ByRef col As Integer, kind As Integer, ByRef data As String) As Boolean
             Dim a, b As Integer
-            If RunAt(_cur, Function(f) f.Field, a, b) Is Nothing Then Return False
+            If RunAt(_current, Function(f) f.Field, a, b) Is Nothing Then Return False
             TerAbsToRowCol(a, line, col)
-            data = _cur.S.Substring(a, b - a)
+            data = _current.Text.Substring(a, b - a)
             Return True
         End Function
         Public Sub TerDeleteField(Optional repaint As Boolean = True)
             Dim a, b As Integer
-            If RunAt(_cur, Function(f) f.Field, a, b) IsNot Nothing Then Delete(_cur, a, b - a)
+            If RunAt(_current, Function(f) f.Field, a, b) IsNot Nothing Then Delete(_current, a, b - a)
         End Sub
         ''' <summary>Raises MergeData for each merge field; a field the handler answers becomes its text.</summary>
         Public Sub TerMergeFields(names As String, data As String, Optional repaint As Boolean = True)
-            For Each d In {_body, _hdr, _ftr}
-                Dim i = d.S.Length - 1
+            For Each d In {_body, _header, _footer}
+                Dim i = d.Text.Length - 1
                 While i >= 0
-                    Dim fl = _fmts(d.F(i)).Field
+                    Dim fl = _formats(d.Formats(i)).Field
                     If fl IsNot Nothing AndAlso fl.StartsWith("MERGEFIELD ") Then
                         Dim a = i
-                        While a > 0 AndAlso _fmts(d.F(a - 1)).Field = fl
+                        While a > 0 AndAlso _formats(d.Formats(a - 1)).Field = fl
                             a -= 1
                         End While
                         Dim value As String = Nothing
                         RaiseEvent MergeData(Me, fl.Substring(11), value)
                         If value IsNot Nothing Then
-                            Dim cur = _cur, anchor = d.Anchor, caret = d.Caret
-                            _cur = d
+                            Dim cur = _current, anchor = d.Anchor, caret = d.Caret
+                            _current = d
                             ReplaceRun(d, a, i + 1, value, True)
-                            _cur = cur : d.Anchor = Math.Min(anchor, d.S.Length - 1) : d.Caret = Math.Min(caret, d.S.Length - 1)
+                            _current = cur : d.Anchor = Math.Min(anchor, d.Text.Length - 1) : d.Caret = Math.Min(caret, d.Text.Length - 1)
                         End If
                         i = a
                     End If
@@ -176,18 +176,18 @@ Namespace SubSystems.TE
         End Function
         Public Function TerGetHypertextEx(ByRef text As String, ByRef code As String, p3 As Boolean) As Boolean
             Dim a, b As Integer
-            code = RunAt(_cur, Function(f) f.Link, a, b)
+            code = RunAt(_current, Function(f) f.Link, a, b)
             If code Is Nothing Then code = "" : Return False
-            text = _cur.S.Substring(a, b - a)
+            text = _current.Text.Substring(a, b - a)
             Return True
         End Function
         Public Sub TerUpdateHyperlinkCode(code As String)
             Dim a, b As Integer
-            If RunAt(_cur, Function(f) f.Link, a, b) IsNot Nothing Then ForRanges(_cur, {New Integer() {a, b}}, Sub(f, m) f.Link = code)
+            If RunAt(_current, Function(f) f.Link, a, b) IsNot Nothing Then ForRanges(_current, {New Integer() {a, b}}, Sub(f, m) f.Link = code)
         End Sub
         Public Sub TerUpdateHyperlinkText(text As String, Optional repaint As Boolean = True)
             Dim a, b As Integer
-            If RunAt(_cur, Function(f) f.Link, a, b) IsNot Nothing AndAlso Not String.IsNullOrEmpty(text) Then ReplaceRun(_cur, a, b, text, False)
+            If RunAt(_current, Function(f) f.Link, a, b) IsNot Nothing AndAlso Not String.IsNullOrEmpty(text) Then ReplaceRun(_current, a, b, text, False)
         End Sub
 #End Region
 
@@ -209,7 +209,7 @@ Namespace SubSystems.TE
                 bytes = ms.ToArray() : kind = "png"
             End If
             Dim dpiX = If(img.HorizontalResolution > 1, img.HorizontalResolution, 96), dpiY = If(img.VerticalResolution > 1, img.VerticalResolution, 96)
-            Dim n = AddPic(New Pic With {.Data = bytes, .Kind = kind, .W = CInt(img.Width * 1440 / dpiX), .H = CInt(img.Height * 1440 / dpiY)})
+            Dim n = AddPic(New Pic With {.Data = bytes, .Kind = kind, .Width = CInt(img.Width * 1440 / dpiX), .Height = CInt(img.Height * 1440 / dpiY)})
             InsertSpecial(ChrW(&HFFFC), Sub(f) f.Pict = n)
         End Sub
 
@@ -219,14 +219,14 @@ Namespace SubSystems.TE
             Dim d = _body, items As New List(Of Tuple(Of Integer, String, Integer))
             For Each l As Integer In HeadingLines()
                 Dim lv As Integer = Integer.Parse(StyleName(l).Substring(8))
-                items.Add(Tuple.Create(lv, d.S.Substring(d.Starts(l), d.MarkAt(l) - d.Starts(l)).Trim(), TerPageFromLine(l) + 1))
+                items.Add(Tuple.Create(lv, d.Text.Substring(d.Starts(l), d.MarkAt(l) - d.Starts(l)).Trim(), TerPageFromLine(l) + 1))
             Next
-            _cur = _body
+            _current = _body
             For Each it In items
                 Dim id = TerGetStyleId("toc " & it.Item1)
                 If id < 0 Then
                     Dim f As New Fmt With {.LeftInd = (it.Item1 - 1) * 220}
-                    _styles.Add(New TStyle With {.Name = "toc " & it.Item1, .F = f})
+                    _styles.Add(New TStyle With {.Name = "toc " & it.Item1, .Format = f})
                     id = _styles.Count - 1
                 End If
                 Dim p = d.Caret
@@ -253,7 +253,7 @@ Namespace SubSystems.TE
                 Dim level As Integer
                 Dim name As String = StyleName(l)
                 If name.StartsWith("heading ", StringComparison.OrdinalIgnoreCase) AndAlso Integer.TryParse(name.Substring(8), level) _
-                    AndAlso _body.S.Substring(_body.Starts(l), _body.MarkAt(l) - _body.Starts(l)).Trim() <> "" Then lines.Add(l)
+                    AndAlso _body.Text.Substring(_body.Starts(l), _body.MarkAt(l) - _body.Starts(l)).Trim() <> "" Then lines.Add(l)
             Next
             Return lines
         End Function
@@ -271,18 +271,18 @@ Namespace SubSystems.TE
             Dim starts As List(Of PrintState) = PageStates()
             Dim anchor As Integer = d.Anchor
             Dim caret As Integer = d.Caret
-            Dim current As TDoc = _cur
-            _cur = d
+            Dim current As TDoc = _current
+            _current = d
             For k = Math.Min(tocLines.Count, headings.Count) - 1 To 0 Step -1
                 Dim page As Integer = starts.FindLastIndex(Function(s) s.Line < headings(k) OrElse (s.Line = headings(k) AndAlso s.Row = 0)) + 1
-                Dim tabAt As Integer = d.S.LastIndexOf(vbTab(0), d.MarkAt(tocLines(k)), d.MarkAt(tocLines(k)) - d.Starts(tocLines(k)))
-                If tabAt >= 0 AndAlso d.S.Substring(tabAt + 1, d.MarkAt(tocLines(k)) - tabAt - 1) <> page.ToString() Then
+                Dim tabAt As Integer = d.Text.LastIndexOf(vbTab(0), d.MarkAt(tocLines(k)), d.MarkAt(tocLines(k)) - d.Starts(tocLines(k)))
+                If tabAt >= 0 AndAlso d.Text.Substring(tabAt + 1, d.MarkAt(tocLines(k)) - tabAt - 1) <> page.ToString() Then
                     ReplaceRun(d, tabAt + 1, d.MarkAt(tocLines(k)), page.ToString(), False)
                 End If
             Next
-            _cur = current
-            d.Anchor = Math.Min(anchor, d.S.Length - 1)
-            d.Caret = Math.Min(caret, d.S.Length - 1)
+            _current = current
+            d.Anchor = Math.Min(anchor, d.Text.Length - 1)
+            d.Caret = Math.Min(caret, d.Text.Length - 1)
         End Sub
 #End Region
     End Class

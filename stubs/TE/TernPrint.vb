@@ -45,7 +45,7 @@ Namespace SubSystems.TE
         Private Sub TogglePreview()
             If _preview IsNot Nothing Then
                 Controls.Remove(_preview) : _preview.Dispose() : _preview = Nothing
-                _rtb.Visible = True
+                _textBox.Visible = True
                 Return
             End If
             _preview = New FlowLayoutPanel With {.Dock = DockStyle.Fill, .AutoScroll = True, .FlowDirection = FlowDirection.TopDown,
@@ -64,7 +64,7 @@ Namespace SubSystems.TE
             AddHandler _preview.KeyDown, Sub(s, e) If e.KeyCode = Keys.Escape Then BeginInvoke(New MethodInvoker(AddressOf TogglePreview))
             Controls.Add(_preview)
             _preview.BringToFront()
-            _rtb.Visible = False
+            _textBox.Visible = False
         End Sub
 
         Private Class PrintState
@@ -114,10 +114,10 @@ Namespace SubSystems.TE
             Next
         End Function
         Private Class Item
-            Public Text As String, Fi As Integer, W, H As Single, Img As Image
+            Public Text As String, Fi As Integer, Width, Height As Single, Img As Image
         End Class
         Private Class PRow
-            Public Items As New List(Of Item), W, H, X As Single
+            Public Items As New List(Of Item), Width, Height, Left As Single
         End Class
 
         Friend Function MakePrintDocument() As PrintDocument
@@ -154,17 +154,17 @@ Namespace SubSystems.TE
                     g.FillRectangle(b, page)
                 End Using
             End If
-            PrintBand(g, _hdr, r, (page.Top + r.Top) / 2.0F - 8, st)
-            PrintBand(g, _ftr, r, r.Bottom + (page.Bottom - r.Bottom) / 2.0F - 8, st)
+            PrintBand(g, _header, r, (page.Top + r.Top) / 2.0F - 8, st)
+            PrintBand(g, _footer, r, r.Bottom + (page.Bottom - r.Bottom) / 2.0F - 8, st)
             While st.Line < d.Lines
                 Dim mf = MarkFmt(d, st.Line)
                 If Not first AndAlso st.Row = 0 AndAlso (mf.SectBreak OrElse (mf.PageBreak AndAlso Not blank)) Then Return True
                 If st.Row = 0 AndAlso Not first Then y += mf.SpBefore / 14.4F
                 Dim rows = Layout(g, d, st.Line, r.Width, st)
                 For k = st.Row To rows.Count - 1
-                    If y + rows(k).H > r.Bottom AndAlso Not first Then st.Row = k : Return True
+                    If y + rows(k).Height > r.Bottom AndAlso Not first Then st.Row = k : Return True
                     DrawRow(g, rows(k), r.Left, y, st)
-                    y += rows(k).H
+                    y += rows(k).Height
                     first = False
                     blank = blank AndAlso rows(k).Items.Count = 0
                 Next
@@ -176,11 +176,11 @@ Namespace SubSystems.TE
 
         ''' <summary>Header or footer: each of its paragraphs on one line, page fields showing the page number.</summary>
         Private Sub PrintBand(g As Graphics, d As TDoc, r As Rectangle, y As Single, st As PrintState)
-            If d.S.Length <= 1 Then Return
+            If d.Text.Length <= 1 Then Return
             For l = 0 To d.Lines - 1
                 For Each row In Layout(g, d, l, r.Width, st, True)
                     DrawRow(g, row, r.Left, y, st)
-                    y += row.H
+                    y += row.Height
                 Next
             Next
         End Sub
@@ -188,7 +188,7 @@ Namespace SubSystems.TE
         Private Function FontOf(fi As Integer, st As PrintState) As Font
             Dim f As Font = Nothing
             If Not st.Fonts.TryGetValue(fi, f) Then
-                Dim x = _fmts(fi), fs = FontStyle.Regular
+                Dim x = _formats(fi), fs = FontStyle.Regular
                 If (x.Bits And 2) <> 0 Then fs = fs Or FontStyle.Bold
                 If (x.Bits And 4) <> 0 Then fs = fs Or FontStyle.Italic
                 If (x.Bits And 1) <> 0 Then fs = fs Or FontStyle.Underline
@@ -207,66 +207,66 @@ Namespace SubSystems.TE
         Private Function Layout(g As Graphics, d As TDoc, line As Integer, width As Single, st As PrintState, Optional band As Boolean = False) As List(Of PRow)
             Dim sf = CType(StringFormat.GenericTypographic.Clone(), StringFormat)
             sf.FormatFlags = sf.FormatFlags Or StringFormatFlags.MeasureTrailingSpaces
-            Dim s = d.Starts(line), m = d.MarkAt(line), mf = _fmts(d.F(m))
+            Dim s = d.Starts(line), m = d.MarkAt(line), mf = _formats(d.Formats(m))
             Dim left = mf.LeftInd / 14.4F, avail = Math.Max(50, width - left - mf.RightInd / 14.4F)
             Dim items As New List(Of Item)
-            If Not band AndAlso st.Nums.ContainsKey(line) Then items.Add(New Item With {.Text = st.Nums(line) & "  ", .Fi = d.F(If(m > s, s, m))})
+            If Not band AndAlso st.Nums.ContainsKey(line) Then items.Add(New Item With {.Text = st.Nums(line) & "  ", .Fi = d.Formats(If(m > s, s, m))})
             Dim i = s
             While i < m
-                Dim f = _fmts(d.F(i))
-                If f.Pict > 0 AndAlso f.Pict <= _pics.Count Then
-                    Dim pc = _pics(f.Pict - 1), sc = Math.Min(1.0F, avail / Math.Max(1, pc.W / 14.4F))
-                    items.Add(New Item With {.Img = pc.Img(), .W = pc.W / 14.4F * sc, .H = pc.H / 14.4F * sc, .Fi = d.F(i)})
+                Dim f = _formats(d.Formats(i))
+                If f.Pict > 0 AndAlso f.Pict <= _pictures.Count Then
+                    Dim pc = _pictures(f.Pict - 1), sc = Math.Min(1.0F, avail / Math.Max(1, pc.Width / 14.4F))
+                    items.Add(New Item With {.Img = pc.Img(), .Width = pc.Width / 14.4F * sc, .Height = pc.Height / 14.4F * sc, .Fi = d.Formats(i)})
                     i += 1
                     Continue While
                 End If
                 Dim j = i
-                While j < m AndAlso d.F(j) = d.F(i) AndAlso Not (j > i AndAlso d.S(j - 1) = " "c AndAlso d.S(j) <> " "c)
+                While j < m AndAlso d.Formats(j) = d.Formats(i) AndAlso Not (j > i AndAlso d.Text(j - 1) = " "c AndAlso d.Text(j) <> " "c)
                     j += 1
                 End While
-                Dim t = d.S.Substring(i, j - i).Replace(vbTab, "    ")
+                Dim t = d.Text.Substring(i, j - i).Replace(vbTab, "    ")
                 If f.Field = "PAGE" Then t = st.Page.ToString()
-                items.Add(New Item With {.Text = t, .Fi = d.F(i)})
+                items.Add(New Item With {.Text = t, .Fi = d.Formats(i)})
                 i = j
             End While
             Dim rows As New List(Of PRow), row As New PRow
             For Each it In items
                 Dim fnt = FontOf(it.Fi, st)
-                If it.Img Is Nothing Then it.W = g.MeasureString(it.Text, fnt, PointF.Empty, sf).Width : it.H = fnt.GetHeight(g)
-                If row.Items.Count > 0 AndAlso row.W + it.W > avail AndAlso Not band Then rows.Add(row) : row = New PRow
-                row.Items.Add(it) : row.W += it.W : row.H = Math.Max(row.H, it.H)
+                If it.Img Is Nothing Then it.Width = g.MeasureString(it.Text, fnt, PointF.Empty, sf).Width : it.Height = fnt.GetHeight(g)
+                If row.Items.Count > 0 AndAlso row.Width + it.Width > avail AndAlso Not band Then rows.Add(row) : row = New PRow
+                row.Items.Add(it) : row.Width += it.Width : row.Height = Math.Max(row.Height, it.Height)
             Next
-            If row.Items.Count = 0 Then row.H = FontOf(d.F(m), st).GetHeight(g)
+            If row.Items.Count = 0 Then row.Height = FontOf(d.Formats(m), st).GetHeight(g)
             rows.Add(row)
             For Each rw In rows
-                rw.X = left + If(mf.Align = 1, (avail - rw.W) / 2, If(mf.Align = 2, avail - rw.W, 0))
-                If mf.LineSp > 0 Then rw.H = Math.Max(rw.H, mf.LineSp / 14.4F)
+                rw.Left = left + If(mf.Align = 1, (avail - rw.Width) / 2, If(mf.Align = 2, avail - rw.Width, 0))
+                If mf.LineSp > 0 Then rw.Height = Math.Max(rw.Height, mf.LineSp / 14.4F)
             Next
-            rows(0).X += If(mf.Align = 0, mf.FirstInd / 14.4F, 0)
+            rows(0).Left += If(mf.Align = 0, mf.FirstInd / 14.4F, 0)
             Return rows
         End Function
 
         Private Sub DrawRow(g As Graphics, row As PRow, x0 As Single, y As Single, st As PrintState)
-            Dim x = x0 + row.X
+            Dim x = x0 + row.Left
             Dim sf = StringFormat.GenericTypographic
             For Each it In row.Items
                 If it.Img IsNot Nothing Then
-                    g.DrawImage(it.Img, x, y, it.W, it.H)
+                    g.DrawImage(it.Img, x, y, it.Width, it.Height)
                 Else
-                    Dim f = _fmts(it.Fi), c = If(f.Fore.IsEmpty, If((f.Bits And 256) <> 0, Color.Gray, Color.Black), f.Fore)
+                    Dim f = _formats(it.Fi), c = If(f.Fore.IsEmpty, If((f.Bits And 256) <> 0, Color.Gray, Color.Black), f.Fore)
                     Dim fnt = FontOf(it.Fi, st)
                     If Not f.Back.IsEmpty Then
                         Using bb As New SolidBrush(f.Back)
-                            g.FillRectangle(bb, x, y, it.W, it.H)
+                            g.FillRectangle(bb, x, y, it.Width, it.Height)
                         End Using
                     End If
                     Using b As New SolidBrush(c)
-                        g.DrawString(it.Text, fnt, b, x, y + row.H - it.H, sf)
+                        g.DrawString(it.Text, fnt, b, x, y + row.Height - it.Height, sf)
                     End Using
                 End If
-                x += it.W
+                x += it.Width
             Next
-            If _lineOut IsNot Nothing Then _lineOut(String.Concat(row.Items.Select(Function(i) i.Text)), x0 + row.X, y, row.H)
+            If _lineOut IsNot Nothing Then _lineOut(String.Concat(row.Items.Select(Function(i) i.Text)), x0 + row.Left, y, row.Height)
         End Sub
     End Class
 End Namespace

@@ -17,17 +17,17 @@ Namespace SubSystems.TE
             If whole AndAlso Not view Then
                 extra.Append("{\stylesheet")
                 For i = 0 To _styles.Count - 1
-                    extra.Append("{\s" & i & ParaProps(_styles(i).F, False, fonts) & CharProps(_styles(i).F, False, fonts, colors) & " " & Esc(_styles(i).Name) & ";}")
+                    extra.Append("{\s" & i & ParaProps(_styles(i).Format, False, fonts) & CharProps(_styles(i).Format, False, fonts, colors) & " " & Esc(_styles(i).Name) & ";}")
                 Next
                 extra.Append("}")
-                Dim f0 = _fmts(d.F(d.MarkAt(0)))
+                Dim f0 = _formats(d.Formats(d.MarkAt(0)))
                 extra.Append(If(f0.Landscape, "\landscape\paperw15840\paperh12240", "\paperw12240\paperh15840"))
                 extra.Append("\margl" & f0.MarL & "\margr" & f0.MarR & "\margt" & f0.MarT & "\margb" & f0.MarB & "\sectd" & SectProps(f0))
                 If _pageBack <> Color.Empty Then extra.Append("{\*\background{\shp{\*\shpinst{\sp{\sn fillColor}{\sv " & (_pageBack.R + _pageBack.G * 256 + _pageBack.B * 65536) & "}}}}}")
-                For Each hf In {_hdr, _ftr}
-                    If hf.S.Length > 1 Then
-                        extra.Append(If(hf Is _hdr, "{\header ", "{\footer "))
-                        WriteParas(extra, hf, 0, hf.S.Length, False, False, fonts, colors)
+                For Each hf In {_header, _footer}
+                    If hf.Text.Length > 1 Then
+                        extra.Append(If(hf Is _header, "{\header ", "{\footer "))
+                        WriteParas(extra, hf, 0, hf.Text.Length, False, False, fonts, colors)
                         extra.Append("}")
                     End If
                 Next
@@ -50,7 +50,7 @@ Namespace SubSystems.TE
             Dim nums = If(view, Nothing, ListNumbers(d))
             Dim lastRow = ""
             For line = d.LineOf(a) To d.LineOf(b - 1)
-                Dim ls = d.Starts(line), m = d.MarkAt(line), mf = _fmts(d.F(m))
+                Dim ls = d.Starts(line), m = d.MarkAt(line), mf = _formats(d.Formats(m))
                 If Not view Then
                     If whole AndAlso mf.SectBreak AndAlso line > 0 Then o.Append("\sect\sectd" & SectProps(mf))
                     Dim rk = If(mf.Table <> 0, mf.Table & "." & mf.Row, "")
@@ -60,11 +60,11 @@ Namespace SubSystems.TE
                 o.Append("\pard" & ParaProps(mf, view, fonts))
                 If Not view AndAlso nums.ContainsKey(line) Then o.Append("{\listtext " & Esc(nums(line)) & "\tab}")
                 WriteRuns(o, d, Math.Max(ls, a), Math.Min(m, b), view, fonts, colors)
-                If m >= b OrElse (view AndAlso m = d.S.Length - 1) Then Continue For
+                If m >= b OrElse (view AndAlso m = d.Text.Length - 1) Then Continue For
                 If view OrElse mf.Table = 0 Then
                     o.Append(If(view AndAlso _marks, "\u182?", "") & "\par" & vbCrLf)
                 Else
-                    Dim nf = If(line + 1 < d.Lines, _fmts(d.F(d.MarkAt(line + 1))), Nothing)
+                    Dim nf = If(line + 1 < d.Lines, _formats(d.Formats(d.MarkAt(line + 1))), Nothing)
                     If nf IsNot Nothing AndAlso nf.Table = mf.Table AndAlso nf.Row = mf.Row AndAlso nf.Col = mf.Col Then
                         o.Append("\par" & vbCrLf)
                     Else
@@ -76,10 +76,10 @@ Namespace SubSystems.TE
 
         ''' <summary>Row definition for the table row that starts at line: one \cellx per cell.</summary>
         Private Function RowDef(d As TDoc, line As Integer) As String
-            Dim f = _fmts(d.F(d.MarkAt(line)))
+            Dim f = _formats(d.Formats(d.MarkAt(line)))
             Dim cells As New List(Of Fmt)
             For l = line To d.Lines - 1
-                Dim g = _fmts(d.F(d.MarkAt(l)))
+                Dim g = _formats(d.Formats(d.MarkAt(l)))
                 If g.Table <> f.Table OrElse g.Row <> f.Row Then Exit For
                 If cells.Count = 0 OrElse cells(cells.Count - 1).Col <> g.Col Then cells.Add(g)
             Next
@@ -100,10 +100,10 @@ Namespace SubSystems.TE
         Private Sub WriteRuns(o As StringBuilder, d As TDoc, a As Integer, b As Integer, view As Boolean, fonts As List(Of String), colors As List(Of Integer), Optional inField As Boolean = False)
             Dim k = a
             While k < b
-                Dim f = _fmts(d.F(k))
+                Dim f = _formats(d.Formats(k))
                 If Not view AndAlso Not inField AndAlso (f.Link IsNot Nothing OrElse f.Field IsNot Nothing) Then
                     Dim j = k + 1
-                    While j < b AndAlso _fmts(d.F(j)).Link = f.Link AndAlso _fmts(d.F(j)).Field = f.Field
+                    While j < b AndAlso _formats(d.Formats(j)).Link = f.Link AndAlso _formats(d.Formats(j)).Field = f.Field
                         j += 1
                     End While
                     o.Append("{\field{\*\fldinst " & If(f.Link IsNot Nothing, "HYPERLINK """ & Esc(f.Link) & """", Esc(f.Field)) & "}{\fldrslt ")
@@ -113,17 +113,17 @@ Namespace SubSystems.TE
                     Continue While
                 End If
                 Dim e = k + 1
-                While e < b AndAlso (d.F(e) = d.F(k) OrElse _fmts(d.F(e)).CharKey() = f.CharKey())
+                While e < b AndAlso (d.Formats(e) = d.Formats(k) OrElse _formats(d.Formats(e)).CharKey() = f.CharKey())
                     e += 1
                 End While
                 o.Append("{" & CharProps(f, view, fonts, colors) & " ")
                 For i = k To e - 1
-                    Dim ch = d.S(i)
-                    Dim p = _fmts(d.F(i)).Pict
-                    If p > 0 AndAlso p <= _pics.Count AndAlso Not view Then
-                        Dim pc = _pics(p - 1)
+                    Dim ch = d.Text(i)
+                    Dim p = _formats(d.Formats(i)).Pict
+                    If p > 0 AndAlso p <= _pictures.Count AndAlso Not view Then
+                        Dim pc = _pictures(p - 1)
                         o.Append("{\pict\" & If(pc.Kind = "jpeg", "jpegblip", If(pc.Kind = "emf", "emfblip", If(pc.Kind = "wmf", "wmetafile8", "pngblip"))))
-                        o.Append("\picwgoal" & pc.W & "\pichgoal" & pc.H & vbCrLf)
+                        o.Append("\picwgoal" & pc.Width & "\pichgoal" & pc.Height & vbCrLf)
                         For Each bt In pc.Data
                             o.Append(bt.ToString("x2"))
                         Next
@@ -200,10 +200,10 @@ Namespace SubSystems.TE
         Friend Function ListNumbers(d As TDoc) As Dictionary(Of Integer, String)
             Dim res As New Dictionary(Of Integer, String), counts As New Dictionary(Of Integer, Integer()), run = 0
             For line = 0 To d.Lines - 1
-                Dim f = _fmts(d.F(d.MarkAt(line)))
+                Dim f = _formats(d.Formats(d.MarkAt(line)))
                 If f.List > 0 Then
                     ' The paragraphs of every override of one list number on together.
-                    Dim list As Integer = If(f.List <= _listOr.Count, _listOr(f.List - 1), -f.List)
+                    Dim list As Integer = If(f.List <= _listOverrides.Count, _listOverrides(f.List - 1), -f.List)
                     If Not counts.ContainsKey(list) Then counts(list) = New Integer(8) {}
                     Dim c = counts(list), lv = Math.Max(0, Math.Min(8, f.Level))
                     c(lv) += 1
@@ -229,8 +229,8 @@ Namespace SubSystems.TE
         End Function
 
         Private Function ListTemplate(orId As Integer, level As Integer) As String
-            If orId <= _listOr.Count Then
-                Dim lst = _listOr(orId - 1)
+            If orId <= _listOverrides.Count Then
+                Dim lst = _listOverrides(orId - 1)
                 If lst > 0 AndAlso lst <= _lists.Count AndAlso Not String.IsNullOrEmpty(_lists(lst - 1)(level)) Then Return _lists(lst - 1)(level)
             End If
             Dim t = "~1~"
@@ -241,7 +241,7 @@ Namespace SubSystems.TE
         End Function
 
         Private Function ToHtml() As String
-            Return "<html><head><meta charset=""utf-8""></head><body>" & RtfPipe.Rtf.ToHtml(WriteRtf(_body, 0, _body.S.Length, True, False)) & "</body></html>"
+            Return "<html><head><meta charset=""utf-8""></head><body>" & RtfPipe.Rtf.ToHtml(WriteRtf(_body, 0, _body.Text.Length, True, False)) & "</body></html>"
         End Function
 #End Region
 
@@ -253,7 +253,7 @@ Namespace SubSystems.TE
         ''' <summary>Reads RTF into text and format indexes of this control (styles and pictures join its tables).</summary>
         Private Class Reader
             Friend Class Target
-                Public Sb As New StringBuilder, F As New List(Of Integer), PendPage, PendSect As Boolean
+                Public Text As New StringBuilder, Formats As New List(Of Integer), PendPage, PendSect As Boolean
             End Class
             Private Class Tables
                 Public Fonts As New Dictionary(Of Integer, String), Colors As New List(Of Color), Styles As New Dictionary(Of Integer, Integer)
@@ -263,7 +263,7 @@ Namespace SubSystems.TE
                 Public Inst As New StringBuilder, Emitted As Boolean
             End Class
             Private Class PicCtx
-                Public Hex As New StringBuilder, Kind As String, W, H As Integer
+                Public Hex As New StringBuilder, Kind As String, Width, Height As Integer
             End Class
             Private Class St
                 Public F As New Fmt, Tb As New Tables, Dest As String = "", Tg As Target, Fld As Field, Pic As PicCtx
@@ -324,7 +324,7 @@ Namespace SubSystems.TE
                                 bytes(k) = Convert.ToByte(h.Substring(k * 2, 2), 16)
                             Next
                             Dim f = p.F.CharOnly()
-                            f.Pict = _t.AddPic(New Pic With {.Data = bytes, .Kind = st.Pic.Kind, .W = st.Pic.W, .H = st.Pic.H})
+                            f.Pict = _t.AddPic(New Pic With {.Data = bytes, .Kind = st.Pic.Kind, .Width = st.Pic.Width, .Height = st.Pic.Height})
                             Add(p.Tg, ChrW(&HFFFC), _t.Intern(f))
                         End If
                     Case "field"
@@ -411,7 +411,7 @@ Namespace SubSystems.TE
                         If Not _inTbl Then _tbl = _t.NewTableId() : _row = 0 : _col = 0 : _inTbl = True
                     Case "page", "sect"
                         If st.Dest <> "" AndAlso st.Dest <> "header" AndAlso st.Dest <> "footer" Then Return
-                        If st.Tg.Sb.Length > 0 AndAlso st.Tg.Sb(st.Tg.Sb.Length - 1) <> LF Then Par(st, False)
+                        If st.Tg.Text.Length > 0 AndAlso st.Tg.Text(st.Tg.Text.Length - 1) <> LF Then Par(st, False)
                         If w = "page" Then st.Tg.PendPage = True Else st.Tg.PendSect = True
                     Case "tab" : Txt(st, vbTab(0))
                     Case "emdash" : Txt(st, ChrW(8212))
@@ -494,8 +494,8 @@ Namespace SubSystems.TE
                     Case "jpegblip" : If st.Pic IsNot Nothing Then st.Pic.Kind = "jpeg"
                     Case "emfblip" : If st.Pic IsNot Nothing Then st.Pic.Kind = "emf"
                     Case "wmetafile" : If st.Pic IsNot Nothing Then st.Pic.Kind = "wmf"
-                    Case "picwgoal" : If st.Pic IsNot Nothing Then st.Pic.W = p
-                    Case "pichgoal" : If st.Pic IsNot Nothing Then st.Pic.H = p
+                    Case "picwgoal" : If st.Pic IsNot Nothing Then st.Pic.Width = p
+                    Case "pichgoal" : If st.Pic IsNot Nothing Then st.Pic.Height = p
                     Case Else
                         If star Then st.Dest = "skip"
                 End Select
@@ -569,8 +569,8 @@ Namespace SubSystems.TE
             End Sub
 
             Private Shared Sub Add(tg As Target, c As Char, fi As Integer)
-                tg.Sb.Append(c)
-                tg.F.Add(fi)
+                tg.Text.Append(c)
+                tg.Formats.Add(fi)
             End Sub
 
             Private Shared ReadOnly Ansi As Encoding = GetAnsi()
