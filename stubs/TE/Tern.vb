@@ -8,9 +8,9 @@
 Namespace SubSystems.TE
     ' VB cannot declare an event whose delegate returns a value; the program's Function handlers bind to this Sub
     ' delegate, and a handler has answered a field when it has set data.
-    Public Delegate Sub MergeDataEventHandler(sender As Object, name As String, ByRef data As String)
-    Public Delegate Sub TextDragEventHandler(sender As Object, ByRef effects As DragDropEffects)
-    Public Delegate Sub HypertextEventHandler(sender As Object, ByRef link As tc.StrHyperlink)
+    Public Delegate Sub MergeDataEventHandler(ByVal sender As Object, ByVal name As String, ByRef data As String)
+    Public Delegate Sub TextDragEventHandler(ByVal sender As Object, ByRef effects As DragDropEffects)
+    Public Delegate Sub HypertextEventHandler(ByVal sender As Object, ByRef link As tc.StrHyperlink)
 
     Partial Public Class Tern
         Inherits Control
@@ -18,9 +18,9 @@ Namespace SubSystems.TE
         Public Event MergeData As MergeDataEventHandler
         Public Event TextDrag As TextDragEventHandler
         Public Event Hypertext As HypertextEventHandler
-        Public Event UpdateToolbar(sender As Object)
-        Public Event Preprocess(sender As Object, actionType As Integer, actionId As Integer)
-        Public Event Action(sender As Object, actionType As Integer, actionId As Integer)
+        Public Event UpdateToolbar(ByVal sender As Object)
+        Public Event Preprocess(ByVal sender As Object, ByVal actionType As Integer, ByVal actionId As Integer)
+        Public Event Action(ByVal sender As Object, ByVal actionType As Integer, ByVal actionId As Integer)
 
         Private ReadOnly _formats As New List(Of Fmt)
         Private ReadOnly _formatIndexes As New Dictionary(Of String, Integer)
@@ -50,14 +50,14 @@ Namespace SubSystems.TE
             Controls.Add(_textBox)
         End Sub
 
-        Protected Overrides Sub Dispose(disposing As Boolean)
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
             If disposing Then _timer.Dispose()
             MyBase.Dispose(disposing)
         End Sub
 
-        Public Shared Sub TerSetLicenseKey(key As String)
+        Public Shared Sub TerSetLicenseKey(ByVal key As String)
         End Sub
-        Public Sub TerSetHtnLicenseKey(key As String)
+        Public Sub TerSetHtnLicenseKey(ByVal key As String)
         End Sub
 
 #Region "Plain properties"
@@ -85,7 +85,7 @@ Namespace SubSystems.TE
             Get
                 Return _textBox.WordWrap
             End Get
-            Set(value As Boolean)
+            Set(ByVal value As Boolean)
                 _textBox.WordWrap = value
             End Set
         End Property
@@ -93,7 +93,7 @@ Namespace SubSystems.TE
             Get
                 Return (_textBox.ScrollBars And RichTextBoxScrollBars.Horizontal) <> 0
             End Get
-            Set(value As Boolean)
+            Set(ByVal value As Boolean)
                 _textBox.ScrollBars = If(value, _textBox.ScrollBars Or RichTextBoxScrollBars.Horizontal, _textBox.ScrollBars And Not RichTextBoxScrollBars.Horizontal)
             End Set
         End Property
@@ -101,7 +101,7 @@ Namespace SubSystems.TE
             Get
                 Return (_textBox.ScrollBars And RichTextBoxScrollBars.Vertical) <> 0
             End Get
-            Set(value As Boolean)
+            Set(ByVal value As Boolean)
                 _textBox.ScrollBars = If(value, _textBox.ScrollBars Or RichTextBoxScrollBars.Vertical, _textBox.ScrollBars And Not RichTextBoxScrollBars.Vertical)
             End Set
         End Property
@@ -109,7 +109,7 @@ Namespace SubSystems.TE
             Get
                 Return _textBox.ReadOnly
             End Get
-            Set(value As Boolean)
+            Set(ByVal value As Boolean)
                 _textBox.ReadOnly = value
                 _textBox.BackColor = BackColor
             End Set
@@ -119,7 +119,7 @@ Namespace SubSystems.TE
             Get
                 Return 0
             End Get
-            Set(value As Integer)
+            Set(ByVal value As Integer)
                 If value <> 0 Then TerCommand(value)
             End Set
         End Property
@@ -128,23 +128,23 @@ Namespace SubSystems.TE
             Get
                 Return GetTerBuffer()
             End Get
-            Set(value As String)
+            Set(ByVal value As String)
                 Load(value)
             End Set
         End Property
 
         ''' <summary>Display and behaviour flags of the real editor: accepted plainly.</summary>
-        Public Sub TerSetFlags(isOn As Boolean, flags As Integer)
+        Public Sub TerSetFlags(ByVal isOn As Boolean, ByVal flags As Integer)
         End Sub
-        Public Sub TerSetFlags2(isOn As Boolean, flags As Integer)
+        Public Sub TerSetFlags2(ByVal isOn As Boolean, ByVal flags As Integer)
         End Sub
-        Public Sub TerSetCustomMessage(id As Integer, text As String)
+        Public Sub TerSetCustomMessage(ByVal id As Integer, ByVal text As String)
             _messages(id) = text
         End Sub
-        Public Sub TerSetLinkDblClick(dblClick As Boolean)
+        Public Sub TerSetLinkDblClick(ByVal dblClick As Boolean)
             _linkDblClick = dblClick
         End Sub
-        Public Sub TerSetModify(modified As Boolean)
+        Public Sub TerSetModify(ByVal modified As Boolean)
             _modified = modified
         End Sub
         Public Function TerIsModified() As Boolean
@@ -153,7 +153,7 @@ Namespace SubSystems.TE
         Public Sub TerIgnoreCommand()
             _ignore = True
         End Sub
-        Public Function TerSetZoom(zoom As Integer) As Integer
+        Public Function TerSetZoom(ByVal zoom As Integer) As Integer
             If zoom > 0 Then
                 _zoom = Math.Max(10, Math.Min(400, zoom))
                 Try
@@ -163,35 +163,35 @@ Namespace SubSystems.TE
             End If
             Return _zoom
         End Function
-        Public Sub TerSetPageBkColor(c As Color)
+        Public Sub TerSetPageBkColor(ByVal c As Color)
             _pageBack = c
             _textBox.BackColor = c
         End Sub
-        Public Function TerGetParam(id As Integer) As Integer
+        Public Function TerGetParam(ByVal id As Integer) As Integer
             Return If(id = 4, _styles.Count, 0)
         End Function
-        Public Sub TerRepaint(Optional repaint As Boolean = True)
+        Public Sub TerRepaint(Optional ByVal repaint As Boolean = True)
             If IsHandleCreated Then SyncView()
         End Sub
         ''' <summary>Lays the pages out again: the table of contents then gives the pages its headings print on.</summary>
-        Public Sub TerRepaginate(Optional repaint As Boolean = True)
+        Public Sub TerRepaginate(Optional ByVal repaint As Boolean = True)
             UpdateTocPages()
             TerRepaint(repaint)
         End Sub
         ''' <summary>Drawing objects (the header and footer rules) are accepted and not kept.</summary>
-        Public Function TerInsertDrawObject(kind As Integer, x As Integer, y As Integer, width As Integer, height As Integer) As Integer
+        Public Function TerInsertDrawObject(ByVal kind As Integer, ByVal x As Integer, ByVal y As Integer, ByVal width As Integer, ByVal height As Integer) As Integer
             Return 0
         End Function
 #End Region
 
 #Region "Model plumbing"
-        Friend Function Intern(f As Fmt) As Integer
+        Friend Function Intern(ByVal f As Fmt) As Integer
             Dim k = f.Key(), i As Integer
             If _formatIndexes.TryGetValue(k, i) Then Return i
             _formats.Add(f) : _formatIndexes(k) = _formats.Count - 1
             Return _formats.Count - 1
         End Function
-        Friend Function AddPic(p As Pic) As Integer
+        Friend Function AddPic(ByVal p As Pic) As Integer
             _pictures.Add(p)
             Return _pictures.Count
         End Function
@@ -199,7 +199,7 @@ Namespace SubSystems.TE
             _nextTable += 1
             Return _nextTable
         End Function
-        Friend Function StyleFromRtf(name As String, f As Fmt) As Integer
+        Friend Function StyleFromRtf(ByVal name As String, ByVal f As Fmt) As Integer
             Dim id = TerGetStyleId(name)
             If id >= 0 Then Return id
             Dim s = f.CharOnly()
@@ -208,52 +208,52 @@ Namespace SubSystems.TE
             Return _styles.Count - 1
         End Function
 
-        Private Shared Function Clean(s As String) As String
+        Private Shared Function Clean(ByVal s As String) As String
             If s Is Nothing Then Return ""
             Return s.Replace(ChrW(0), "").Replace(vbCrLf, vbLf).Replace(vbCr, vbLf)
         End Function
-        Private Function MarkFmt(d As TDoc, line As Integer) As Fmt
+        Private Function MarkFmt(ByVal d As TDoc, ByVal line As Integer) As Fmt
             Return _formats(d.Formats(d.MarkAt(line)))
         End Function
         ''' <summary>Position of (line, col), col clamped to the line and its line feed.</summary>
-        Private Shared Function RC(d As TDoc, line As Integer, col As Integer) As Integer
+        Private Shared Function RC(ByVal d As TDoc, ByVal line As Integer, ByVal col As Integer) As Integer
             If line >= d.Lines Then Return d.Text.Length - 1
             Dim s = d.LineStart(line)
             Return s + Math.Max(0, Math.Min(col, d.MarkAt(line) + 1 - s))
         End Function
         ''' <summary>The character format that typed or inserted text takes at the caret.</summary>
-        Private Function InsFmt(d As TDoc) As Integer
+        Private Function InsFmt(ByVal d As TDoc) As Integer
             If _insertFormat >= 0 AndAlso d Is _current Then Return _insertFormat
             Dim p = Math.Min(d.Caret, d.Text.Length - 1)
             Dim src = If(p > 0 AndAlso d.Text(p - 1) <> LF, d.Formats(p - 1), d.Formats(p))
             Return Intern(_formats(src).CharOnly())
         End Function
 
-        Private Sub BeginEdit(d As TDoc)
+        Private Sub BeginEdit(ByVal d As TDoc)
             If d Is _body AndAlso _undoArmed Then
                 _undo.Add(d.Snapshot()) : _redo.Clear() : _undoArmed = False
                 If _undo.Count > 30 Then _undo.RemoveAt(0)
             End If
         End Sub
-        Private Sub Changed(d As TDoc)
+        Private Sub Changed(ByVal d As TDoc)
             _modified = True
             d.Changed()
             If d Is _body Then _viewDirty = True : Kick()
         End Sub
-        Private Sub SetSel(d As TDoc, a As Integer, c As Integer)
+        Private Sub SetSel(ByVal d As TDoc, ByVal a As Integer, ByVal c As Integer)
             d.Anchor = Math.Max(0, Math.Min(a, d.Text.Length - 1)) : d.Caret = Math.Max(0, Math.Min(c, d.Text.Length - 1))
             _insertFormat = -1 : _columnSelection = Nothing
             If d Is _body Then _selDirty = True : Kick()
         End Sub
 
-        Private Sub RawInsert(d As TDoc, p As Integer, s As String, fl As List(Of Integer))
+        Private Sub RawInsert(ByVal d As TDoc, ByVal p As Integer, ByVal s As String, ByVal fl As List(Of Integer))
             BeginEdit(d)
             d.Text = d.Text.Insert(p, s) : d.Formats.InsertRange(p, fl)
             If d.Anchor >= p Then d.Anchor += s.Length
             If d.Caret >= p Then d.Caret += s.Length
             Changed(d)
         End Sub
-        Private Sub Delete(d As TDoc, a As Integer, n As Integer)
+        Private Sub Delete(ByVal d As TDoc, ByVal a As Integer, ByVal n As Integer)
             n = Math.Min(n, d.Text.Length - 1 - a)
             If n <= 0 OrElse a < 0 Then Return
             BeginEdit(d)
@@ -264,7 +264,7 @@ Namespace SubSystems.TE
         End Sub
         ''' <summary>Inserts text at p in the insertion format; a new paragraph keeps the split paragraph's format
         ''' and takes over its page or section break.</summary>
-        Private Sub InsertPlain(d As TDoc, p As Integer, text As String)
+        Private Sub InsertPlain(ByVal d As TDoc, ByVal p As Integer, ByVal text As String)
             text = Clean(text)
             If text.Length = 0 Then Return
             BeginEdit(d)
@@ -289,7 +289,7 @@ Namespace SubSystems.TE
             RawInsert(d, p, text, fl)
         End Sub
         ''' <summary>Changes the format of the characters in the ranges through act.</summary>
-        Private Sub ForRanges(d As TDoc, ranges As IEnumerable(Of Integer()), act As Action(Of Fmt, Boolean))
+        Private Sub ForRanges(ByVal d As TDoc, ByVal ranges As IEnumerable(Of Integer()), ByVal act As Action(Of Fmt, Boolean))
             Dim cache As New Dictionary(Of Long, Integer)
             BeginEdit(d)
             For Each r In ranges
@@ -306,14 +306,14 @@ Namespace SubSystems.TE
             Next
             Changed(d)
         End Sub
-        Private Function SelRanges(d As TDoc) As List(Of Integer())
+        Private Function SelRanges(ByVal d As TDoc) As List(Of Integer())
             If _columnSelection IsNot Nothing Then Return _columnSelection
             Dim res As New List(Of Integer())
             If d.SelStart < d.SelEnd Then res.Add({d.SelStart, d.SelEnd})
             Return res
         End Function
         ''' <summary>Character formatting: the style being edited, else the selection, else the insertion format.</summary>
-        Private Sub CharOp(act As Action(Of Fmt))
+        Private Sub CharOp(ByVal act As Action(Of Fmt))
             If _editStyle >= 0 Then act(_styles(_editStyle).Format) : Return
             Dim d = _current, rs = SelRanges(d)
             If rs.Count = 0 Then
@@ -325,12 +325,12 @@ Namespace SubSystems.TE
             End If
         End Sub
         ''' <summary>Paragraph formatting: the style being edited, else the paragraphs of the selection or caret.</summary>
-        Private Sub ParaOp(act As Action(Of Fmt))
+        Private Sub ParaOp(ByVal act As Action(Of Fmt))
             If _editStyle >= 0 Then act(_styles(_editStyle).Format) : Return
             Dim d = _current
             ForRanges(d, ParaMarks(d), Sub(f, m) If m Then act(f))
         End Sub
-        Private Function ParaMarks(d As TDoc) As List(Of Integer())
+        Private Function ParaMarks(ByVal d As TDoc) As List(Of Integer())
             Dim res As New List(Of Integer())
             For Each r In If(_columnSelection, New List(Of Integer()) From {New Integer() {d.SelStart, d.SelEnd}})
                 For l = d.LineOf(r(0)) To d.LineOf(Math.Max(r(0), r(1) - 1))
@@ -344,7 +344,7 @@ Namespace SubSystems.TE
 
 #Region "Text in and out"
         ''' <summary>Replaces the document; a new empty one keeps the page margins of the old.</summary>
-        Private Sub Load(text As String)
+        Private Sub Load(ByVal text As String)
             Dim old = MarkFmt(_body, 0), f0 As New Fmt With {.MarL = old.MarL, .MarR = old.MarR, .MarT = old.MarT, .MarB = old.MarB}
             _body = New TDoc : _header = New TDoc : _footer = New TDoc : _current = _body
             _body.Formats(0) = Intern(f0)
@@ -368,16 +368,16 @@ Namespace SubSystems.TE
             Return _current.Text.Substring(_current.SelStart, _current.SelEnd - _current.SelStart).Replace(vbLf, vbCrLf)
         End Function
 
-        Public Sub InsertTerText(text As String, Optional repaint As Boolean = True)
+        Public Sub InsertTerText(ByVal text As String, Optional ByVal repaint As Boolean = True)
             InsertPlain(_current, _current.Caret, text)
             _current.Anchor = _current.Caret
         End Sub
-        Public Sub TerInsertText(text As String, Optional line As Integer = -1, Optional col As Integer = -1, Optional repaint As Boolean = True)
+        Public Sub TerInsertText(ByVal text As String, Optional ByVal line As Integer = -1, Optional ByVal col As Integer = -1, Optional ByVal repaint As Boolean = True)
             If line >= 0 Then SetSel(_current, RC(_current, line, col), RC(_current, line, col))
             InsertTerText(text, repaint)
         End Sub
         ''' <summary>Inserts an RTF (or plain text) buffer at (line, col), at the caret for -1, at the end for -2.</summary>
-        Public Sub InsertRtfBuf(buf As String, Optional line As Integer = -1, Optional col As Integer = -1, Optional repaint As Boolean = True)
+        Public Sub InsertRtfBuf(ByVal buf As String, Optional ByVal line As Integer = -1, Optional ByVal col As Integer = -1, Optional ByVal repaint As Boolean = True)
             If String.IsNullOrEmpty(buf) Then Return
             Dim d = _current
             Dim p = If(line = -1, d.Caret, If(line < -1, d.Text.Length - 1, RC(d, line, col)))
@@ -404,13 +404,13 @@ Namespace SubSystems.TE
             End If
             SetSel(d, p + text.Length, p + text.Length)
         End Sub
-        Private Function ToDoc(t As Reader.Target) As TDoc
+        Private Function ToDoc(ByVal t As Reader.Target) As TDoc
             Dim d As New TDoc With {.Text = t.Text.ToString(), .Formats = t.Formats}
             If Not d.Text.EndsWith(LF) Then d.Text &= LF : d.Formats.Add(0)
             Return d
         End Function
 
-        Public Function ReadTerFile(path As String) As Boolean
+        Public Function ReadTerFile(ByVal path As String) As Boolean
             If Not File.Exists(path) Then Return False
             Dim bytes = File.ReadAllBytes(path)
             If bytes.Length > 1 AndAlso bytes(0) = &H50 AndAlso bytes(1) = &H4B Then ' a zip: a Word document
@@ -422,11 +422,11 @@ Namespace SubSystems.TE
             End If
             Return True
         End Function
-        Public Sub TerInsertRtfFile(path As String, Optional line As Integer = -1, Optional col As Integer = -1, Optional repaint As Boolean = True)
+        Public Sub TerInsertRtfFile(ByVal path As String, Optional ByVal line As Integer = -1, Optional ByVal col As Integer = -1, Optional ByVal repaint As Boolean = True)
             InsertRtfBuf(File.ReadAllText(path), line, col, repaint)
         End Sub
         ''' <summary>The text paragraphs of a .docx, with bold, italic and underline.</summary>
-        Private Sub ReadDocx(bytes As Byte())
+        Private Sub ReadDocx(ByVal bytes As Byte())
             Using z As New System.IO.Compression.ZipArchive(New MemoryStream(bytes))
                 Dim x As New System.Xml.XmlDocument
                 Using s = z.GetEntry("word/document.xml").Open()
@@ -452,11 +452,11 @@ Namespace SubSystems.TE
             End Using
         End Sub
 
-        Public Sub TerSetOutputFormat(format As Integer)
+        Public Sub TerSetOutputFormat(ByVal format As Integer)
             _outFormat = format
         End Sub
         ''' <summary>Writes the document as RTF, or as HTML after TerSetOutputFormat(4).</summary>
-        Public Function SaveTerFile(path As String) As Boolean
+        Public Function SaveTerFile(ByVal path As String) As Boolean
             Try
                 If _outFormat = 4 Then
                     File.WriteAllText(path, ToHtml(), New UTF8Encoding(False))
@@ -469,7 +469,7 @@ Namespace SubSystems.TE
             End Try
         End Function
 
-        Public Function TerGetWordCount(Optional kind As Integer = 1) As Integer
+        Public Function TerGetWordCount(Optional ByVal kind As Integer = 1) As Integer
             Dim n = 0
             For Each w In _body.Text.Split({" "c, vbTab(0), LF, ChrW(160)}, StringSplitOptions.RemoveEmptyEntries)
                 If w.Any(Function(c) Char.IsLetterOrDigit(c)) Then n += 1
@@ -479,7 +479,7 @@ Namespace SubSystems.TE
 
         ''' <summary>Searches (flags: 1 whole word, 2 match case, &amp;H10 backward, &amp;H20 in the selection) and
         ''' returns the position or -1; with flag 4 replaces the text at [start, end] and returns 1 when it did.</summary>
-        Public Function TerSearchReplace2(search As String, replace As String, flags As Integer, start As Integer, [end] As Integer) As Integer
+        Public Function TerSearchReplace2(ByVal search As String, ByVal replace As String, ByVal flags As Integer, ByVal start As Integer, ByVal [end] As Integer) As Integer
             Dim d = _current, n = If(search, "").Length
             If n = 0 Then Return -1
             Dim cmp = If((flags And 2) <> 0, StringComparison.Ordinal, StringComparison.OrdinalIgnoreCase)
@@ -513,7 +513,7 @@ Namespace SubSystems.TE
 #End Region
 
 #Region "Cursor and selection"
-        Public Sub SetTerCursorPos(Optional line As Integer = -1, Optional col As Integer = 0, Optional repaint As Boolean = True)
+        Public Sub SetTerCursorPos(Optional ByVal line As Integer = -1, Optional ByVal col As Integer = 0, Optional ByVal repaint As Boolean = True)
             Dim p = If(line < 0, _current.Text.Length - 1, RC(_current, line, col))
             SetSel(_current, p, p)
         End Sub
@@ -524,30 +524,30 @@ Namespace SubSystems.TE
         Public Function TerGetCaretPos() As Integer
             Return _current.Caret
         End Function
-        Public Function TerRowColToAbs(line As Integer, col As Integer) As Integer
+        Public Function TerRowColToAbs(ByVal line As Integer, ByVal col As Integer) As Integer
             If line >= _current.Lines Then Return _current.Text.Length
             Return _current.LineStart(line) + Math.Max(0, col)
         End Function
-        Public Sub TerAbsToRowCol(pos As Integer, ByRef line As Integer, ByRef col As Integer)
+        Public Sub TerAbsToRowCol(ByVal pos As Integer, ByRef line As Integer, ByRef col As Integer)
             pos = Math.Max(0, Math.Min(pos, _current.Text.Length))
             line = _current.LineOf(Math.Min(pos, _current.Text.Length - 1))
             col = pos - _current.Starts(line)
         End Sub
         ''' <summary>Length of the line with its paragraph mark; text gets the line, the mark as a carriage return.</summary>
-        Public Function TerGetLine(line As Integer, ByRef text As String, ByRef widths As Integer()) As Integer
+        Public Function TerGetLine(ByVal line As Integer, ByRef text As String, ByRef widths As Integer()) As Integer
             If line < 0 OrElse line >= _current.Lines Then text = "" : widths = New Integer() {} : Return 0
             Dim s = _current.Starts(line), m = _current.MarkAt(line)
             text = _current.Text.Substring(s, m - s) & vbCr
             widths = New Integer(m - s) {}
             Return m - s + 1
         End Function
-        Public Sub SelectTerText(line1 As Integer, col1 As Integer, line2 As Integer, col2 As Integer, Optional repaint As Boolean = True)
+        Public Sub SelectTerText(ByVal line1 As Integer, ByVal col1 As Integer, ByVal line2 As Integer, ByVal col2 As Integer, Optional ByVal repaint As Boolean = True)
             SetSel(_current, RC(_current, line1, col1), RC(_current, line2, col2))
         End Sub
-        Public Sub DeselectTerText(Optional repaint As Boolean = True)
+        Public Sub DeselectTerText(Optional ByVal repaint As Boolean = True)
             SetSel(_current, _current.Caret, _current.Caret)
         End Sub
-        Public Sub TerSelectParaText(Optional repaint As Boolean = True)
+        Public Sub TerSelectParaText(Optional ByVal repaint As Boolean = True)
             Dim l = _current.LineOf(_current.Caret)
             SetSel(_current, _current.Starts(l), _current.MarkAt(l))
         End Sub
@@ -556,7 +556,7 @@ Namespace SubSystems.TE
             TerAbsToRowCol(_current.Caret, line2, col2)
         End Sub
         ''' <summary>Window position of (line, col): from the view when it is shown, else estimated.</summary>
-        Public Sub TerTextPosToPix(kind As Integer, line As Integer, col As Integer, ByRef x As Integer, ByRef y As Integer)
+        Public Sub TerTextPosToPix(ByVal kind As Integer, ByVal line As Integer, ByVal col As Integer, ByRef x As Integer, ByRef y As Integer)
             Dim p = RC(_current, line, col)
             If IsHandleCreated AndAlso Not _viewDirty AndAlso _current Is _body Then
                 Dim pt = _textBox.GetPositionFromCharIndex(Math.Min(p, _textBox.TextLength))
@@ -566,7 +566,7 @@ Namespace SubSystems.TE
             End If
         End Sub
         ''' <summary>Finds, from (line, col) on, the next run within a line whose characters have all the style bits.</summary>
-        Public Function TerLocateStyle(bits As Integer, ByRef line As Integer, ByRef col As Integer, ByRef length As Integer) As Boolean
+        Public Function TerLocateStyle(ByVal bits As Integer, ByRef line As Integer, ByRef col As Integer, ByRef length As Integer) As Boolean
             Dim d = _current, i = TerRowColToAbs(line, col)
             While i < d.Text.Length AndAlso (d.Text(i) = LF OrElse (_formats(d.Formats(i)).Bits And bits) <> bits)
                 i += 1
@@ -587,47 +587,47 @@ Namespace SubSystems.TE
             f.TotalPages = PageStarts().Count
             f.LinkStyle = _linkStyle : f.LinkColor = _linkColor : f.LinkDblClick = _linkDblClick
         End Sub
-        Public Sub SetTerFields(f As tc.StrTerField)
+        Public Sub SetTerFields(ByVal f As tc.StrTerField)
             _linkStyle = f.LinkStyle : _linkColor = f.LinkColor : _linkDblClick = f.LinkDblClick
         End Sub
 #End Region
 
 #Region "Character and paragraph formats, styles, lists"
-        Public Sub SetTerFont(name As String, Optional repaint As Boolean = True)
+        Public Sub SetTerFont(ByVal name As String, Optional ByVal repaint As Boolean = True)
             If String.IsNullOrEmpty(name) Then Return
             CharOp(Sub(f) f.Font = name)
         End Sub
-        Public Sub SetTerPointSize(size As Single, Optional repaint As Boolean = True)
+        Public Sub SetTerPointSize(ByVal size As Single, Optional ByVal repaint As Boolean = True)
             If size > 0 Then CharOp(Sub(f) f.Size = size)
         End Sub
         ''' <summary>Style bits: 1 underline, 2 bold, 4 italic, 8 strikeout, &amp;H100 grey, 512 protected.</summary>
-        Public Sub SetTerCharStyle(bits As Integer, Optional isOn As Boolean = True, Optional repaint As Boolean = True)
+        Public Sub SetTerCharStyle(ByVal bits As Integer, Optional ByVal isOn As Boolean = True, Optional ByVal repaint As Boolean = True)
             CharOp(Sub(f) f.Bits = If(isOn, f.Bits Or bits, f.Bits And Not bits))
         End Sub
-        Public Sub SetTerColor(c As Color, Optional repaint As Boolean = True)
+        Public Sub SetTerColor(ByVal c As Color, Optional ByVal repaint As Boolean = True)
             CharOp(Sub(f) f.Fore = c)
         End Sub
         Public Function TerGetEffectiveFont() As Integer
             Return InsFmt(_current)
         End Function
-        Public Sub GetFontInfo(fontId As Integer, ByRef typeFace As String, ByRef size As Integer, ByRef style As Integer)
+        Public Sub GetFontInfo(ByVal fontId As Integer, ByRef typeFace As String, ByRef size As Integer, ByRef style As Integer)
             Dim f = _formats(Math.Max(0, Math.Min(fontId, _formats.Count - 1)))
             typeFace = f.Font : size = CInt(f.Size) : style = f.Bits And 15
         End Sub
-        Public Sub TerGetTextColor(fontId As Integer, ByRef fore As Color, ByRef back As Color)
+        Public Sub TerGetTextColor(ByVal fontId As Integer, ByRef fore As Color, ByRef back As Color)
             Dim f = _formats(Math.Max(0, Math.Min(fontId, _formats.Count - 1)))
             fore = If(f.Fore.IsEmpty, Color.Black, f.Fore) : back = If(f.Back.IsEmpty, Color.White, f.Back)
         End Sub
 
         ''' <summary>Alignment flags: 1 centre, 2 right, 1024 left, 2048 justify.</summary>
-        Public Sub SetTerParaFmt(flags As Integer, Optional isOn As Boolean = True, Optional repaint As Boolean = True)
+        Public Sub SetTerParaFmt(ByVal flags As Integer, Optional ByVal isOn As Boolean = True, Optional ByVal repaint As Boolean = True)
             Dim a = If((flags And 1) <> 0, 1, If((flags And 2) <> 0, 2, If((flags And 2048) <> 0, 3, 0)))
             ParaOp(Sub(f) f.Align = If(isOn, a, 0))
         End Sub
-        Public Sub ParaLeftIndent(increase As Boolean, Optional repaint As Boolean = True)
+        Public Sub ParaLeftIndent(ByVal increase As Boolean, Optional ByVal repaint As Boolean = True)
             ParaOp(Sub(f) f.LeftInd = Math.Max(0, f.LeftInd + If(increase, 360, -360)))
         End Sub
-        Public Sub TerSetParaSpacing2(before As Integer, after As Integer, between As Integer, lineSpacing As Integer, Optional repaint As Boolean = True)
+        Public Sub TerSetParaSpacing2(ByVal before As Integer, ByVal after As Integer, ByVal between As Integer, ByVal lineSpacing As Integer, Optional ByVal repaint As Boolean = True)
             ParaOp(Sub(f)
                        f.SpBefore = before : f.SpAfter = after : f.SpBetween = between : f.LineSp = lineSpacing
                    End Sub)
@@ -648,7 +648,7 @@ Namespace SubSystems.TE
             para = line : a = 0 : b = 0 : c = 0 : d = 0 : e = 0 : f = 0 : g = 0
         End Sub
 
-        Public Sub TerSetBulletEx(isOn As Boolean, isBullet As Boolean, start As Integer, level As Integer, symbol As Integer, Optional repaint As Boolean = True)
+        Public Sub TerSetBulletEx(ByVal isOn As Boolean, ByVal isBullet As Boolean, ByVal start As Integer, ByVal level As Integer, ByVal symbol As Integer, Optional ByVal repaint As Boolean = True)
             ParaOp(Sub(f)
                        f.Bullet = If(isOn, If(isBullet, 1, 2), 0)
                        If isOn Then f.List = 0
@@ -673,27 +673,27 @@ Namespace SubSystems.TE
                                     template As String, p8 As Integer, p9 As Integer)
             If listId > 0 AndAlso listId <= _lists.Count AndAlso level >= 0 AndAlso level <= 8 Then _lists(listId - 1)(level) = template
         End Sub
-        Public Function TerEditListOr(begin As Boolean, id As Integer, p3 As Boolean, listId As Integer, p5 As Boolean, p6 As Integer) As Integer
+        Public Function TerEditListOr(ByVal begin As Boolean, ByVal id As Integer, ByVal p3 As Boolean, ByVal listId As Integer, ByVal p5 As Boolean, ByVal p6 As Integer) As Integer
             _listOverrides.Add(listId)
             Return _listOverrides.Count
         End Function
-        Public Sub TerSetParaList(p1 As Boolean, p2 As Integer, listOrId As Integer, level As Integer, Optional repaint As Boolean = True)
+        Public Sub TerSetParaList(ByVal p1 As Boolean, ByVal p2 As Integer, ByVal listOrId As Integer, ByVal level As Integer, Optional ByVal repaint As Boolean = True)
             ParaOp(Sub(f)
                        f.List = Math.Max(0, listOrId) : f.Level = level : f.Bullet = 0
                    End Sub)
         End Sub
 
-        Public Function TerGetStyleId(name As String) As Integer
+        Public Function TerGetStyleId(ByVal name As String) As Integer
             Return _styles.FindIndex(Function(s) String.Equals(s.Name, name, StringComparison.OrdinalIgnoreCase))
         End Function
-        Public Function TerGetStyleInfo(id As Integer, ByRef name As String, ByRef type As Integer) As Boolean
+        Public Function TerGetStyleInfo(ByVal id As Integer, ByRef name As String, ByRef type As Integer) As Boolean
             If id < 0 OrElse id >= _styles.Count Then name = "" : Return False
             name = _styles(id).Name : type = 2
             Return True
         End Function
         ''' <summary>Begins (True) or ends editing a named style; between the two, the format calls change the style.
         ''' A new style starts from the format at the caret. Ending applies what changed to its paragraphs.</summary>
-        Public Function TerEditStyle(begin As Boolean, name As String, Optional create As Boolean = True, Optional type As Integer = 2, Optional repaint As Boolean = True) As Integer
+        Public Function TerEditStyle(ByVal begin As Boolean, ByVal name As String, Optional ByVal create As Boolean = True, Optional ByVal type As Integer = 2, Optional ByVal repaint As Boolean = True) As Integer
             Dim id = TerGetStyleId(name)
             If begin Then
                 If id < 0 Then
@@ -724,7 +724,7 @@ Namespace SubSystems.TE
             Return id
         End Function
         ''' <summary>Gives the paragraphs of the selection or caret the style: its paragraph and character formats.</summary>
-        Public Sub TerSelectParaStyle(id As Integer, Optional repaint As Boolean = True)
+        Public Sub TerSelectParaStyle(ByVal id As Integer, Optional ByVal repaint As Boolean = True)
             If id < 0 OrElse id >= _styles.Count Then Return
             Dim s = _styles(id).Format, d = _current, rs As New List(Of Integer())
             For Each r In ParaMarks(d)
@@ -739,14 +739,14 @@ Namespace SubSystems.TE
 #End Region
 
 #Region "Breaks, sections and pages"
-        Public Sub TerPageBreak(Optional repaint As Boolean = True)
+        Public Sub TerPageBreak(Optional ByVal repaint As Boolean = True)
             Break(False)
         End Sub
-        Public Sub TerSectBreak(Optional repaint As Boolean = True)
+        Public Sub TerSectBreak(Optional ByVal repaint As Boolean = True)
             Break(True)
         End Sub
         ''' <summary>The paragraph at the caret (split off when the caret is inside a line) starts a new page or section.</summary>
-        Private Sub Break(sect As Boolean)
+        Private Sub Break(ByVal sect As Boolean)
             Dim d = _current
             If d.Caret <> d.Starts(d.LineOf(d.Caret)) Then InsertTerText(vbLf)
             Dim l = d.LineOf(d.Caret), sf = MarkFmt(d, SectionStart(d, l))
@@ -754,7 +754,7 @@ Namespace SubSystems.TE
                                                                             If sect Then f.SectBreak = True : f.Landscape = sf.Landscape : f.MarL = sf.MarL : f.MarR = sf.MarR : f.MarT = sf.MarT : f.MarB = sf.MarB Else f.PageBreak = True
                                                                         End Sub)
         End Sub
-        Private Function SectionStart(d As TDoc, line As Integer) As Integer
+        Private Function SectionStart(ByVal d As TDoc, ByVal line As Integer) As Integer
             For l = Math.Min(line, d.Lines - 1) To 1 Step -1
                 If MarkFmt(d, l).SectBreak Then Return l
             Next
@@ -767,7 +767,7 @@ Namespace SubSystems.TE
             Next
             Return res
         End Function
-        Private Function SectionOf(line As Integer) As Integer
+        Private Function SectionOf(ByVal line As Integer) As Integer
             Return SectionStarts().FindLastIndex(Function(s) s <= line)
         End Function
         ''' <summary>Pages as the breaks make them: the first lines of the pages. A page break on a page that so far
@@ -786,16 +786,16 @@ Namespace SubSystems.TE
             Return res
         End Function
         ''' <summary>Applies act to the first paragraph of the current section, of every section (-1), or of section n.</summary>
-        Private Sub SectOp(sect As Integer, act As Action(Of Fmt))
+        Private Sub SectOp(ByVal sect As Integer, ByVal act As Action(Of Fmt))
             Dim lines = If(sect = -1, SectionStarts(), New List(Of Integer) From {
                 If(sect >= 0, SectionStarts()(Math.Min(sect, SectionStarts().Count - 1)), SectionStart(_body, _body.LineOf(_body.Caret)))})
             ForRanges(_body, lines.Select(Function(l) New Integer() {_body.MarkAt(l), _body.MarkAt(l) + 1}), Sub(f, m) act(f))
         End Sub
-        Public Sub TerSetSectOrient(Optional portrait As Boolean = True, Optional repaint As Boolean = True)
+        Public Sub TerSetSectOrient(Optional ByVal portrait As Boolean = True, Optional ByVal repaint As Boolean = True)
             SectOp(-2, Sub(f) f.Landscape = Not portrait)
         End Sub
         ''' <summary>Margins in twips for the current section (-2), every section (-1) or section n; -1 keeps a margin.</summary>
-        Public Sub TerSetMarginEx(sect As Integer, left As Integer, right As Integer, top As Integer, bottom As Integer, header As Integer, footer As Integer, Optional repaint As Boolean = True)
+        Public Sub TerSetMarginEx(ByVal sect As Integer, ByVal left As Integer, ByVal right As Integer, ByVal top As Integer, ByVal bottom As Integer, ByVal header As Integer, ByVal footer As Integer, Optional ByVal repaint As Boolean = True)
             SectOp(sect, Sub(f)
                              If left >= 0 Then f.MarL = left
                              If right >= 0 Then f.MarR = right
@@ -803,7 +803,7 @@ Namespace SubSystems.TE
                              If bottom >= 0 Then f.MarB = bottom
                          End Sub)
         End Sub
-        Public Function TerGetMarginEx(sect As Integer, ByRef left As Integer, ByRef right As Integer, ByRef top As Integer, ByRef bottom As Integer, ByRef header As Integer, ByRef footer As Integer) As Integer
+        Public Function TerGetMarginEx(ByVal sect As Integer, ByRef left As Integer, ByRef right As Integer, ByRef top As Integer, ByRef bottom As Integer, ByRef header As Integer, ByRef footer As Integer) As Integer
             Dim f = MarkFmt(_body, SectionStart(_body, _body.LineOf(_body.Caret)))
             left = f.MarL : right = f.MarR : top = f.MarT : bottom = f.MarB : header = 720 : footer = 720
             Return SectionStarts().Count
@@ -812,45 +812,45 @@ Namespace SubSystems.TE
             Dim l = _body.LineOf(_body.Caret), f = MarkFmt(_body, SectionStart(_body, l))
             sect = SectionOf(l) : leftMargin = f.MarL : defaultHeader = True : topMargin = f.MarT
         End Sub
-        Public Sub TerSetSectEx(sect As Integer, leftMargin As Integer, Optional flag As Object = 0, Optional p4 As Integer = 0)
+        Public Sub TerSetSectEx(ByVal sect As Integer, ByVal leftMargin As Integer, Optional ByVal flag As Object = 0, Optional ByVal p4 As Integer = 0)
             If leftMargin > 0 Then SectOp(-2, Sub(f) f.MarL = leftMargin)
         End Sub
         Public Sub TerGetPageCount(ByRef count As Integer, ByRef first As Integer)
             count = PageStarts().Count : first = 0
         End Sub
-        Public Function TerPageFromLine(line As Integer) As Integer
+        Public Function TerPageFromLine(ByVal line As Integer) As Integer
             Return PageStarts().FindLastIndex(Function(s) s <= line)
         End Function
-        Public Function TerGetPageFirstLine(page As Integer) As Integer
+        Public Function TerGetPageFirstLine(ByVal page As Integer) As Integer
             Dim ps = PageStarts()
             Return ps(Math.Max(0, Math.Min(page, ps.Count - 1)))
         End Function
-        Public Function TerGetPageSect(page As Integer) As Integer
+        Public Function TerGetPageSect(ByVal page As Integer) As Integer
             Return SectionOf(TerGetPageFirstLine(page))
         End Function
-        Public Function TerGetSeqSect(sect As Integer) As Integer
+        Public Function TerGetSeqSect(ByVal sect As Integer) As Integer
             Return sect
         End Function
         ''' <summary>True when the page is portrait.</summary>
-        Public Function TerGetPageOrient(page As Integer) As Boolean
+        Public Function TerGetPageOrient(ByVal page As Integer) As Boolean
             Return Not MarkFmt(_body, SectionStart(_body, TerGetPageFirstLine(page))).Landscape
         End Function
-        Public Sub TerGetPageOrientEx(page As Integer, ByRef width As Integer, ByRef orient As Integer)
+        Public Sub TerGetPageOrientEx(ByVal page As Integer, ByRef width As Integer, ByRef orient As Integer)
             Dim land = Not TerGetPageOrient(page)
             width = If(land, 15840, 12240) : orient = If(land, 1, 0)
         End Sub
-        Public Sub TerPosPage(page As Integer)
+        Public Sub TerPosPage(ByVal page As Integer)
             _current = _body
             Dim p = _body.LineStart(TerGetPageFirstLine(page))
             SetSel(_body, p, p)
         End Sub
         ''' <summary>Moves editing into the header (isHeader) or footer, at its start (pos 0) or end; command 677 returns.</summary>
-        Public Sub TerPosHdrFtr(sect As Integer, isHeader As Boolean, pos As Integer, Optional repaint As Boolean = True)
+        Public Sub TerPosHdrFtr(ByVal sect As Integer, ByVal isHeader As Boolean, ByVal pos As Integer, Optional ByVal repaint As Boolean = True)
             _current = If(isHeader, _header, _footer)
             Dim p = If(pos = 0, 0, _current.Text.Length - 1)
             SetSel(_current, p, p)
         End Sub
-        Public Sub TerPosHdrFtrEx(sect As Integer, kind As Char, pos As Integer, Optional repaint As Boolean = True)
+        Public Sub TerPosHdrFtrEx(ByVal sect As Integer, ByVal kind As Char, ByVal pos As Integer, Optional ByVal repaint As Boolean = True)
             TerPosHdrFtr(sect, kind = ChrW(17), pos, repaint)
         End Sub
 #End Region

@@ -14,34 +14,52 @@ Namespace SubSystems.TE
         Public PageBreak, SectBreak, Landscape As Boolean
         Public MarL As Integer = 1440, MarR As Integer = 1440, MarT As Integer = 1440, MarB As Integer = 1440
         Public Table, Row, Col, Border, CellWidth As Integer
-        Private _ck As String
+        Private _charKey As String
 
         Function Clone() As Fmt
-            Dim c = DirectCast(MemberwiseClone(), Fmt)
-            c._ck = Nothing
-            Return c
+            Dim copy As Fmt = DirectCast(MemberwiseClone(), Fmt)
+            copy._charKey = Nothing
+            Return copy
         End Function
         Function CharKey() As String
-            If _ck Is Nothing Then _ck = String.Join("|", New Object() {Font, Size, Bits, Fore.ToArgb(), Back.ToArgb(), Link, Field, Pict})
-            Return _ck
+            If _charKey Is Nothing Then _charKey = String.Join("|", New Object() {Font, Size, Bits, Fore.ToArgb(), Back.ToArgb(), Link, Field, Pict})
+            Return _charKey
         End Function
         Function Key() As String
             Return CharKey() & "#" & String.Join("|", New Object() {Style, Align, LeftInd, RightInd, FirstInd, SpBefore, SpAfter, SpBetween, LineSp,
                 List, Level, Bullet, PageBreak, SectBreak, Landscape, MarL, MarR, MarT, MarB, Table, Row, Col, Border, CellWidth})
         End Function
-        Sub TakeChar(s As Fmt)
-            Font = s.Font : Size = s.Size : Bits = s.Bits : Fore = s.Fore : Back = s.Back : _ck = Nothing
+        Sub TakeChar(ByVal source As Fmt)
+            Font = source.Font
+            Size = source.Size
+            Bits = source.Bits
+            Fore = source.Fore
+            Back = source.Back
+            _charKey = Nothing
         End Sub
-        Sub TakePara(s As Fmt)
-            Align = s.Align : LeftInd = s.LeftInd : RightInd = s.RightInd : FirstInd = s.FirstInd : SpBefore = s.SpBefore
-            SpAfter = s.SpAfter : SpBetween = s.SpBetween : LineSp = s.LineSp : List = s.List : Level = s.Level : Bullet = s.Bullet
+        Sub TakePara(ByVal source As Fmt)
+            Align = source.Align
+            LeftInd = source.LeftInd
+            RightInd = source.RightInd
+            FirstInd = source.FirstInd
+            SpBefore = source.SpBefore
+            SpAfter = source.SpAfter
+            SpBetween = source.SpBetween
+            LineSp = source.LineSp
+            List = source.List
+            Level = source.Level
+            Bullet = source.Bullet
         End Sub
         ''' <summary>A format with these character properties and the default paragraph part.</summary>
-        Function CharOnly(Optional keepSpecial As Boolean = False) As Fmt
-            Dim c As New Fmt
-            c.TakeChar(Me)
-            If keepSpecial Then c.Link = Link : c.Field = Field : c.Pict = Pict
-            Return c
+        Function CharOnly(Optional ByVal keepSpecial As Boolean = False) As Fmt
+            Dim copy As New Fmt
+            copy.TakeChar(Me)
+            If keepSpecial Then
+                copy.Link = Link
+                copy.Field = Field
+                copy.Pict = Pict
+            End If
+            Return copy
         End Function
     End Class
 
@@ -50,23 +68,23 @@ Namespace SubSystems.TE
         Public Text As String = LF
         Public Formats As New List(Of Integer) From {0}
         Public Anchor, Caret As Integer
-        Private _st As List(Of Integer)
+        Private _starts As List(Of Integer)
 
         Sub Changed()
-            _st = Nothing
+            _starts = Nothing
         End Sub
         ''' <summary>Start position of each line (paragraph).</summary>
         ReadOnly Property Starts As List(Of Integer)
             Get
-                If _st Is Nothing Then
-                    _st = New List(Of Integer) From {0}
-                    Dim i = Text.IndexOf(LF)
-                    While i >= 0 AndAlso i < Text.Length - 1
-                        _st.Add(i + 1)
-                        i = Text.IndexOf(LF, i + 1)
+                If _starts Is Nothing Then
+                    _starts = New List(Of Integer) From {0}
+                    Dim position As Integer = Text.IndexOf(LF)
+                    While position >= 0 AndAlso position < Text.Length - 1
+                        _starts.Add(position + 1)
+                        position = Text.IndexOf(LF, position + 1)
                     End While
                 End If
-                Return _st
+                Return _starts
             End Get
         End Property
         ReadOnly Property Lines As Integer
@@ -74,17 +92,17 @@ Namespace SubSystems.TE
                 Return Starts.Count
             End Get
         End Property
-        Function LineOf(p As Integer) As Integer
-            Dim k = Starts.BinarySearch(Math.Max(0, p))
-            Return If(k >= 0, k, (Not k) - 1)
+        Function LineOf(ByVal position As Integer) As Integer
+            Dim index As Integer = Starts.BinarySearch(Math.Max(0, position))
+            Return If(index >= 0, index, (Not index) - 1)
         End Function
-        Function LineStart(l As Integer) As Integer
-            Return Starts(Math.Max(0, Math.Min(l, Lines - 1)))
+        Function LineStart(ByVal line As Integer) As Integer
+            Return Starts(Math.Max(0, Math.Min(line, Lines - 1)))
         End Function
-        ''' <summary>Position of the line feed that ends line l.</summary>
-        Function MarkAt(l As Integer) As Integer
-            l = Math.Max(0, Math.Min(l, Lines - 1))
-            Return If(l + 1 < Lines, Starts(l + 1) - 1, Text.Length - 1)
+        ''' <summary>Position of the line feed that ends the line.</summary>
+        Function MarkAt(ByVal line As Integer) As Integer
+            line = Math.Max(0, Math.Min(line, Lines - 1))
+            Return If(line + 1 < Lines, Starts(line + 1) - 1, Text.Length - 1)
         End Function
         Function Snapshot() As TDoc
             Return New TDoc With {.Text = Text, .Formats = New List(Of Integer)(Formats), .Anchor = Anchor, .Caret = Caret}
@@ -107,15 +125,15 @@ Namespace SubSystems.TE
 
     Friend Class Pic
         Public Data As Byte(), Kind As String, Width, Height As Integer ' Kind: png, jpeg, emf, wmf; Width and Height in twips
-        Private _img As Image
+        Private _image As Image
         Function Img() As Image
-            If _img Is Nothing Then
+            If _image Is Nothing Then
                 Try
-                    _img = Image.FromStream(New MemoryStream(Data))
+                    _image = Image.FromStream(New MemoryStream(Data))
                 Catch
                 End Try
             End If
-            Return _img
+            Return _image
         End Function
     End Class
 End Namespace

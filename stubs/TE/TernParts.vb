@@ -3,7 +3,7 @@
 Namespace SubSystems.TE
     Partial Public Class Tern
 #Region "Tables"
-        Public Sub TerCreateTable(rows As Integer, cols As Integer, Optional repaint As Boolean = True)
+        Public Sub TerCreateTable(ByVal rows As Integer, ByVal cols As Integer, Optional ByVal repaint As Boolean = True)
             Dim d = _current
             If rows <= 0 OrElse cols <= 0 Then Return
             If d.Caret <> d.Starts(d.LineOf(d.Caret)) Then InsertTerText(vbLf)
@@ -21,11 +21,11 @@ Namespace SubSystems.TE
             _lastTable = id
             SetSel(d, p, p)
         End Sub
-        Private Function CurTable(d As TDoc) As Integer
+        Private Function CurTable(ByVal d As TDoc) As Integer
             Dim t = MarkFmt(d, d.LineOf(d.Caret)).Table
             Return If(t <> 0, t, _lastTable)
         End Function
-        Private Function TableLines(d As TDoc, id As Integer) As List(Of Integer)
+        Private Function TableLines(ByVal d As TDoc, ByVal id As Integer) As List(Of Integer)
             Dim res As New List(Of Integer)
             For l = 0 To d.Lines - 1
                 If MarkFmt(d, l).Table = id Then res.Add(l)
@@ -33,7 +33,7 @@ Namespace SubSystems.TE
             Return res
         End Function
         ''' <summary>Moves to the start of cell (row, col) of the table on line table, or of the current table for -1.</summary>
-        Public Sub TerPosTable(table As Integer, row As Integer, col As Integer, pos As Integer, Optional repaint As Boolean = True)
+        Public Sub TerPosTable(ByVal table As Integer, ByVal row As Integer, ByVal col As Integer, ByVal pos As Integer, Optional ByVal repaint As Boolean = True)
             Dim d = _current, id = If(table >= 0 AndAlso table < d.Lines, MarkFmt(d, table).Table, 0)
             If id = 0 Then id = CurTable(d)
             For Each l In TableLines(d, id)
@@ -49,18 +49,18 @@ Namespace SubSystems.TE
             Dim ls = TableLines(_current, CurTable(_current))
             line = If(ls.Count > 0, ls(0), -1) : rowAlign = 0 : rowHeight = 0
         End Sub
-        Public Sub TerSelectTable(table As Integer, Optional repaint As Boolean = True)
+        Public Sub TerSelectTable(ByVal table As Integer, Optional ByVal repaint As Boolean = True)
             Dim ls = TableLines(_current, CurTable(_current))
             If ls.Count > 0 Then SetSel(_current, _current.Starts(ls(0)), _current.MarkAt(ls(ls.Count - 1)) + 1)
         End Sub
-        Public Sub TerSelectCellText(Optional repaint As Boolean = True)
+        Public Sub TerSelectCellText(Optional ByVal repaint As Boolean = True)
             Dim d = _current, f = MarkFmt(d, d.LineOf(d.Caret))
             If f.Table = 0 Then Return
             Dim cell = TableLines(d, f.Table).FindAll(Function(l) MarkFmt(d, l).Row = f.Row AndAlso MarkFmt(d, l).Col = f.Col)
             SetSel(d, d.Starts(cell(0)), d.MarkAt(cell(cell.Count - 1)))
         End Sub
         ''' <summary>Selects the column of cells under the caret; formats then apply to every cell of it.</summary>
-        Public Sub TerSelectCol(Optional repaint As Boolean = True)
+        Public Sub TerSelectCol(Optional ByVal repaint As Boolean = True)
             Dim d = _current, f = MarkFmt(d, d.LineOf(d.Caret))
             If f.Table = 0 Then Return
             Dim rs As New List(Of Integer())
@@ -70,14 +70,14 @@ Namespace SubSystems.TE
             SetSel(d, rs(0)(0), rs(0)(1))
             _columnSelection = rs
         End Sub
-        Public Sub TerCellBorder2(cells As Integer, left As Integer, top As Integer, right As Integer, bottom As Integer, p6 As Boolean, Optional repaint As Boolean = True)
+        Public Sub TerCellBorder2(ByVal cells As Integer, ByVal left As Integer, ByVal top As Integer, ByVal right As Integer, ByVal bottom As Integer, ByVal p6 As Boolean, Optional ByVal repaint As Boolean = True)
             Dim w = Math.Max(Math.Max(left, top), Math.Max(right, bottom))
             ParaOp(Sub(f) If f.Table <> 0 Then f.Border = w)
         End Sub
-        Public Sub TerCellWidth(cells As Integer, width As Integer, p3 As Integer, Optional repaint As Boolean = True)
+        Public Sub TerCellWidth(ByVal cells As Integer, ByVal width As Integer, ByVal p3 As Integer, Optional ByVal repaint As Boolean = True)
             ParaOp(Sub(f) If f.Table <> 0 Then f.CellWidth = width)
         End Sub
-        Public Sub TerPosAfterTable(Optional p1 As Boolean = True, Optional p2 As Boolean = True)
+        Public Sub TerPosAfterTable(Optional ByVal p1 As Boolean = True, Optional ByVal p2 As Boolean = True)
             Dim ls = TableLines(_current, CurTable(_current))
             If ls.Count = 0 Then Return
             Dim p = Math.Min(_current.MarkAt(ls(ls.Count - 1)) + 1, _current.Text.Length - 1)
@@ -87,7 +87,7 @@ Namespace SubSystems.TE
 
 #Region "Fields and links"
         ''' <summary>The run around the caret whose characters share a non-empty key (a link or field).</summary>
-        Private Function RunAt(d As TDoc, key As Func(Of Fmt, String), ByRef a As Integer, ByRef b As Integer) As String
+        Private Function RunAt(ByVal d As TDoc, ByVal key As Func(Of Fmt, String), ByRef a As Integer, ByRef b As Integer) As String
             Dim p = Math.Min(d.Caret, d.Text.Length - 1)
             If key(_formats(d.Formats(p))) Is Nothing AndAlso p > 0 Then p -= 1
             Dim k = key(_formats(d.Formats(p)))
@@ -102,7 +102,7 @@ Namespace SubSystems.TE
             Return k
         End Function
         ''' <summary>Replaces [a, b) with text in the format of its first character, less the field or link when drop.</summary>
-        Private Sub ReplaceRun(d As TDoc, a As Integer, b As Integer, text As String, drop As Boolean)
+        Private Sub ReplaceRun(ByVal d As TDoc, ByVal a As Integer, ByVal b As Integer, ByVal text As String, ByVal drop As Boolean)
             Dim f = _formats(d.Formats(a)).CharOnly(Not drop)
             SetSel(d, a, a)
             Delete(d, a, b - a)
@@ -112,7 +112,7 @@ Namespace SubSystems.TE
             d.Anchor = d.Caret
         End Sub
         ''' <summary>Inserts text with a special format; typing then goes on in the format from before.</summary>
-        Private Sub InsertSpecial(text As String, act As Action(Of Fmt))
+        Private Sub InsertSpecial(ByVal text As String, ByVal act As Action(Of Fmt))
             Dim keep = InsFmt(_current), f = _formats(keep).Clone()
             act(f)
             _insertFormat = Intern(f)
@@ -120,28 +120,28 @@ Namespace SubSystems.TE
             _insertFormat = keep
         End Sub
 
-        Public Sub TerInsertField(name As String, text As String, Optional repaint As Boolean = True)
+        Public Sub TerInsertField(ByVal name As String, ByVal text As String, Optional ByVal repaint As Boolean = True)
             InsertSpecial(If(String.IsNullOrEmpty(text), name, text), Sub(f) f.Field = name)
         End Sub
-        Public Function TerLocateField(kind As Integer, name As String, p3 As Boolean, p4 As Boolean) As Boolean
+        Public Function TerLocateField(ByVal kind As Integer, ByVal name As String, ByVal p3 As Boolean, ByVal p4 As Boolean) As Boolean
             Dim i = _current.Formats.FindIndex(Function(x) _formats(x).Field = name)
             If i >= 0 Then SetSel(_current, i, i)
             Return i >= 0
         End Function
         ''' <summary>Position and text of the field at the caret.</summary>
-        Public Function TerGetField(ByRef line As Integer, ByRef col As Integer, kind As Integer, ByRef data As String) As Boolean
+        Public Function TerGetField(ByRef line As Integer, ByRef col As Integer, ByVal kind As Integer, ByRef data As String) As Boolean
             Dim a, b As Integer
             If RunAt(_current, Function(f) f.Field, a, b) Is Nothing Then Return False
             TerAbsToRowCol(a, line, col)
             data = _current.Text.Substring(a, b - a)
             Return True
         End Function
-        Public Sub TerDeleteField(Optional repaint As Boolean = True)
+        Public Sub TerDeleteField(Optional ByVal repaint As Boolean = True)
             Dim a, b As Integer
             If RunAt(_current, Function(f) f.Field, a, b) IsNot Nothing Then Delete(_current, a, b - a)
         End Sub
         ''' <summary>Raises MergeData for each merge field; a field the handler answers becomes its text.</summary>
-        Public Sub TerMergeFields(names As String, data As String, Optional repaint As Boolean = True)
+        Public Sub TerMergeFields(ByVal names As String, ByVal data As String, Optional ByVal repaint As Boolean = True)
             For Each d In {_body, _header, _footer}
                 Dim i = d.Text.Length - 1
                 While i >= 0
@@ -167,32 +167,32 @@ Namespace SubSystems.TE
         End Sub
 
         ''' <summary>Inserts text linked to code, in the link style and colour of SetTerFields.</summary>
-        Public Function TerInsertHyperlink(text As String, code As String, p3 As Integer, Optional repaint As Boolean = True) As Short
+        Public Function TerInsertHyperlink(ByVal text As String, ByVal code As String, ByVal p3 As Integer, Optional ByVal repaint As Boolean = True) As Short
             If String.IsNullOrEmpty(code) Then Return 0
             InsertSpecial(If(String.IsNullOrEmpty(text), code, text), Sub(f)
                                                                           f.Link = code : f.Bits = f.Bits Or _linkStyle : f.Fore = _linkColor
                                                                       End Sub)
             Return 1
         End Function
-        Public Function TerGetHypertextEx(ByRef text As String, ByRef code As String, p3 As Boolean) As Boolean
+        Public Function TerGetHypertextEx(ByRef text As String, ByRef code As String, ByVal p3 As Boolean) As Boolean
             Dim a, b As Integer
             code = RunAt(_current, Function(f) f.Link, a, b)
             If code Is Nothing Then code = "" : Return False
             text = _current.Text.Substring(a, b - a)
             Return True
         End Function
-        Public Sub TerUpdateHyperlinkCode(code As String)
+        Public Sub TerUpdateHyperlinkCode(ByVal code As String)
             Dim a, b As Integer
             If RunAt(_current, Function(f) f.Link, a, b) IsNot Nothing Then ForRanges(_current, {New Integer() {a, b}}, Sub(f, m) f.Link = code)
         End Sub
-        Public Sub TerUpdateHyperlinkText(text As String, Optional repaint As Boolean = True)
+        Public Sub TerUpdateHyperlinkText(ByVal text As String, Optional ByVal repaint As Boolean = True)
             Dim a, b As Integer
             If RunAt(_current, Function(f) f.Link, a, b) IsNot Nothing AndAlso Not String.IsNullOrEmpty(text) Then ReplaceRun(_current, a, b, text, False)
         End Sub
 #End Region
 
 #Region "Pictures and contents"
-        Public Function TerInsertPictureFile(path As String, Optional embed As Object = True, Optional align As Integer = 0, Optional repaint As Boolean = True) As Boolean
+        Public Function TerInsertPictureFile(ByVal path As String, Optional ByVal embed As Object = True, Optional ByVal align As Integer = 0, Optional ByVal repaint As Boolean = True) As Boolean
             Try
                 Dim bytes = File.ReadAllBytes(path)
                 InsertPicture(Image.FromStream(New MemoryStream(bytes)), bytes)
@@ -201,7 +201,7 @@ Namespace SubSystems.TE
                 Return False
             End Try
         End Function
-        Private Sub InsertPicture(img As Image, Optional bytes As Byte() = Nothing)
+        Private Sub InsertPicture(ByVal img As Image, Optional ByVal bytes As Byte() = Nothing)
             Dim kind = If(img.RawFormat.Equals(Imaging.ImageFormat.Jpeg), "jpeg", "png")
             If bytes Is Nothing OrElse Not (kind = "jpeg" OrElse img.RawFormat.Equals(Imaging.ImageFormat.Png)) Then
                 Dim ms As New MemoryStream
@@ -215,7 +215,7 @@ Namespace SubSystems.TE
 
         ''' <summary>Inserts a table of contents at the caret: one "toc n" paragraph (text, tab, page) per "heading n"
         ''' paragraph. The contents take a page of their own: what follows them starts on the next page.</summary>
-        Public Sub TerInsertToc(Optional repaint As Boolean = True)
+        Public Sub TerInsertToc(Optional ByVal repaint As Boolean = True)
             Dim d = _body, items As New List(Of Tuple(Of Integer, String, Integer))
             For Each l As Integer In HeadingLines()
                 Dim lv As Integer = Integer.Parse(StyleName(l).Substring(8))

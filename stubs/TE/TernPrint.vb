@@ -6,12 +6,12 @@ Namespace SubSystems.TE
     Partial Public Class Tern
         Private _printer As PrinterSettings, _pageSettings As PageSettings, _lineOut As Action(Of String, Single, Single, Single)
 
-        Public Sub TerSetPrinter(printer As PrinterSettings, page As PageSettings, Optional p3 As Boolean = False)
+        Public Sub TerSetPrinter(ByVal printer As PrinterSettings, ByVal page As PageSettings, Optional ByVal p3 As Boolean = False)
             _printer = printer : _pageSettings = page
         End Sub
 
         ''' <summary>Prints the document, after the print dialog when asked; False when it could not.</summary>
-        Public Function TerPrint(Optional dialog As Boolean = True) As Boolean
+        Public Function TerPrint(Optional ByVal dialog As Boolean = True) As Boolean
             Try
                 Dim pd = MakePrintDocument()
                 If dialog Then
@@ -26,7 +26,7 @@ Namespace SubSystems.TE
         End Function
         ''' <summary>The one place where a document goes to its printer, named by TerSetPrinter or chosen in the print dialog. The
         ''' PDF995 printer (stubs/PDF995) takes the rendered pages, each with its text lines.</summary>
-        Private Function PrintOut(pd As PrintDocument) As Boolean
+        Private Function PrintOut(ByVal pd As PrintDocument) As Boolean
             If pd.PrinterSettings.PrinterName = "PDF995" Then
                 Dim pdf As New PDF995.PdfPrinter
                 For Each page In RenderPages(AddressOf pdf.AddText)
@@ -74,7 +74,7 @@ Namespace SubSystems.TE
             End Function
         End Class
         ''' <summary>Page and margin rectangles (hundredths of an inch) of the section where the page begins.</summary>
-        Private Sub PageRects(st As PrintState, ByRef page As Rectangle, ByRef margins As Rectangle)
+        Private Sub PageRects(ByVal st As PrintState, ByRef page As Rectangle, ByRef margins As Rectangle)
             Dim f = MarkFmt(_body, SectionStart(_body, Math.Min(st.Line, _body.Lines - 1)))
             page = New Rectangle(0, 0, If(f.Landscape, 1100, 850), If(f.Landscape, 850, 1100))
             Dim ml = CInt(f.MarL / 14.4), mt = CInt(f.MarT / 14.4)
@@ -98,7 +98,7 @@ Namespace SubSystems.TE
         End Function
         ''' <summary>The printed pages one by one as pictures, at 100 pixels to the inch; lineOut, when given, gets
         ''' each drawn line's text, x, y and height.</summary>
-        Friend Iterator Function RenderPages(Optional lineOut As Action(Of String, Single, Single, Single) = Nothing) As IEnumerable(Of Bitmap)
+        Friend Iterator Function RenderPages(Optional ByVal lineOut As Action(Of String, Single, Single, Single) = Nothing) As IEnumerable(Of Bitmap)
             For Each ps In PageStates()
                 Dim page, margins As Rectangle
                 PageRects(ps, page, margins)
@@ -144,7 +144,7 @@ Namespace SubSystems.TE
         End Function
 
         ''' <summary>Draws the next page; True while pages remain.</summary>
-        Private Function PrintPage(g As Graphics, page As Rectangle, r As Rectangle, st As PrintState) As Boolean
+        Private Function PrintPage(ByVal g As Graphics, ByVal page As Rectangle, ByVal r As Rectangle, ByVal st As PrintState) As Boolean
             Dim y As Single = r.Top, d = _body, first = True
             ' True while the page holds only empty paragraphs: a page break then starts no new page.
             Dim blank As Boolean = True
@@ -175,7 +175,7 @@ Namespace SubSystems.TE
         End Function
 
         ''' <summary>Header or footer: each of its paragraphs on one line, page fields showing the page number.</summary>
-        Private Sub PrintBand(g As Graphics, d As TDoc, r As Rectangle, y As Single, st As PrintState)
+        Private Sub PrintBand(ByVal g As Graphics, ByVal d As TDoc, ByVal r As Rectangle, ByVal y As Single, ByVal st As PrintState)
             If d.Text.Length <= 1 Then Return
             For l = 0 To d.Lines - 1
                 For Each row In Layout(g, d, l, r.Width, st, True)
@@ -185,7 +185,7 @@ Namespace SubSystems.TE
             Next
         End Sub
 
-        Private Function FontOf(fi As Integer, st As PrintState) As Font
+        Private Function FontOf(ByVal fi As Integer, ByVal st As PrintState) As Font
             Dim f As Font = Nothing
             If Not st.Fonts.TryGetValue(fi, f) Then
                 Dim x = _formats(fi), fs = FontStyle.Regular
@@ -204,7 +204,7 @@ Namespace SubSystems.TE
         End Function
 
         ''' <summary>Breaks one paragraph into rows that fit the width (hundredths of an inch).</summary>
-        Private Function Layout(g As Graphics, d As TDoc, line As Integer, width As Single, st As PrintState, Optional band As Boolean = False) As List(Of PRow)
+        Private Function Layout(ByVal g As Graphics, ByVal d As TDoc, ByVal line As Integer, ByVal width As Single, ByVal st As PrintState, Optional ByVal band As Boolean = False) As List(Of PRow)
             Dim sf = CType(StringFormat.GenericTypographic.Clone(), StringFormat)
             sf.FormatFlags = sf.FormatFlags Or StringFormatFlags.MeasureTrailingSpaces
             Dim s = d.Starts(line), m = d.MarkAt(line), mf = _formats(d.Formats(m))
@@ -246,7 +246,7 @@ Namespace SubSystems.TE
             Return rows
         End Function
 
-        Private Sub DrawRow(g As Graphics, row As PRow, x0 As Single, y As Single, st As PrintState)
+        Private Sub DrawRow(ByVal g As Graphics, ByVal row As PRow, ByVal x0 As Single, ByVal y As Single, ByVal st As PrintState)
             Dim x = x0 + row.Left
             Dim sf = StringFormat.GenericTypographic
             For Each it In row.Items

@@ -9,7 +9,7 @@ Namespace SubSystems.TE
 #Region "Writing"
         ''' <summary>RTF of the characters [a, b) of d. whole adds the style sheet, page set-up, header and
         ''' footer; view writes only what the on-screen RichTextBox shows, text unchanged.</summary>
-        Friend Function WriteRtf(d As TDoc, a As Integer, b As Integer, whole As Boolean, view As Boolean) As String
+        Friend Function WriteRtf(ByVal d As TDoc, ByVal a As Integer, ByVal b As Integer, ByVal whole As Boolean, ByVal view As Boolean) As String
             Dim fonts As New List(Of String), colors As New List(Of Integer)
             Dim body As New StringBuilder
             WriteParas(body, d, a, b, whole, view, fonts, colors)
@@ -45,7 +45,7 @@ Namespace SubSystems.TE
             Return o.ToString()
         End Function
 
-        Private Sub WriteParas(o As StringBuilder, d As TDoc, a As Integer, b As Integer, whole As Boolean, view As Boolean, fonts As List(Of String), colors As List(Of Integer))
+        Private Sub WriteParas(ByVal o As StringBuilder, ByVal d As TDoc, ByVal a As Integer, ByVal b As Integer, ByVal whole As Boolean, ByVal view As Boolean, ByVal fonts As List(Of String), ByVal colors As List(Of Integer))
             If b <= a Then Return
             Dim nums = If(view, Nothing, ListNumbers(d))
             Dim lastRow = ""
@@ -75,7 +75,7 @@ Namespace SubSystems.TE
         End Sub
 
         ''' <summary>Row definition for the table row that starts at line: one \cellx per cell.</summary>
-        Private Function RowDef(d As TDoc, line As Integer) As String
+        Private Function RowDef(ByVal d As TDoc, ByVal line As Integer) As String
             Dim f = _formats(d.Formats(d.MarkAt(line)))
             Dim cells As New List(Of Fmt)
             For l = line To d.Lines - 1
@@ -97,7 +97,7 @@ Namespace SubSystems.TE
             Return s.ToString()
         End Function
 
-        Private Sub WriteRuns(o As StringBuilder, d As TDoc, a As Integer, b As Integer, view As Boolean, fonts As List(Of String), colors As List(Of Integer), Optional inField As Boolean = False)
+        Private Sub WriteRuns(ByVal o As StringBuilder, ByVal d As TDoc, ByVal a As Integer, ByVal b As Integer, ByVal view As Boolean, ByVal fonts As List(Of String), ByVal colors As List(Of Integer), Optional ByVal inField As Boolean = False)
             Dim k = a
             While k < b
                 Dim f = _formats(d.Formats(k))
@@ -137,7 +137,7 @@ Namespace SubSystems.TE
             End While
         End Sub
 
-        Private Function CharProps(f As Fmt, view As Boolean, fonts As List(Of String), colors As List(Of Integer)) As String
+        Private Function CharProps(ByVal f As Fmt, ByVal view As Boolean, ByVal fonts As List(Of String), ByVal colors As List(Of Integer)) As String
             Dim fi = fonts.IndexOf(f.Font)
             If fi < 0 Then fonts.Add(f.Font) : fi = fonts.Count - 1
             Dim s = "\f" & fi & "\fs" & CInt(f.Size * 2)
@@ -153,13 +153,13 @@ Namespace SubSystems.TE
             Return s
         End Function
 
-        Private Shared Function ColorNo(c As Color, colors As List(Of Integer)) As Integer
+        Private Shared Function ColorNo(ByVal c As Color, ByVal colors As List(Of Integer)) As Integer
             Dim i = colors.IndexOf(c.ToArgb())
             If i < 0 Then colors.Add(c.ToArgb()) : i = colors.Count - 1
             Return i + 1
         End Function
 
-        Private Shared Function ParaProps(f As Fmt, view As Boolean, fonts As List(Of String)) As String
+        Private Shared Function ParaProps(ByVal f As Fmt, ByVal view As Boolean, ByVal fonts As List(Of String)) As String
             Dim s = If(view OrElse f.Style = 0, "", "\s" & f.Style)
             s &= {"", "\qc", "\qr", "\qj"}(Math.Max(0, Math.Min(f.Align, 3)))
             If view Then Return s
@@ -177,12 +177,12 @@ Namespace SubSystems.TE
             Return s
         End Function
 
-        Private Shared Function SectProps(f As Fmt) As String
+        Private Shared Function SectProps(ByVal f As Fmt) As String
             Return If(f.Landscape, "\lndscpsxn\pgwsxn15840\pghsxn12240", "\pgwsxn12240\pghsxn15840") &
                 "\marglsxn" & f.MarL & "\margrsxn" & f.MarR & "\margtsxn" & f.MarT & "\margbsxn" & f.MarB
         End Function
 
-        Private Shared Function Esc(s As String) As String
+        Private Shared Function Esc(ByVal s As String) As String
             Dim o As New StringBuilder
             For Each ch In s
                 Select Case ch
@@ -197,7 +197,7 @@ Namespace SubSystems.TE
         End Function
 
         ''' <summary>The number or bullet text of each listed paragraph, by line.</summary>
-        Friend Function ListNumbers(d As TDoc) As Dictionary(Of Integer, String)
+        Friend Function ListNumbers(ByVal d As TDoc) As Dictionary(Of Integer, String)
             Dim res As New Dictionary(Of Integer, String), counts As New Dictionary(Of Integer, Integer()), run = 0
             For line = 0 To d.Lines - 1
                 Dim f = _formats(d.Formats(d.MarkAt(line)))
@@ -228,7 +228,7 @@ Namespace SubSystems.TE
             Return res
         End Function
 
-        Private Function ListTemplate(orId As Integer, level As Integer) As String
+        Private Function ListTemplate(ByVal orId As Integer, ByVal level As Integer) As String
             If orId <= _listOverrides.Count Then
                 Dim lst = _listOverrides(orId - 1)
                 If lst > 0 AndAlso lst <= _lists.Count AndAlso Not String.IsNullOrEmpty(_lists(lst - 1)(level)) Then Return _lists(lst - 1)(level)
@@ -246,7 +246,7 @@ Namespace SubSystems.TE
 #End Region
 
 #Region "Reading"
-        Friend Shared Function IsRtf(s As String) As Boolean
+        Friend Shared Function IsRtf(ByVal s As String) As Boolean
             Return s IsNot Nothing AndAlso s.TrimStart().StartsWith("{\rtf", StringComparison.Ordinal)
         End Function
 
@@ -279,7 +279,7 @@ Namespace SubSystems.TE
             Private _i, _tbl, _row, _col, _ver, _cacheVer, _cacheIdx As Integer, _inTbl, _sawRtf As Boolean, _cacheSt As St
             Public Body As New Target, Header, Footer As Target, Last As Fmt
 
-            Sub New(t As Tern, s As String)
+            Sub New(ByVal t As Tern, ByVal s As String)
                 _t = t : _s = s
                 Parse()
             End Sub
@@ -311,7 +311,7 @@ Namespace SubSystems.TE
                 Last = st.F
             End Sub
 
-            Private Sub EndGroup(st As St, p As St)
+            Private Sub EndGroup(ByVal st As St, ByVal p As St)
                 If st.Dest = p.Dest Then Return
                 Select Case st.Dest
                     Case "style"
@@ -342,7 +342,7 @@ Namespace SubSystems.TE
                 End Select
             End Sub
 
-            Private Sub Control(st As St)
+            Private Sub Control(ByVal st As St)
                 _i += 1
                 If _i >= _s.Length Then Return
                 Dim c = _s(_i)
@@ -377,7 +377,7 @@ Namespace SubSystems.TE
                 Word(st, w, CInt(If(neg, -p, p)), hasP)
             End Sub
 
-            Private Sub Word(st As St, w As String, p As Integer, hasP As Boolean)
+            Private Sub Word(ByVal st As St, ByVal w As String, ByVal p As Integer, ByVal hasP As Boolean)
                 If w = "bin" Then _i += Math.Max(0, p) : Return
                 If st.Dest = "skip" Then Return
                 _ver += 1
@@ -501,15 +501,15 @@ Namespace SubSystems.TE
                 End Select
             End Sub
 
-            Private Shared Sub SetBit(f As Fmt, bit As Integer, isOn As Boolean)
+            Private Shared Sub SetBit(ByVal f As Fmt, ByVal bit As Integer, ByVal isOn As Boolean)
                 f.Bits = If(isOn, f.Bits Or bit, f.Bits And Not bit)
             End Sub
 
-            Private Shared Function ColorOf(st As St, n As Integer) As Color
+            Private Shared Function ColorOf(ByVal st As St, ByVal n As Integer) As Color
                 Return If(n > 0 AndAlso n < st.Tb.Colors.Count, st.Tb.Colors(n), Color.Empty)
             End Function
 
-            Private Sub Txt(st As St, c As Char)
+            Private Sub Txt(ByVal st As St, ByVal c As Char)
                 Select Case st.Dest
                     Case "", "header", "footer"
                         If st Is _cacheSt AndAlso _ver = _cacheVer Then Add(st.Tg, c, _cacheIdx) : Return
@@ -540,7 +540,7 @@ Namespace SubSystems.TE
 
             ''' <summary>The field instruction as kept in a format: HYPERLINK "x", MERGEFIELD name, PAGE, or the
             ''' program's own name; Nothing for fields whose result is plain text (TOC, REF...).</summary>
-            Private Shared Function FieldInst(fl As Field) As String
+            Private Shared Function FieldInst(ByVal fl As Field) As String
                 Dim s = fl.Inst.ToString().Trim()
                 Dim w = s.Split(" "c)(0).ToUpperInvariant()
                 Select Case w
@@ -552,7 +552,7 @@ Namespace SubSystems.TE
                 End Select
             End Function
 
-            Private Sub Par(st As St, cell As Boolean)
+            Private Sub Par(ByVal st As St, ByVal cell As Boolean)
                 If st.Dest <> "" AndAlso st.Dest <> "header" AndAlso st.Dest <> "footer" Then Return
                 Dim f = st.F.Clone(), tg = st.Tg
                 f.Link = Nothing : f.Field = Nothing : f.Pict = 0
@@ -568,7 +568,7 @@ Namespace SubSystems.TE
                 If cell Then _col += 1
             End Sub
 
-            Private Shared Sub Add(tg As Target, c As Char, fi As Integer)
+            Private Shared Sub Add(ByVal tg As Target, ByVal c As Char, ByVal fi As Integer)
                 tg.Text.Append(c)
                 tg.Formats.Add(fi)
             End Sub

@@ -6,12 +6,12 @@ Namespace SubSystems.TE
         Private Sub Kick()
             If Not _timer.Enabled Then _timer.Start()
         End Sub
-        Private Sub _timer_Tick(sender As Object, e As EventArgs) Handles _timer.Tick
+        Private Sub _timer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles _timer.Tick
             _timer.Stop()
             _undoArmed = True
             If IsHandleCreated Then SyncView()
         End Sub
-        Protected Overrides Sub OnHandleCreated(e As EventArgs)
+        Protected Overrides Sub OnHandleCreated(ByVal e As EventArgs)
             MyBase.OnHandleCreated(e)
             _viewDirty = True
             Kick()
@@ -55,7 +55,7 @@ Namespace SubSystems.TE
         End Sub
 
         ''' <summary>Takes what the user changed in the view into the body: the span between the common start and end.</summary>
-        Private Sub _textBox_TextChanged(sender As Object, e As EventArgs) Handles _textBox.TextChanged
+        Private Sub _textBox_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles _textBox.TextChanged
             If _rendering OrElse _viewDirty Then Return
             Dim d = _body, v = If(_marks, _textBox.Text.Replace(ChrW(182), ""), _textBox.Text), m = d.Text.Length - 1, p = 0, s = 0
             Dim lim = Math.Min(v.Length, m)
@@ -75,13 +75,13 @@ Namespace SubSystems.TE
             RaiseEvent UpdateToolbar(Me)
         End Sub
         ''' <summary>A body position in the view, and a view position in the body, counting the shown ¶ marks.</summary>
-        Private Function ViewPos(i As Integer) As Integer
+        Private Function ViewPos(ByVal i As Integer) As Integer
             Return If(_marks, i + _body.Text.Substring(0, Math.Min(i, _body.Text.Length)).Count(Function(c) c = vbLf), i)
         End Function
-        Private Function BodyPos(i As Integer) As Integer
+        Private Function BodyPos(ByVal i As Integer) As Integer
             Return If(_marks, i - _textBox.Text.Substring(0, Math.Min(i, _textBox.TextLength)).Count(Function(c) c = ChrW(182)), i)
         End Function
-        Private Sub _textBox_SelectionChanged(sender As Object, e As EventArgs) Handles _textBox.SelectionChanged, _textBox.MouseUp, _textBox.KeyUp
+        Private Sub _textBox_SelectionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles _textBox.SelectionChanged, _textBox.MouseUp, _textBox.KeyUp
             If _rendering OrElse _viewDirty Then Return
             If TakeSel() Then RaiseEvent UpdateToolbar(Me)
         End Sub
@@ -94,7 +94,7 @@ Namespace SubSystems.TE
             Return True
         End Function
 
-        Private Sub _textBox_KeyDown(sender As Object, e As KeyEventArgs) Handles _textBox.KeyDown
+        Private Sub _textBox_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles _textBox.KeyDown
             OnKeyDown(e)
             If e.Handled OrElse e.SuppressKeyPress Then e.SuppressKeyPress = True : Return
             If _viewDirty Then Render()
@@ -118,13 +118,13 @@ Namespace SubSystems.TE
             End If
             RaiseEvent Action(Me, 1, id)
         End Sub
-        Private Sub _textBox_KeyPress(sender As Object, e As KeyPressEventArgs) Handles _textBox.KeyPress
+        Private Sub _textBox_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles _textBox.KeyPress
             OnKeyPress(e)
             If Not e.Handled AndAlso e.KeyChar >= " "c AndAlso Not _textBox.ReadOnly AndAlso Protects(0) Then e.Handled = True
         End Sub
         ''' <summary>True (with the program's message 32) when the user's edit would touch protected text:
         ''' kind 0 types at the caret or over the selection, 1 deletes forward, -1 backward.</summary>
-        Private Function Protects(kind As Integer) As Boolean
+        Private Function Protects(ByVal kind As Integer) As Boolean
             Dim d = _body, a = d.SelStart, b = d.SelEnd, hit = False
             Dim prot = Function(i As Integer) i >= 0 AndAlso i < d.Text.Length AndAlso (_formats(d.Formats(i)).Bits And 512) <> 0
             If a = b AndAlso kind = 0 Then
@@ -140,16 +140,16 @@ Namespace SubSystems.TE
             Return hit
         End Function
 
-        Private Sub _textBox_MouseDown(sender As Object, e As MouseEventArgs) Handles _textBox.MouseDown
+        Private Sub _textBox_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles _textBox.MouseDown
             _undoArmed = True
             OnMouseDown(e)
         End Sub
-        Private Sub _textBox_MouseClick(sender As Object, e As MouseEventArgs) Handles _textBox.MouseClick
+        Private Sub _textBox_MouseClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles _textBox.MouseClick
             If Not _viewDirty Then TakeSel()
             OnMouseClick(e)
             If e.Button = MouseButtons.Left AndAlso Not _linkDblClick Then FollowLink()
         End Sub
-        Private Sub _textBox_DoubleClick(sender As Object, e As EventArgs) Handles _textBox.DoubleClick
+        Private Sub _textBox_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles _textBox.DoubleClick
             If Not _viewDirty Then TakeSel()
             OnDoubleClick(e)
             If _linkDblClick Then FollowLink()
@@ -165,7 +165,7 @@ Namespace SubSystems.TE
             RaiseEvent Hypertext(Me, link)
         End Sub
 
-        Private Sub _textBox_DragOver(sender As Object, e As DragEventArgs) Handles _textBox.DragEnter, _textBox.DragOver
+        Private Sub _textBox_DragOver(ByVal sender As Object, ByVal e As DragEventArgs) Handles _textBox.DragEnter, _textBox.DragOver
             Dim eff = DragDropEffects.None
             If Not _textBox.ReadOnly AndAlso e.Data.GetDataPresent(DataFormats.Text) Then
                 eff = e.AllowedEffect And (DragDropEffects.Copy Or DragDropEffects.Move)
@@ -173,7 +173,7 @@ Namespace SubSystems.TE
             End If
             e.Effect = eff
         End Sub
-        Private Sub _textBox_DragDrop(sender As Object, e As DragEventArgs) Handles _textBox.DragDrop
+        Private Sub _textBox_DragDrop(ByVal sender As Object, ByVal e As DragEventArgs) Handles _textBox.DragDrop
             If e.Effect = DragDropEffects.None Then Return
             If _viewDirty Then Render()
             Dim p = _textBox.GetCharIndexFromPosition(_textBox.PointToClient(New Point(e.X, e.Y)))
@@ -182,7 +182,7 @@ Namespace SubSystems.TE
             InsertTerText(CStr(e.Data.GetData(DataFormats.Text)))
         End Sub
 
-        Protected Overrides Sub OnGotFocus(e As EventArgs)
+        Protected Overrides Sub OnGotFocus(ByVal e As EventArgs)
             MyBase.OnGotFocus(e)
             _textBox.Focus()
         End Sub
@@ -191,22 +191,22 @@ Namespace SubSystems.TE
                 Return MyBase.Focused OrElse _textBox.Focused
             End Get
         End Property
-        Protected Overrides Sub OnBackColorChanged(e As EventArgs)
+        Protected Overrides Sub OnBackColorChanged(ByVal e As EventArgs)
             MyBase.OnBackColorChanged(e)
             _textBox.BackColor = BackColor
         End Sub
-        Protected Overrides Sub OnCursorChanged(e As EventArgs)
+        Protected Overrides Sub OnCursorChanged(ByVal e As EventArgs)
             MyBase.OnCursorChanged(e)
             _textBox.Cursor = Cursor
         End Sub
-        Protected Overrides Sub OnContextMenuStripChanged(e As EventArgs)
+        Protected Overrides Sub OnContextMenuStripChanged(ByVal e As EventArgs)
             MyBase.OnContextMenuStripChanged(e)
             _textBox.ContextMenuStrip = ContextMenuStrip
         End Sub
 
 #Region "Commands"
         ''' <summary>Runs an editor command: Preprocess may cancel it with TerIgnoreCommand, Action follows it.</summary>
-        Public Sub TerCommand(id As Integer)
+        Public Sub TerCommand(ByVal id As Integer)
             _ignore = False
             RaiseEvent Preprocess(Me, 1, id)
             If _ignore Then _ignore = False : Return
