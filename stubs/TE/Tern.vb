@@ -45,7 +45,8 @@ Namespace SubSystems.TE
         Private _preview As FlowLayoutPanel
 
         Public Sub New()
-            _formats.Add(New Fmt) : _formatIndexes(_formats(0).Key()) = 0
+            _formats.Add(New Fmt)
+            _formatIndexes(_formats(0).Key()) = 0
             BackColor = SystemColors.Window
             Controls.Add(_textBox)
         End Sub
@@ -163,9 +164,9 @@ Namespace SubSystems.TE
             End If
             Return _zoom
         End Function
-        Public Sub TerSetPageBkColor(ByVal c As Color)
-            _pageBack = c
-            _textBox.BackColor = c
+        Public Sub TerSetPageBkColor(ByVal pageColor As Color)
+            _pageBack = pageColor
+            _textBox.BackColor = pageColor
         End Sub
         Public Function TerGetParam(ByVal id As Integer) As Integer
             Return If(id = 4, _styles.Count, 0)
@@ -185,176 +186,221 @@ Namespace SubSystems.TE
 #End Region
 
 #Region "Model plumbing"
-        Friend Function Intern(ByVal f As Fmt) As Integer
-            Dim k = f.Key(), i As Integer
-            If _formatIndexes.TryGetValue(k, i) Then Return i
-            _formats.Add(f) : _formatIndexes(k) = _formats.Count - 1
+        Friend Function Intern(ByVal format As Fmt) As Integer
+            Dim key As String = format.Key()
+            Dim index As Integer
+            If _formatIndexes.TryGetValue(key, index) Then Return index
+            _formats.Add(format)
+            _formatIndexes(key) = _formats.Count - 1
             Return _formats.Count - 1
         End Function
-        Friend Function AddPic(ByVal p As Pic) As Integer
-            _pictures.Add(p)
+        Friend Function AddPic(ByVal picture As Pic) As Integer
+            _pictures.Add(picture)
             Return _pictures.Count
         End Function
         Friend Function NewTableId() As Integer
             _nextTable += 1
             Return _nextTable
         End Function
-        Friend Function StyleFromRtf(ByVal name As String, ByVal f As Fmt) As Integer
-            Dim id = TerGetStyleId(name)
+        Friend Function StyleFromRtf(ByVal name As String, ByVal format As Fmt) As Integer
+            Dim id As Integer = TerGetStyleId(name)
             If id >= 0 Then Return id
-            Dim s = f.CharOnly()
-            s.TakePara(f)
-            _styles.Add(New TStyle With {.Name = name, .Format = s})
+            Dim styleFormat As Fmt = format.CharOnly()
+            styleFormat.TakePara(format)
+            _styles.Add(New TStyle With {.Name = name, .Format = styleFormat})
             Return _styles.Count - 1
         End Function
 
-        Private Shared Function Clean(ByVal s As String) As String
-            If s Is Nothing Then Return ""
-            Return s.Replace(ChrW(0), "").Replace(vbCrLf, vbLf).Replace(vbCr, vbLf)
+        Private Shared Function Clean(ByVal text As String) As String
+            If text Is Nothing Then Return ""
+            Return text.Replace(ChrW(0), "").Replace(vbCrLf, vbLf).Replace(vbCr, vbLf)
         End Function
-        Private Function MarkFmt(ByVal d As TDoc, ByVal line As Integer) As Fmt
-            Return _formats(d.Formats(d.MarkAt(line)))
+        Private Function MarkFmt(ByVal doc As TDoc, ByVal line As Integer) As Fmt
+            Return _formats(doc.Formats(doc.MarkAt(line)))
         End Function
         ''' <summary>Position of (line, col), col clamped to the line and its line feed.</summary>
-        Private Shared Function RC(ByVal d As TDoc, ByVal line As Integer, ByVal col As Integer) As Integer
-            If line >= d.Lines Then Return d.Text.Length - 1
-            Dim s = d.LineStart(line)
-            Return s + Math.Max(0, Math.Min(col, d.MarkAt(line) + 1 - s))
+        Private Shared Function RC(ByVal doc As TDoc, ByVal line As Integer, ByVal col As Integer) As Integer
+            If line >= doc.Lines Then Return doc.Text.Length - 1
+            Dim lineStart As Integer = doc.LineStart(line)
+            Return lineStart + Math.Max(0, Math.Min(col, doc.MarkAt(line) + 1 - lineStart))
         End Function
         ''' <summary>The character format that typed or inserted text takes at the caret.</summary>
-        Private Function InsFmt(ByVal d As TDoc) As Integer
-            If _insertFormat >= 0 AndAlso d Is _current Then Return _insertFormat
-            Dim p = Math.Min(d.Caret, d.Text.Length - 1)
-            Dim src = If(p > 0 AndAlso d.Text(p - 1) <> LF, d.Formats(p - 1), d.Formats(p))
-            Return Intern(_formats(src).CharOnly())
+        Private Function InsFmt(ByVal doc As TDoc) As Integer
+            If _insertFormat >= 0 AndAlso doc Is _current Then Return _insertFormat
+            Dim position As Integer = Math.Min(doc.Caret, doc.Text.Length - 1)
+            Dim source As Integer = If(position > 0 AndAlso doc.Text(position - 1) <> LF, doc.Formats(position - 1), doc.Formats(position))
+            Return Intern(_formats(source).CharOnly())
         End Function
 
-        Private Sub BeginEdit(ByVal d As TDoc)
-            If d Is _body AndAlso _undoArmed Then
-                _undo.Add(d.Snapshot()) : _redo.Clear() : _undoArmed = False
+        Private Sub BeginEdit(ByVal doc As TDoc)
+            If doc Is _body AndAlso _undoArmed Then
+                _undo.Add(doc.Snapshot())
+                _redo.Clear()
+                _undoArmed = False
                 If _undo.Count > 30 Then _undo.RemoveAt(0)
             End If
         End Sub
-        Private Sub Changed(ByVal d As TDoc)
+        Private Sub Changed(ByVal doc As TDoc)
             _modified = True
-            d.Changed()
-            If d Is _body Then _viewDirty = True : Kick()
+            doc.Changed()
+            If doc Is _body Then
+                _viewDirty = True
+                Kick()
+            End If
         End Sub
-        Private Sub SetSel(ByVal d As TDoc, ByVal a As Integer, ByVal c As Integer)
-            d.Anchor = Math.Max(0, Math.Min(a, d.Text.Length - 1)) : d.Caret = Math.Max(0, Math.Min(c, d.Text.Length - 1))
-            _insertFormat = -1 : _columnSelection = Nothing
-            If d Is _body Then _selDirty = True : Kick()
+        Private Sub SetSel(ByVal doc As TDoc, ByVal anchor As Integer, ByVal caret As Integer)
+            doc.Anchor = Math.Max(0, Math.Min(anchor, doc.Text.Length - 1))
+            doc.Caret = Math.Max(0, Math.Min(caret, doc.Text.Length - 1))
+            _insertFormat = -1
+            _columnSelection = Nothing
+            If doc Is _body Then
+                _selDirty = True
+                Kick()
+            End If
         End Sub
 
-        Private Sub RawInsert(ByVal d As TDoc, ByVal p As Integer, ByVal s As String, ByVal fl As List(Of Integer))
-            BeginEdit(d)
-            d.Text = d.Text.Insert(p, s) : d.Formats.InsertRange(p, fl)
-            If d.Anchor >= p Then d.Anchor += s.Length
-            If d.Caret >= p Then d.Caret += s.Length
-            Changed(d)
+        Private Sub RawInsert(ByVal doc As TDoc, ByVal position As Integer, ByVal text As String, ByVal formats As List(Of Integer))
+            BeginEdit(doc)
+            doc.Text = doc.Text.Insert(position, text)
+            doc.Formats.InsertRange(position, formats)
+            If doc.Anchor >= position Then doc.Anchor += text.Length
+            If doc.Caret >= position Then doc.Caret += text.Length
+            Changed(doc)
         End Sub
-        Private Sub Delete(ByVal d As TDoc, ByVal a As Integer, ByVal n As Integer)
-            n = Math.Min(n, d.Text.Length - 1 - a)
-            If n <= 0 OrElse a < 0 Then Return
-            BeginEdit(d)
-            d.Text = d.Text.Remove(a, n) : d.Formats.RemoveRange(a, n)
-            d.Anchor = If(d.Anchor >= a + n, d.Anchor - n, Math.Min(d.Anchor, a))
-            d.Caret = If(d.Caret >= a + n, d.Caret - n, Math.Min(d.Caret, a))
-            Changed(d)
+        Private Sub Delete(ByVal doc As TDoc, ByVal start As Integer, ByVal count As Integer)
+            count = Math.Min(count, doc.Text.Length - 1 - start)
+            If count <= 0 OrElse start < 0 Then Return
+            BeginEdit(doc)
+            doc.Text = doc.Text.Remove(start, count)
+            doc.Formats.RemoveRange(start, count)
+            doc.Anchor = If(doc.Anchor >= start + count, doc.Anchor - count, Math.Min(doc.Anchor, start))
+            doc.Caret = If(doc.Caret >= start + count, doc.Caret - count, Math.Min(doc.Caret, start))
+            Changed(doc)
         End Sub
-        ''' <summary>Inserts text at p in the insertion format; a new paragraph keeps the split paragraph's format
+        ''' <summary>Inserts text at position in the insertion format; a new paragraph keeps the split paragraph's format
         ''' and takes over its page or section break.</summary>
-        Private Sub InsertPlain(ByVal d As TDoc, ByVal p As Integer, ByVal text As String)
+        Private Sub InsertPlain(ByVal doc As TDoc, ByVal position As Integer, ByVal text As String)
             text = Clean(text)
             If text.Length = 0 Then Return
-            BeginEdit(d)
-            Dim cf = InsFmt(d), mk = d.MarkAt(d.LineOf(p))
-            Dim mf = _formats(d.Formats(mk)).Clone()
-            mf.TakeChar(_formats(cf))
-            Dim m1 = Intern(mf), m2 = m1
-            If mf.PageBreak OrElse mf.SectBreak Then
-                Dim g = mf.Clone()
-                g.PageBreak = False : g.SectBreak = False
-                m2 = Intern(g)
+            BeginEdit(doc)
+            Dim charFormat As Integer = InsFmt(doc)
+            Dim markPosition As Integer = doc.MarkAt(doc.LineOf(position))
+            Dim markFormat As Fmt = _formats(doc.Formats(markPosition)).Clone()
+            markFormat.TakeChar(_formats(charFormat))
+            Dim firstMark As Integer = Intern(markFormat)
+            Dim laterMarks As Integer = firstMark
+            If markFormat.PageBreak OrElse markFormat.SectBreak Then
+                Dim unbroken As Fmt = markFormat.Clone()
+                unbroken.PageBreak = False
+                unbroken.SectBreak = False
+                laterMarks = Intern(unbroken)
             End If
-            Dim fl As New List(Of Integer)(text.Length), first = True
-            For Each ch In text
-                If ch = LF Then fl.Add(If(first, m1, m2)) : first = False Else fl.Add(cf)
+            Dim formats As New List(Of Integer)(text.Length)
+            Dim first As Boolean = True
+            For Each character As Char In text
+                If character = LF Then
+                    formats.Add(If(first, firstMark, laterMarks))
+                    first = False
+                Else
+                    formats.Add(charFormat)
+                End If
             Next
             If Not first Then
-                Dim old = _formats(d.Formats(mk)).Clone()
-                If m1 <> m2 Then old.PageBreak = False : old.SectBreak = False
-                d.Formats(mk) = Intern(old)
+                Dim splitFormat As Fmt = _formats(doc.Formats(markPosition)).Clone()
+                If firstMark <> laterMarks Then
+                    splitFormat.PageBreak = False
+                    splitFormat.SectBreak = False
+                End If
+                doc.Formats(markPosition) = Intern(splitFormat)
             End If
-            RawInsert(d, p, text, fl)
+            RawInsert(doc, position, text, formats)
         End Sub
         ''' <summary>Changes the format of the characters in the ranges through act.</summary>
-        Private Sub ForRanges(ByVal d As TDoc, ByVal ranges As IEnumerable(Of Integer()), ByVal act As Action(Of Fmt, Boolean))
+        Private Sub ForRanges(ByVal doc As TDoc, ByVal ranges As IEnumerable(Of Integer()), ByVal act As Action(Of Fmt, Boolean))
             Dim cache As New Dictionary(Of Long, Integer)
-            BeginEdit(d)
-            For Each r In ranges
-                For i = Math.Max(0, r(0)) To Math.Min(r(1), d.Text.Length) - 1
-                    Dim mark = d.Text(i) = LF, old = d.Formats(i), nw As Integer
-                    Dim key = CLng(old) * 2 + If(mark, 1, 0)
-                    If Not cache.TryGetValue(key, nw) Then
-                        Dim c = _formats(old).Clone()
-                        act(c, mark)
-                        nw = Intern(c) : cache(key) = nw
+            BeginEdit(doc)
+            For Each range As Integer() In ranges
+                For i As Integer = Math.Max(0, range(0)) To Math.Min(range(1), doc.Text.Length) - 1
+                    Dim isMark As Boolean = doc.Text(i) = LF
+                    Dim oldIndex As Integer = doc.Formats(i)
+                    Dim newIndex As Integer
+                    Dim key As Long = CLng(oldIndex) * 2 + If(isMark, 1, 0)
+                    If Not cache.TryGetValue(key, newIndex) Then
+                        Dim format As Fmt = _formats(oldIndex).Clone()
+                        act(format, isMark)
+                        newIndex = Intern(format)
+                        cache(key) = newIndex
                     End If
-                    d.Formats(i) = nw
+                    doc.Formats(i) = newIndex
                 Next
             Next
-            Changed(d)
+            Changed(doc)
         End Sub
-        Private Function SelRanges(ByVal d As TDoc) As List(Of Integer())
+        Private Function SelRanges(ByVal doc As TDoc) As List(Of Integer())
             If _columnSelection IsNot Nothing Then Return _columnSelection
-            Dim res As New List(Of Integer())
-            If d.SelStart < d.SelEnd Then res.Add({d.SelStart, d.SelEnd})
-            Return res
+            Dim ranges As New List(Of Integer())
+            If doc.SelStart < doc.SelEnd Then ranges.Add({doc.SelStart, doc.SelEnd})
+            Return ranges
         End Function
         ''' <summary>Character formatting: the style being edited, else the selection, else the insertion format.</summary>
         Private Sub CharOp(ByVal act As Action(Of Fmt))
-            If _editStyle >= 0 Then act(_styles(_editStyle).Format) : Return
-            Dim d = _current, rs = SelRanges(d)
-            If rs.Count = 0 Then
-                Dim f = _formats(InsFmt(d)).Clone()
-                act(f)
-                _insertFormat = Intern(f)
+            If _editStyle >= 0 Then
+                act(_styles(_editStyle).Format)
+                Return
+            End If
+            Dim doc As TDoc = _current
+            Dim ranges As List(Of Integer()) = SelRanges(doc)
+            If ranges.Count = 0 Then
+                Dim format As Fmt = _formats(InsFmt(doc)).Clone()
+                act(format)
+                _insertFormat = Intern(format)
             Else
-                ForRanges(d, rs, Sub(f, m) act(f))
+                ForRanges(doc, ranges, Sub(format, isMark) act(format))
             End If
         End Sub
         ''' <summary>Paragraph formatting: the style being edited, else the paragraphs of the selection or caret.</summary>
         Private Sub ParaOp(ByVal act As Action(Of Fmt))
-            If _editStyle >= 0 Then act(_styles(_editStyle).Format) : Return
-            Dim d = _current
-            ForRanges(d, ParaMarks(d), Sub(f, m) If m Then act(f))
+            If _editStyle >= 0 Then
+                act(_styles(_editStyle).Format)
+                Return
+            End If
+            Dim doc As TDoc = _current
+            ForRanges(doc, ParaMarks(doc), Sub(format, isMark) If isMark Then act(format))
         End Sub
-        Private Function ParaMarks(ByVal d As TDoc) As List(Of Integer())
-            Dim res As New List(Of Integer())
-            For Each r In If(_columnSelection, New List(Of Integer()) From {New Integer() {d.SelStart, d.SelEnd}})
-                For l = d.LineOf(r(0)) To d.LineOf(Math.Max(r(0), r(1) - 1))
-                    Dim m = d.MarkAt(l)
-                    res.Add({m, m + 1})
+        Private Function ParaMarks(ByVal doc As TDoc) As List(Of Integer())
+            Dim marks As New List(Of Integer())
+            For Each range As Integer() In If(_columnSelection, New List(Of Integer()) From {New Integer() {doc.SelStart, doc.SelEnd}})
+                For line As Integer = doc.LineOf(range(0)) To doc.LineOf(Math.Max(range(0), range(1) - 1))
+                    Dim mark As Integer = doc.MarkAt(line)
+                    marks.Add({mark, mark + 1})
                 Next
             Next
-            Return res
+            Return marks
         End Function
 #End Region
 
 #Region "Text in and out"
         ''' <summary>Replaces the document; a new empty one keeps the page margins of the old.</summary>
         Private Sub Load(ByVal text As String)
-            Dim old = MarkFmt(_body, 0), f0 As New Fmt With {.MarL = old.MarL, .MarR = old.MarR, .MarT = old.MarT, .MarB = old.MarB}
-            _body = New TDoc : _header = New TDoc : _footer = New TDoc : _current = _body
-            _body.Formats(0) = Intern(f0)
-            _undo.Clear() : _redo.Clear() : _insertFormat = -1 : _columnSelection = Nothing : _editStyle = -1
+            Dim oldFormat As Fmt = MarkFmt(_body, 0)
+            Dim pageFormat As New Fmt With {.MarL = oldFormat.MarL, .MarR = oldFormat.MarR, .MarT = oldFormat.MarT, .MarB = oldFormat.MarB}
+            _body = New TDoc
+            _header = New TDoc
+            _footer = New TDoc
+            _current = _body
+            _body.Formats(0) = Intern(pageFormat)
+            _undo.Clear()
+            _redo.Clear()
+            _insertFormat = -1
+            _columnSelection = Nothing
+            _editStyle = -1
             If Not String.IsNullOrEmpty(text) Then
                 InsertRtfBuf(text, 0, 0)
             End If
             SetSel(_body, 0, 0)
             Changed(_body)
-            _modified = False : _undoArmed = True
+            _modified = False
+            _undoArmed = True
             If _preview IsNot Nothing Then TogglePreview()
         End Sub
 
@@ -377,46 +423,54 @@ Namespace SubSystems.TE
             InsertTerText(text, repaint)
         End Sub
         ''' <summary>Inserts an RTF (or plain text) buffer at (line, col), at the caret for -1, at the end for -2.</summary>
-        Public Sub InsertRtfBuf(ByVal buf As String, Optional ByVal line As Integer = -1, Optional ByVal col As Integer = -1, Optional ByVal repaint As Boolean = True)
-            If String.IsNullOrEmpty(buf) Then Return
-            Dim d = _current
-            Dim p = If(line = -1, d.Caret, If(line < -1, d.Text.Length - 1, RC(d, line, col)))
-            If Not IsRtf(buf) Then SetSel(d, p, p) : InsertTerText(buf) : Return
-            InsertRtf(d, p, buf, True)
+        Public Sub InsertRtfBuf(ByVal buffer As String, Optional ByVal line As Integer = -1, Optional ByVal col As Integer = -1, Optional ByVal repaint As Boolean = True)
+            If String.IsNullOrEmpty(buffer) Then Return
+            Dim doc As TDoc = _current
+            Dim position As Integer = If(line = -1, doc.Caret, If(line < -1, doc.Text.Length - 1, RC(doc, line, col)))
+            If Not IsRtf(buffer) Then
+                SetSel(doc, position, position)
+                InsertTerText(buffer)
+                Return
+            End If
+            InsertRtf(doc, position, buffer, True)
         End Sub
-        ''' <summary>Inserts RTF at p. The last paragraph mark of a buffer that ends a document is not inserted: its
-        ''' last paragraph runs on into the paragraph at p, which takes that paragraph's format when it was empty.</summary>
-        Private Sub InsertRtf(ByVal d As TDoc, ByVal p As Integer, ByVal buf As String, ByVal endsDocument As Boolean)
-            Dim r As New Reader(Me, buf)
-            Dim text As String = r.Body.Text.ToString()
-            Dim formats As List(Of Integer) = r.Body.Formats
+        ''' <summary>Inserts RTF at position. The last paragraph mark of a buffer that ends a document is not inserted: its
+        ''' last paragraph runs on into the paragraph at position, which takes that paragraph's format when it was empty.</summary>
+        Private Sub InsertRtf(ByVal doc As TDoc, ByVal position As Integer, ByVal rtf As String, ByVal endsDocument As Boolean)
+            Dim parsed As New Reader(Me, rtf)
+            Dim text As String = parsed.Body.Text.ToString()
+            Dim formats As List(Of Integer) = parsed.Body.Formats
             If endsDocument AndAlso text.EndsWith(LF) Then
-                BeginEdit(d)
-                If d.Text(p) = LF AndAlso (p = 0 OrElse d.Text(p - 1) = LF) Then d.Formats(p) = formats(formats.Count - 1)
+                BeginEdit(doc)
+                If doc.Text(position) = LF AndAlso (position = 0 OrElse doc.Text(position - 1) = LF) Then doc.Formats(position) = formats(formats.Count - 1)
                 text = text.Remove(text.Length - 1)
                 formats.RemoveAt(formats.Count - 1)
-                Changed(d)
+                Changed(doc)
             End If
-            If text.Length > 0 Then RawInsert(d, p, text, formats)
-            If d Is _body Then
-                If r.Header IsNot Nothing Then _header = ToDoc(r.Header)
-                If r.Footer IsNot Nothing Then _footer = ToDoc(r.Footer)
+            If text.Length > 0 Then RawInsert(doc, position, text, formats)
+            If doc Is _body Then
+                If parsed.Header IsNot Nothing Then _header = ToDoc(parsed.Header)
+                If parsed.Footer IsNot Nothing Then _footer = ToDoc(parsed.Footer)
             End If
-            SetSel(d, p + text.Length, p + text.Length)
+            SetSel(doc, position + text.Length, position + text.Length)
         End Sub
-        Private Function ToDoc(ByVal t As Reader.Target) As TDoc
-            Dim d As New TDoc With {.Text = t.Text.ToString(), .Formats = t.Formats}
-            If Not d.Text.EndsWith(LF) Then d.Text &= LF : d.Formats.Add(0)
-            Return d
+        Private Function ToDoc(ByVal part As Reader.Target) As TDoc
+            Dim doc As New TDoc With {.Text = part.Text.ToString(), .Formats = part.Formats}
+            If Not doc.Text.EndsWith(LF) Then
+                doc.Text &= LF
+                doc.Formats.Add(0)
+            End If
+            Return doc
         End Function
 
         Public Function ReadTerFile(ByVal path As String) As Boolean
             If Not File.Exists(path) Then Return False
-            Dim bytes = File.ReadAllBytes(path)
+            Dim bytes As Byte() = File.ReadAllBytes(path)
             If bytes.Length > 1 AndAlso bytes(0) = &H50 AndAlso bytes(1) = &H4B Then ' a zip: a Word document
                 Load("")
                 ReadDocx(bytes)
-                SetSel(_body, 0, 0) : _modified = False
+                SetSel(_body, 0, 0)
+                _modified = False
             Else
                 Load(File.ReadAllText(path))
             End If
@@ -427,25 +481,25 @@ Namespace SubSystems.TE
         End Sub
         ''' <summary>The text paragraphs of a .docx, with bold, italic and underline.</summary>
         Private Sub ReadDocx(ByVal bytes As Byte())
-            Using z As New System.IO.Compression.ZipArchive(New MemoryStream(bytes))
-                Dim x As New System.Xml.XmlDocument
-                Using s = z.GetEntry("word/document.xml").Open()
-                    x.Load(s)
+            Using archive As New System.IO.Compression.ZipArchive(New MemoryStream(bytes))
+                Dim xml As New System.Xml.XmlDocument
+                Using stream As Stream = archive.GetEntry("word/document.xml").Open()
+                    xml.Load(stream)
                 End Using
-                Dim ns As New System.Xml.XmlNamespaceManager(x.NameTable)
-                ns.AddNamespace("w", "http://schemas.openxmlformats.org/wordprocessingml/2006/main")
-                For Each para As System.Xml.XmlNode In x.SelectNodes("//w:body//w:p", ns)
-                    For Each run As System.Xml.XmlNode In para.SelectNodes(".//w:r", ns)
-                        Dim f As New Fmt
-                        If run.SelectSingleNode("w:rPr/w:b", ns) IsNot Nothing Then f.Bits += 2
-                        If run.SelectSingleNode("w:rPr/w:i", ns) IsNot Nothing Then f.Bits += 4
-                        If run.SelectSingleNode("w:rPr/w:u", ns) IsNot Nothing Then f.Bits += 1
-                        Dim t As New StringBuilder
-                        For Each n As System.Xml.XmlNode In run.ChildNodes
-                            t.Append(If(n.LocalName = "t", n.InnerText, If(n.LocalName = "tab", vbTab, If(n.LocalName = "br", " ", ""))))
+                Dim namespaces As New System.Xml.XmlNamespaceManager(xml.NameTable)
+                namespaces.AddNamespace("w", "http://schemas.openxmlformats.org/wordprocessingml/2006/main")
+                For Each para As System.Xml.XmlNode In xml.SelectNodes("//w:body//w:p", namespaces)
+                    For Each run As System.Xml.XmlNode In para.SelectNodes(".//w:r", namespaces)
+                        Dim format As New Fmt
+                        If run.SelectSingleNode("w:rPr/w:b", namespaces) IsNot Nothing Then format.Bits += 2
+                        If run.SelectSingleNode("w:rPr/w:i", namespaces) IsNot Nothing Then format.Bits += 4
+                        If run.SelectSingleNode("w:rPr/w:u", namespaces) IsNot Nothing Then format.Bits += 1
+                        Dim runText As New StringBuilder
+                        For Each node As System.Xml.XmlNode In run.ChildNodes
+                            runText.Append(If(node.LocalName = "t", node.InnerText, If(node.LocalName = "tab", vbTab, If(node.LocalName = "br", " ", ""))))
                         Next
-                        _insertFormat = Intern(f)
-                        InsertTerText(t.ToString())
+                        _insertFormat = Intern(format)
+                        InsertTerText(runText.ToString())
                     Next
                     InsertTerText(vbLf)
                 Next
@@ -470,41 +524,46 @@ Namespace SubSystems.TE
         End Function
 
         Public Function TerGetWordCount(Optional ByVal kind As Integer = 1) As Integer
-            Dim n = 0
-            For Each w In _body.Text.Split({" "c, vbTab(0), LF, ChrW(160)}, StringSplitOptions.RemoveEmptyEntries)
-                If w.Any(Function(c) Char.IsLetterOrDigit(c)) Then n += 1
+            Dim count As Integer = 0
+            For Each word As String In _body.Text.Split({" "c, vbTab(0), LF, ChrW(160)}, StringSplitOptions.RemoveEmptyEntries)
+                If word.Any(Function(character) Char.IsLetterOrDigit(character)) Then count += 1
             Next
-            Return n
+            Return count
         End Function
 
         ''' <summary>Searches (flags: 1 whole word, 2 match case, &amp;H10 backward, &amp;H20 in the selection) and
         ''' returns the position or -1; with flag 4 replaces the text at [start, end] and returns 1 when it did.</summary>
         Public Function TerSearchReplace2(ByVal search As String, ByVal replace As String, ByVal flags As Integer, ByVal start As Integer, ByVal [end] As Integer) As Integer
-            Dim d = _current, n = If(search, "").Length
-            If n = 0 Then Return -1
-            Dim cmp = If((flags And 2) <> 0, StringComparison.Ordinal, StringComparison.OrdinalIgnoreCase)
-            Dim match = Function(i As Integer) As Boolean
-                            If i < 0 OrElse i + n > d.Text.Length - 1 OrElse String.Compare(d.Text, i, search, 0, n, cmp) <> 0 Then Return False
-                            If (flags And 1) = 0 Then Return True
-                            Return (i = 0 OrElse Not Char.IsLetterOrDigit(d.Text(i - 1))) AndAlso (i + n >= d.Text.Length OrElse Not Char.IsLetterOrDigit(d.Text(i + n)))
-                        End Function
+            Dim doc As TDoc = _current
+            Dim length As Integer = If(search, "").Length
+            If length = 0 Then Return -1
+            Dim comparison As StringComparison = If((flags And 2) <> 0, StringComparison.Ordinal, StringComparison.OrdinalIgnoreCase)
+            Dim match As Func(Of Integer, Boolean) = Function(position As Integer) As Boolean
+                                                         If position < 0 OrElse position + length > doc.Text.Length - 1 OrElse String.Compare(doc.Text, position, search, 0, length, comparison) <> 0 Then Return False
+                                                         If (flags And 1) = 0 Then Return True
+                                                         Return (position = 0 OrElse Not Char.IsLetterOrDigit(doc.Text(position - 1))) AndAlso (position + length >= doc.Text.Length OrElse Not Char.IsLetterOrDigit(doc.Text(position + length)))
+                                                     End Function
             If (flags And 4) <> 0 Then
-                If [end] - start + 1 <> n OrElse Not match(start) Then Return 0
-                SetSel(d, start, start)
-                _insertFormat = Intern(_formats(d.Formats(start)).CharOnly())
-                Delete(d, start, n)
-                InsertPlain(d, start, replace)
+                If [end] - start + 1 <> length OrElse Not match(start) Then Return 0
+                SetSel(doc, start, start)
+                _insertFormat = Intern(_formats(doc.Formats(start)).CharOnly())
+                Delete(doc, start, length)
+                InsertPlain(doc, start, replace)
                 _insertFormat = -1
                 Return 1
             End If
-            Dim lo = 0, hi = d.Text.Length - 1
-            If (flags And &H20) <> 0 AndAlso d.SelStart < d.SelEnd Then lo = d.SelStart : hi = d.SelEnd
+            Dim rangeStart As Integer = 0
+            Dim rangeEnd As Integer = doc.Text.Length - 1
+            If (flags And &H20) <> 0 AndAlso doc.SelStart < doc.SelEnd Then
+                rangeStart = doc.SelStart
+                rangeEnd = doc.SelEnd
+            End If
             If (flags And &H10) <> 0 Then
-                For i = If(start > 0, Math.Min(start - 1, hi - n), hi - n) To lo Step -1
+                For i As Integer = If(start > 0, Math.Min(start - 1, rangeEnd - length), rangeEnd - length) To rangeStart Step -1
                     If match(i) Then Return i
                 Next
             Else
-                For i = Math.Max(start, lo) To hi - n
+                For i As Integer = Math.Max(start, rangeStart) To rangeEnd - length
                     If match(i) Then Return i
                 Next
             End If
@@ -514,8 +573,8 @@ Namespace SubSystems.TE
 
 #Region "Cursor and selection"
         Public Sub SetTerCursorPos(Optional ByVal line As Integer = -1, Optional ByVal col As Integer = 0, Optional ByVal repaint As Boolean = True)
-            Dim p = If(line < 0, _current.Text.Length - 1, RC(_current, line, col))
-            SetSel(_current, p, p)
+            Dim position As Integer = If(line < 0, _current.Text.Length - 1, RC(_current, line, col))
+            SetSel(_current, position, position)
         End Sub
         Public Sub GetTerCursorPos(ByRef line As Integer, ByRef col As Integer)
             line = _current.LineOf(_current.Caret)
@@ -535,11 +594,16 @@ Namespace SubSystems.TE
         End Sub
         ''' <summary>Length of the line with its paragraph mark; text gets the line, the mark as a carriage return.</summary>
         Public Function TerGetLine(ByVal line As Integer, ByRef text As String, ByRef widths As Integer()) As Integer
-            If line < 0 OrElse line >= _current.Lines Then text = "" : widths = New Integer() {} : Return 0
-            Dim s = _current.Starts(line), m = _current.MarkAt(line)
-            text = _current.Text.Substring(s, m - s) & vbCr
-            widths = New Integer(m - s) {}
-            Return m - s + 1
+            If line < 0 OrElse line >= _current.Lines Then
+                text = ""
+                widths = New Integer() {}
+                Return 0
+            End If
+            Dim lineStart As Integer = _current.Starts(line)
+            Dim mark As Integer = _current.MarkAt(line)
+            text = _current.Text.Substring(lineStart, mark - lineStart) & vbCr
+            widths = New Integer(mark - lineStart) {}
+            Return mark - lineStart + 1
         End Function
         Public Sub SelectTerText(ByVal line1 As Integer, ByVal col1 As Integer, ByVal line2 As Integer, ByVal col2 As Integer, Optional ByVal repaint As Boolean = True)
             SetSel(_current, RC(_current, line1, col1), RC(_current, line2, col2))
@@ -548,8 +612,8 @@ Namespace SubSystems.TE
             SetSel(_current, _current.Caret, _current.Caret)
         End Sub
         Public Sub TerSelectParaText(Optional ByVal repaint As Boolean = True)
-            Dim l = _current.LineOf(_current.Caret)
-            SetSel(_current, _current.Starts(l), _current.MarkAt(l))
+            Dim line As Integer = _current.LineOf(_current.Caret)
+            SetSel(_current, _current.Starts(line), _current.MarkAt(line))
         End Sub
         Public Sub TerGetSelection(ByRef line1 As Integer, ByRef col1 As Integer, ByRef line2 As Integer, ByRef col2 As Integer)
             TerAbsToRowCol(_current.Anchor, line1, col1)
@@ -557,111 +621,146 @@ Namespace SubSystems.TE
         End Sub
         ''' <summary>Window position of (line, col): from the view when it is shown, else estimated.</summary>
         Public Sub TerTextPosToPix(ByVal kind As Integer, ByVal line As Integer, ByVal col As Integer, ByRef x As Integer, ByRef y As Integer)
-            Dim p = RC(_current, line, col)
+            Dim position As Integer = RC(_current, line, col)
             If IsHandleCreated AndAlso Not _viewDirty AndAlso _current Is _body Then
-                Dim pt = _textBox.GetPositionFromCharIndex(Math.Min(p, _textBox.TextLength))
-                x = pt.X : y = pt.Y
+                Dim location As Point = _textBox.GetPositionFromCharIndex(Math.Min(position, _textBox.TextLength))
+                x = location.X
+                y = location.Y
             Else
-                x = (p - _current.LineStart(line)) * 7 : y = Math.Max(0, line) * 16
+                x = (position - _current.LineStart(line)) * 7
+                y = Math.Max(0, line) * 16
             End If
         End Sub
         ''' <summary>Finds, from (line, col) on, the next run within a line whose characters have all the style bits.</summary>
         Public Function TerLocateStyle(ByVal bits As Integer, ByRef line As Integer, ByRef col As Integer, ByRef length As Integer) As Boolean
-            Dim d = _current, i = TerRowColToAbs(line, col)
-            While i < d.Text.Length AndAlso (d.Text(i) = LF OrElse (_formats(d.Formats(i)).Bits And bits) <> bits)
-                i += 1
+            Dim doc As TDoc = _current
+            Dim runStart As Integer = TerRowColToAbs(line, col)
+            While runStart < doc.Text.Length AndAlso (doc.Text(runStart) = LF OrElse (_formats(doc.Formats(runStart)).Bits And bits) <> bits)
+                runStart += 1
             End While
-            If i >= d.Text.Length Then Return False
-            Dim j = i
-            While j < d.Text.Length AndAlso d.Text(j) <> LF AndAlso (_formats(d.Formats(j)).Bits And bits) = bits
-                j += 1
+            If runStart >= doc.Text.Length Then Return False
+            Dim runEnd As Integer = runStart
+            While runEnd < doc.Text.Length AndAlso doc.Text(runEnd) <> LF AndAlso (_formats(doc.Formats(runEnd)).Bits And bits) = bits
+                runEnd += 1
             End While
-            TerAbsToRowCol(i, line, col)
-            length = j - i
+            TerAbsToRowCol(runStart, line, col)
+            length = runEnd - runStart
             Return True
         End Function
 
-        Public Sub GetTerFields(ByRef f As tc.StrTerField)
-            GetTerCursorPos(f.CurLine, f.CurCol)
-            f.TotalLines = _current.Lines
-            f.TotalPages = PageStarts().Count
-            f.LinkStyle = _linkStyle : f.LinkColor = _linkColor : f.LinkDblClick = _linkDblClick
+        Public Sub GetTerFields(ByRef fields As tc.StrTerField)
+            GetTerCursorPos(fields.CurLine, fields.CurCol)
+            fields.TotalLines = _current.Lines
+            fields.TotalPages = PageStarts().Count
+            fields.LinkStyle = _linkStyle
+            fields.LinkColor = _linkColor
+            fields.LinkDblClick = _linkDblClick
         End Sub
-        Public Sub SetTerFields(ByVal f As tc.StrTerField)
-            _linkStyle = f.LinkStyle : _linkColor = f.LinkColor : _linkDblClick = f.LinkDblClick
+        Public Sub SetTerFields(ByVal fields As tc.StrTerField)
+            _linkStyle = fields.LinkStyle
+            _linkColor = fields.LinkColor
+            _linkDblClick = fields.LinkDblClick
         End Sub
 #End Region
 
 #Region "Character and paragraph formats, styles, lists"
         Public Sub SetTerFont(ByVal name As String, Optional ByVal repaint As Boolean = True)
             If String.IsNullOrEmpty(name) Then Return
-            CharOp(Sub(f) f.Font = name)
+            CharOp(Sub(format) format.Font = name)
         End Sub
         Public Sub SetTerPointSize(ByVal size As Single, Optional ByVal repaint As Boolean = True)
-            If size > 0 Then CharOp(Sub(f) f.Size = size)
+            If size > 0 Then CharOp(Sub(format) format.Size = size)
         End Sub
         ''' <summary>Style bits: 1 underline, 2 bold, 4 italic, 8 strikeout, &amp;H100 grey, 512 protected.</summary>
         Public Sub SetTerCharStyle(ByVal bits As Integer, Optional ByVal isOn As Boolean = True, Optional ByVal repaint As Boolean = True)
-            CharOp(Sub(f) f.Bits = If(isOn, f.Bits Or bits, f.Bits And Not bits))
+            CharOp(Sub(format) format.Bits = If(isOn, format.Bits Or bits, format.Bits And Not bits))
         End Sub
-        Public Sub SetTerColor(ByVal c As Color, Optional ByVal repaint As Boolean = True)
-            CharOp(Sub(f) f.Fore = c)
+        Public Sub SetTerColor(ByVal textColor As Color, Optional ByVal repaint As Boolean = True)
+            CharOp(Sub(format) format.Fore = textColor)
         End Sub
         Public Function TerGetEffectiveFont() As Integer
             Return InsFmt(_current)
         End Function
         Public Sub GetFontInfo(ByVal fontId As Integer, ByRef typeFace As String, ByRef size As Integer, ByRef style As Integer)
-            Dim f = _formats(Math.Max(0, Math.Min(fontId, _formats.Count - 1)))
-            typeFace = f.Font : size = CInt(f.Size) : style = f.Bits And 15
+            Dim format As Fmt = _formats(Math.Max(0, Math.Min(fontId, _formats.Count - 1)))
+            typeFace = format.Font
+            size = CInt(format.Size)
+            style = format.Bits And 15
         End Sub
         Public Sub TerGetTextColor(ByVal fontId As Integer, ByRef fore As Color, ByRef back As Color)
-            Dim f = _formats(Math.Max(0, Math.Min(fontId, _formats.Count - 1)))
-            fore = If(f.Fore.IsEmpty, Color.Black, f.Fore) : back = If(f.Back.IsEmpty, Color.White, f.Back)
+            Dim format As Fmt = _formats(Math.Max(0, Math.Min(fontId, _formats.Count - 1)))
+            fore = If(format.Fore.IsEmpty, Color.Black, format.Fore)
+            back = If(format.Back.IsEmpty, Color.White, format.Back)
         End Sub
 
         ''' <summary>Alignment flags: 1 centre, 2 right, 1024 left, 2048 justify.</summary>
         Public Sub SetTerParaFmt(ByVal flags As Integer, Optional ByVal isOn As Boolean = True, Optional ByVal repaint As Boolean = True)
-            Dim a = If((flags And 1) <> 0, 1, If((flags And 2) <> 0, 2, If((flags And 2048) <> 0, 3, 0)))
-            ParaOp(Sub(f) f.Align = If(isOn, a, 0))
+            Dim align As Integer = If((flags And 1) <> 0, 1, If((flags And 2) <> 0, 2, If((flags And 2048) <> 0, 3, 0)))
+            ParaOp(Sub(format) format.Align = If(isOn, align, 0))
         End Sub
         Public Sub ParaLeftIndent(ByVal increase As Boolean, Optional ByVal repaint As Boolean = True)
-            ParaOp(Sub(f) f.LeftInd = Math.Max(0, f.LeftInd + If(increase, 360, -360)))
+            ParaOp(Sub(format) format.LeftInd = Math.Max(0, format.LeftInd + If(increase, 360, -360)))
         End Sub
         Public Sub TerSetParaSpacing2(ByVal before As Integer, ByVal after As Integer, ByVal between As Integer, ByVal lineSpacing As Integer, Optional ByVal repaint As Boolean = True)
-            ParaOp(Sub(f)
-                       f.SpBefore = before : f.SpAfter = after : f.SpBetween = between : f.LineSp = lineSpacing
+            ParaOp(Sub(format)
+                       format.SpBefore = before
+                       format.SpAfter = after
+                       format.SpBetween = between
+                       format.LineSp = lineSpacing
                    End Sub)
         End Sub
-        Public Function TerGetParaInfo4(line As Integer, flag As Boolean, ByRef leftIndent As Integer, ByRef rightIndent As Integer, ByRef firstIndent As Integer,
+        Public Function TerGetParaInfo4(ByVal line As Integer, ByVal flag As Boolean, ByRef leftIndent As Integer, ByRef rightIndent As Integer, ByRef firstIndent As Integer,
                                         ByRef tabId As Integer, ByRef styleId As Integer, ByRef cellId As Integer, ByRef parentCellId As Integer,
                                         ByRef shading As Integer, ByRef spaceBefore As Integer, ByRef spaceAfter As Integer, ByRef spaceBetween As Integer,
                                         ByRef flags As Integer, ByRef frameId As Integer, ByRef backColor As Color, ByRef lineSpacing As Integer) As Boolean
-            Dim f = MarkFmt(_current, line)
-            leftIndent = f.LeftInd : rightIndent = f.RightInd : firstIndent = f.FirstInd : tabId = 0 : styleId = f.Style
-            cellId = f.Table : parentCellId = 0 : shading = 0 : spaceBefore = f.SpBefore : spaceAfter = f.SpAfter
-            spaceBetween = f.SpBetween : flags = {1024, 1, 2, 2048}(Math.Max(0, Math.Min(f.Align, 3))) : frameId = 0
-            backColor = If(f.Back.IsEmpty, Color.White, f.Back) : lineSpacing = f.LineSp
+            Dim format As Fmt = MarkFmt(_current, line)
+            leftIndent = format.LeftInd
+            rightIndent = format.RightInd
+            firstIndent = format.FirstInd
+            tabId = 0
+            styleId = format.Style
+            cellId = format.Table
+            parentCellId = 0
+            shading = 0
+            spaceBefore = format.SpBefore
+            spaceAfter = format.SpAfter
+            spaceBetween = format.SpBetween
+            flags = {1024, 1, 2, 2048}(Math.Max(0, Math.Min(format.Align, 3)))
+            frameId = 0
+            backColor = If(format.Back.IsEmpty, Color.White, format.Back)
+            lineSpacing = format.LineSp
             Return True
         End Function
-        Public Sub TerGetLineInfo(line As Integer, ByRef para As Integer, ByRef a As Integer, ByRef b As Integer, ByRef c As Integer,
-                                  ByRef d As Integer, ByRef e As Integer, ByRef f As Integer, ByRef g As Integer)
-            para = line : a = 0 : b = 0 : c = 0 : d = 0 : e = 0 : f = 0 : g = 0
+        ''' <summary>The stand-in keeps no line layout: para gets the line, the other values 0.</summary>
+        Public Sub TerGetLineInfo(ByVal line As Integer, ByRef para As Integer, ByRef info1 As Integer, ByRef info2 As Integer, ByRef info3 As Integer,
+                                  ByRef info4 As Integer, ByRef info5 As Integer, ByRef info6 As Integer, ByRef info7 As Integer)
+            para = line
+            info1 = 0
+            info2 = 0
+            info3 = 0
+            info4 = 0
+            info5 = 0
+            info6 = 0
+            info7 = 0
         End Sub
 
         Public Sub TerSetBulletEx(ByVal isOn As Boolean, ByVal isBullet As Boolean, ByVal start As Integer, ByVal level As Integer, ByVal symbol As Integer, Optional ByVal repaint As Boolean = True)
-            ParaOp(Sub(f)
-                       f.Bullet = If(isOn, If(isBullet, 1, 2), 0)
-                       If isOn Then f.List = 0
+            ParaOp(Sub(format)
+                       format.Bullet = If(isOn, If(isBullet, 1, 2), 0)
+                       If isOn Then format.List = 0
                    End Sub)
         End Sub
-        Public Sub TerGetBulletInfo(kind As Integer, line As Integer, ByRef isBullet As Boolean, ByRef start As Integer, ByRef listId As Integer,
+        Public Sub TerGetBulletInfo(ByVal kind As Integer, ByVal line As Integer, ByRef isBullet As Boolean, ByRef start As Integer, ByRef listId As Integer,
                                     ByRef symbol As Integer, ByRef attrib As Integer)
-            Dim f = MarkFmt(_current, line)
-            isBullet = f.Bullet = 1 : start = If(f.Bullet = 2 OrElse f.List > 0, 1, 0)
-            listId = f.List : symbol = If(f.Bullet = 1, 183, 0) : attrib = 0
+            Dim format As Fmt = MarkFmt(_current, line)
+            isBullet = format.Bullet = 1
+            start = If(format.Bullet = 2 OrElse format.List > 0, 1, 0)
+            listId = format.List
+            symbol = If(format.Bullet = 1, 183, 0)
+            attrib = 0
         End Sub
         ''' <summary>A new list, or the list already made under that name: the paragraphs of all its overrides number on together.</summary>
-        Public Function TerEditList(ByVal begin As Boolean, ByVal id As Integer, ByVal p3 As Boolean, ByVal name As String, ByVal p5 As Boolean, ByVal p6 As Integer) As Integer
+        Public Function TerEditList(ByVal begin As Boolean, ByVal id As Integer, ByVal unusedFlag1 As Boolean, ByVal name As String, ByVal unusedFlag2 As Boolean, ByVal unusedValue As Integer) As Integer
             Dim existing As Integer = If(String.IsNullOrEmpty(name), -1, _listNames.IndexOf(name))
             If existing >= 0 Then Return existing + 1
             _lists.Add(New String(8) {})
@@ -669,56 +768,65 @@ Namespace SubSystems.TE
             Return _lists.Count
         End Function
         ''' <summary>Level numbering template of a list, "~1~.~2~" giving "1.2".</summary>
-        Public Sub TerEditListLevel(begin As Boolean, listId As Integer, level As Integer, start As Integer, p5 As Integer, numType As Integer,
-                                    template As String, p8 As Integer, p9 As Integer)
+        Public Sub TerEditListLevel(ByVal begin As Boolean, ByVal listId As Integer, ByVal level As Integer, ByVal start As Integer, ByVal unusedValue1 As Integer, ByVal numType As Integer,
+                                    ByVal template As String, ByVal unusedValue2 As Integer, ByVal unusedValue3 As Integer)
             If listId > 0 AndAlso listId <= _lists.Count AndAlso level >= 0 AndAlso level <= 8 Then _lists(listId - 1)(level) = template
         End Sub
-        Public Function TerEditListOr(ByVal begin As Boolean, ByVal id As Integer, ByVal p3 As Boolean, ByVal listId As Integer, ByVal p5 As Boolean, ByVal p6 As Integer) As Integer
+        Public Function TerEditListOr(ByVal begin As Boolean, ByVal id As Integer, ByVal unusedFlag1 As Boolean, ByVal listId As Integer, ByVal unusedFlag2 As Boolean, ByVal unusedValue As Integer) As Integer
             _listOverrides.Add(listId)
             Return _listOverrides.Count
         End Function
-        Public Sub TerSetParaList(ByVal p1 As Boolean, ByVal p2 As Integer, ByVal listOrId As Integer, ByVal level As Integer, Optional ByVal repaint As Boolean = True)
-            ParaOp(Sub(f)
-                       f.List = Math.Max(0, listOrId) : f.Level = level : f.Bullet = 0
+        Public Sub TerSetParaList(ByVal unusedFlag As Boolean, ByVal unusedValue As Integer, ByVal listOrId As Integer, ByVal level As Integer, Optional ByVal repaint As Boolean = True)
+            ParaOp(Sub(format)
+                       format.List = Math.Max(0, listOrId)
+                       format.Level = level
+                       format.Bullet = 0
                    End Sub)
         End Sub
 
         Public Function TerGetStyleId(ByVal name As String) As Integer
-            Return _styles.FindIndex(Function(s) String.Equals(s.Name, name, StringComparison.OrdinalIgnoreCase))
+            Return _styles.FindIndex(Function(style) String.Equals(style.Name, name, StringComparison.OrdinalIgnoreCase))
         End Function
         Public Function TerGetStyleInfo(ByVal id As Integer, ByRef name As String, ByRef type As Integer) As Boolean
-            If id < 0 OrElse id >= _styles.Count Then name = "" : Return False
-            name = _styles(id).Name : type = 2
+            If id < 0 OrElse id >= _styles.Count Then
+                name = ""
+                Return False
+            End If
+            name = _styles(id).Name
+            type = 2
             Return True
         End Function
         ''' <summary>Begins (True) or ends editing a named style; between the two, the format calls change the style.
         ''' A new style starts from the format at the caret. Ending applies what changed to its paragraphs.</summary>
         Public Function TerEditStyle(ByVal begin As Boolean, ByVal name As String, Optional ByVal create As Boolean = True, Optional ByVal type As Integer = 2, Optional ByVal repaint As Boolean = True) As Integer
-            Dim id = TerGetStyleId(name)
+            Dim id As Integer = TerGetStyleId(name)
             If begin Then
                 If id < 0 Then
                     If Not create Then Return -1
-                    Dim f = _formats(InsFmt(_current)).CharOnly()
-                    f.TakePara(MarkFmt(_current, _current.LineOf(_current.Caret)))
-                    _styles.Add(New TStyle With {.Name = name, .Format = f})
+                    Dim format As Fmt = _formats(InsFmt(_current)).CharOnly()
+                    format.TakePara(MarkFmt(_current, _current.LineOf(_current.Caret)))
+                    _styles.Add(New TStyle With {.Name = name, .Format = format})
                     id = _styles.Count - 1
                 End If
-                _editStyle = id : _editStyleBefore = _styles(id).Format.Clone()
+                _editStyle = id
+                _editStyleBefore = _styles(id).Format.Clone()
             ElseIf _editStyle >= 0 Then
-                Dim sid = _editStyle, o = _editStyleBefore, n = _styles(sid).Format
+                Dim styleId As Integer = _editStyle
+                Dim before As Fmt = _editStyleBefore
+                Dim after As Fmt = _styles(styleId).Format
                 _editStyle = -1
-                For Each d In {_body, _header, _footer}
-                    Dim rs As New List(Of Integer())
-                    For l = 0 To d.Lines - 1
-                        If MarkFmt(d, l).Style = sid Then rs.Add({d.Starts(l), d.MarkAt(l) + 1})
+                For Each doc As TDoc In {_body, _header, _footer}
+                    Dim ranges As New List(Of Integer())
+                    For line As Integer = 0 To doc.Lines - 1
+                        If MarkFmt(doc, line).Style = styleId Then ranges.Add({doc.Starts(line), doc.MarkAt(line) + 1})
                     Next
-                    If rs.Count > 0 Then ForRanges(d, rs, Sub(f, m)
-                                                              If n.Font <> o.Font Then f.Font = n.Font
-                                                              If n.Size <> o.Size Then f.Size = n.Size
-                                                              If n.Fore <> o.Fore Then f.Fore = n.Fore
-                                                              f.Bits = (f.Bits And Not (n.Bits Xor o.Bits)) Or (n.Bits And (n.Bits Xor o.Bits))
-                                                              If m Then f.TakePara(n)
-                                                          End Sub)
+                    If ranges.Count > 0 Then ForRanges(doc, ranges, Sub(format, isMark)
+                                                                        If after.Font <> before.Font Then format.Font = after.Font
+                                                                        If after.Size <> before.Size Then format.Size = after.Size
+                                                                        If after.Fore <> before.Fore Then format.Fore = after.Fore
+                                                                        format.Bits = (format.Bits And Not (after.Bits Xor before.Bits)) Or (after.Bits And (after.Bits Xor before.Bits))
+                                                                        If isMark Then format.TakePara(after)
+                                                                    End Sub)
                 Next
             End If
             Return id
@@ -726,15 +834,20 @@ Namespace SubSystems.TE
         ''' <summary>Gives the paragraphs of the selection or caret the style: its paragraph and character formats.</summary>
         Public Sub TerSelectParaStyle(ByVal id As Integer, Optional ByVal repaint As Boolean = True)
             If id < 0 OrElse id >= _styles.Count Then Return
-            Dim s = _styles(id).Format, d = _current, rs As New List(Of Integer())
-            For Each r In ParaMarks(d)
-                Dim l = d.LineOf(r(0))
-                rs.Add({d.Starts(l), r(1)})
+            Dim styleFormat As Fmt = _styles(id).Format
+            Dim doc As TDoc = _current
+            Dim ranges As New List(Of Integer())
+            For Each mark As Integer() In ParaMarks(doc)
+                Dim line As Integer = doc.LineOf(mark(0))
+                ranges.Add({doc.Starts(line), mark(1)})
             Next
-            ForRanges(d, rs, Sub(f, m)
-                                 f.TakeChar(s)
-                                 If m Then f.TakePara(s) : f.Style = id
-                             End Sub)
+            ForRanges(doc, ranges, Sub(format, isMark)
+                                       format.TakeChar(styleFormat)
+                                       If isMark Then
+                                           format.TakePara(styleFormat)
+                                           format.Style = id
+                                       End If
+                                   End Sub)
         End Sub
 #End Region
 
@@ -746,84 +859,104 @@ Namespace SubSystems.TE
             Break(True)
         End Sub
         ''' <summary>The paragraph at the caret (split off when the caret is inside a line) starts a new page or section.</summary>
-        Private Sub Break(ByVal sect As Boolean)
-            Dim d = _current
-            If d.Caret <> d.Starts(d.LineOf(d.Caret)) Then InsertTerText(vbLf)
-            Dim l = d.LineOf(d.Caret), sf = MarkFmt(d, SectionStart(d, l))
-            ForRanges(d, {New Integer() {d.MarkAt(l), d.MarkAt(l) + 1}}, Sub(f, m)
-                                                                            If sect Then f.SectBreak = True : f.Landscape = sf.Landscape : f.MarL = sf.MarL : f.MarR = sf.MarR : f.MarT = sf.MarT : f.MarB = sf.MarB Else f.PageBreak = True
-                                                                        End Sub)
+        Private Sub Break(ByVal isSection As Boolean)
+            Dim doc As TDoc = _current
+            If doc.Caret <> doc.Starts(doc.LineOf(doc.Caret)) Then InsertTerText(vbLf)
+            Dim line As Integer = doc.LineOf(doc.Caret)
+            Dim sectionFormat As Fmt = MarkFmt(doc, SectionStart(doc, line))
+            ForRanges(doc, {New Integer() {doc.MarkAt(line), doc.MarkAt(line) + 1}}, Sub(format, isMark)
+                                                                                         If isSection Then
+                                                                                             format.SectBreak = True
+                                                                                             format.Landscape = sectionFormat.Landscape
+                                                                                             format.MarL = sectionFormat.MarL
+                                                                                             format.MarR = sectionFormat.MarR
+                                                                                             format.MarT = sectionFormat.MarT
+                                                                                             format.MarB = sectionFormat.MarB
+                                                                                         Else
+                                                                                             format.PageBreak = True
+                                                                                         End If
+                                                                                     End Sub)
         End Sub
-        Private Function SectionStart(ByVal d As TDoc, ByVal line As Integer) As Integer
-            For l = Math.Min(line, d.Lines - 1) To 1 Step -1
-                If MarkFmt(d, l).SectBreak Then Return l
+        Private Function SectionStart(ByVal doc As TDoc, ByVal line As Integer) As Integer
+            For candidate As Integer = Math.Min(line, doc.Lines - 1) To 1 Step -1
+                If MarkFmt(doc, candidate).SectBreak Then Return candidate
             Next
             Return 0
         End Function
         Private Function SectionStarts() As List(Of Integer)
-            Dim res As New List(Of Integer) From {0}
-            For l = 1 To _body.Lines - 1
-                If MarkFmt(_body, l).SectBreak Then res.Add(l)
+            Dim starts As New List(Of Integer) From {0}
+            For line As Integer = 1 To _body.Lines - 1
+                If MarkFmt(_body, line).SectBreak Then starts.Add(line)
             Next
-            Return res
+            Return starts
         End Function
         Private Function SectionOf(ByVal line As Integer) As Integer
-            Return SectionStarts().FindLastIndex(Function(s) s <= line)
+            Return SectionStarts().FindLastIndex(Function(start) start <= line)
         End Function
         ''' <summary>Pages as the breaks make them: the first lines of the pages. A page break on a page that so far
         ''' holds only empty paragraphs starts no new page.</summary>
         Private Function PageStarts() As List(Of Integer)
-            Dim res As New List(Of Integer) From {0}
+            Dim starts As New List(Of Integer) From {0}
             Dim blank As Boolean = _body.MarkAt(0) = 0
-            For l = 1 To _body.Lines - 1
-                Dim f = MarkFmt(_body, l)
-                If f.SectBreak OrElse (f.PageBreak AndAlso Not blank) Then
-                    res.Add(l)
+            For line As Integer = 1 To _body.Lines - 1
+                Dim format As Fmt = MarkFmt(_body, line)
+                If format.SectBreak OrElse (format.PageBreak AndAlso Not blank) Then
+                    starts.Add(line)
                     blank = True
                 End If
-                blank = blank AndAlso _body.MarkAt(l) = _body.Starts(l)
+                blank = blank AndAlso _body.MarkAt(line) = _body.Starts(line)
             Next
-            Return res
+            Return starts
         End Function
-        ''' <summary>Applies act to the first paragraph of the current section, of every section (-1), or of section n.</summary>
+        ''' <summary>Applies act to the first paragraph of the current section, of every section (-1), or of section sect.</summary>
         Private Sub SectOp(ByVal sect As Integer, ByVal act As Action(Of Fmt))
-            Dim lines = If(sect = -1, SectionStarts(), New List(Of Integer) From {
+            Dim lines As List(Of Integer) = If(sect = -1, SectionStarts(), New List(Of Integer) From {
                 If(sect >= 0, SectionStarts()(Math.Min(sect, SectionStarts().Count - 1)), SectionStart(_body, _body.LineOf(_body.Caret)))})
-            ForRanges(_body, lines.Select(Function(l) New Integer() {_body.MarkAt(l), _body.MarkAt(l) + 1}), Sub(f, m) act(f))
+            ForRanges(_body, lines.Select(Function(line) New Integer() {_body.MarkAt(line), _body.MarkAt(line) + 1}), Sub(format, isMark) act(format))
         End Sub
         Public Sub TerSetSectOrient(Optional ByVal portrait As Boolean = True, Optional ByVal repaint As Boolean = True)
-            SectOp(-2, Sub(f) f.Landscape = Not portrait)
+            SectOp(-2, Sub(format) format.Landscape = Not portrait)
         End Sub
-        ''' <summary>Margins in twips for the current section (-2), every section (-1) or section n; -1 keeps a margin.</summary>
+        ''' <summary>Margins in twips for the current section (-2), every section (-1) or section sect; -1 keeps a margin.</summary>
         Public Sub TerSetMarginEx(ByVal sect As Integer, ByVal left As Integer, ByVal right As Integer, ByVal top As Integer, ByVal bottom As Integer, ByVal header As Integer, ByVal footer As Integer, Optional ByVal repaint As Boolean = True)
-            SectOp(sect, Sub(f)
-                             If left >= 0 Then f.MarL = left
-                             If right >= 0 Then f.MarR = right
-                             If top >= 0 Then f.MarT = top
-                             If bottom >= 0 Then f.MarB = bottom
+            SectOp(sect, Sub(format)
+                             If left >= 0 Then format.MarL = left
+                             If right >= 0 Then format.MarR = right
+                             If top >= 0 Then format.MarT = top
+                             If bottom >= 0 Then format.MarB = bottom
                          End Sub)
         End Sub
         Public Function TerGetMarginEx(ByVal sect As Integer, ByRef left As Integer, ByRef right As Integer, ByRef top As Integer, ByRef bottom As Integer, ByRef header As Integer, ByRef footer As Integer) As Integer
-            Dim f = MarkFmt(_body, SectionStart(_body, _body.LineOf(_body.Caret)))
-            left = f.MarL : right = f.MarR : top = f.MarT : bottom = f.MarB : header = 720 : footer = 720
+            Dim format As Fmt = MarkFmt(_body, SectionStart(_body, _body.LineOf(_body.Caret)))
+            left = format.MarL
+            right = format.MarR
+            top = format.MarT
+            bottom = format.MarB
+            header = 720
+            footer = 720
             Return SectionStarts().Count
         End Function
         Public Sub TerGetSectInfo(ByRef sect As Integer, ByRef leftMargin As Integer, ByRef defaultHeader As Boolean, ByRef topMargin As Integer)
-            Dim l = _body.LineOf(_body.Caret), f = MarkFmt(_body, SectionStart(_body, l))
-            sect = SectionOf(l) : leftMargin = f.MarL : defaultHeader = True : topMargin = f.MarT
+            Dim line As Integer = _body.LineOf(_body.Caret)
+            Dim format As Fmt = MarkFmt(_body, SectionStart(_body, line))
+            sect = SectionOf(line)
+            leftMargin = format.MarL
+            defaultHeader = True
+            topMargin = format.MarT
         End Sub
-        Public Sub TerSetSectEx(ByVal sect As Integer, ByVal leftMargin As Integer, Optional ByVal flag As Object = 0, Optional ByVal p4 As Integer = 0)
-            If leftMargin > 0 Then SectOp(-2, Sub(f) f.MarL = leftMargin)
+        Public Sub TerSetSectEx(ByVal sect As Integer, ByVal leftMargin As Integer, Optional ByVal flag As Object = 0, Optional ByVal unusedValue As Integer = 0)
+            If leftMargin > 0 Then SectOp(-2, Sub(format) format.MarL = leftMargin)
         End Sub
         Public Sub TerGetPageCount(ByRef count As Integer, ByRef first As Integer)
-            count = PageStarts().Count : first = 0
+            count = PageStarts().Count
+            first = 0
         End Sub
         Public Function TerPageFromLine(ByVal line As Integer) As Integer
-            Return PageStarts().FindLastIndex(Function(s) s <= line)
+            Return PageStarts().FindLastIndex(Function(start) start <= line)
         End Function
         Public Function TerGetPageFirstLine(ByVal page As Integer) As Integer
-            Dim ps = PageStarts()
-            Return ps(Math.Max(0, Math.Min(page, ps.Count - 1)))
+            Dim starts As List(Of Integer) = PageStarts()
+            Return starts(Math.Max(0, Math.Min(page, starts.Count - 1)))
         End Function
         Public Function TerGetPageSect(ByVal page As Integer) As Integer
             Return SectionOf(TerGetPageFirstLine(page))
@@ -836,19 +969,20 @@ Namespace SubSystems.TE
             Return Not MarkFmt(_body, SectionStart(_body, TerGetPageFirstLine(page))).Landscape
         End Function
         Public Sub TerGetPageOrientEx(ByVal page As Integer, ByRef width As Integer, ByRef orient As Integer)
-            Dim land = Not TerGetPageOrient(page)
-            width = If(land, 15840, 12240) : orient = If(land, 1, 0)
+            Dim landscape As Boolean = Not TerGetPageOrient(page)
+            width = If(landscape, 15840, 12240)
+            orient = If(landscape, 1, 0)
         End Sub
         Public Sub TerPosPage(ByVal page As Integer)
             _current = _body
-            Dim p = _body.LineStart(TerGetPageFirstLine(page))
-            SetSel(_body, p, p)
+            Dim position As Integer = _body.LineStart(TerGetPageFirstLine(page))
+            SetSel(_body, position, position)
         End Sub
         ''' <summary>Moves editing into the header (isHeader) or footer, at its start (pos 0) or end; command 677 returns.</summary>
         Public Sub TerPosHdrFtr(ByVal sect As Integer, ByVal isHeader As Boolean, ByVal pos As Integer, Optional ByVal repaint As Boolean = True)
             _current = If(isHeader, _header, _footer)
-            Dim p = If(pos = 0, 0, _current.Text.Length - 1)
-            SetSel(_current, p, p)
+            Dim position As Integer = If(pos = 0, 0, _current.Text.Length - 1)
+            SetSel(_current, position, position)
         End Sub
         Public Sub TerPosHdrFtrEx(ByVal sect As Integer, ByVal kind As Char, ByVal pos As Integer, Optional ByVal repaint As Boolean = True)
             TerPosHdrFtr(sect, kind = ChrW(17), pos, repaint)
