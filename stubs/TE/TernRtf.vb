@@ -7,237 +7,257 @@ Namespace SubSystems.TE
         Private Const LF As Char = TDoc.LF
 
 #Region "Writing"
-        ''' <summary>RTF of the characters [a, b) of d. whole adds the style sheet, page set-up, header and
+        ''' <summary>RTF of the characters [rangeStart, rangeEnd) of doc. whole adds the style sheet, page set-up, header and
         ''' footer; view writes only what the on-screen RichTextBox shows, text unchanged.</summary>
-        Friend Function WriteRtf(ByVal d As TDoc, ByVal a As Integer, ByVal b As Integer, ByVal whole As Boolean, ByVal view As Boolean) As String
-            Dim fonts As New List(Of String), colors As New List(Of Integer)
+        Friend Function WriteRtf(ByVal doc As TDoc, ByVal rangeStart As Integer, ByVal rangeEnd As Integer, ByVal whole As Boolean, ByVal view As Boolean) As String
+            Dim fonts As New List(Of String)
+            Dim colors As New List(Of Integer)
             Dim body As New StringBuilder
-            WriteParas(body, d, a, b, whole, view, fonts, colors)
+            WriteParas(body, doc, rangeStart, rangeEnd, whole, view, fonts, colors)
             Dim extra As New StringBuilder
             If whole AndAlso Not view Then
                 extra.Append("{\stylesheet")
-                For i = 0 To _styles.Count - 1
+                For i As Integer = 0 To _styles.Count - 1
                     extra.Append("{\s" & i & ParaProps(_styles(i).Format, False, fonts) & CharProps(_styles(i).Format, False, fonts, colors) & " " & Esc(_styles(i).Name) & ";}")
                 Next
                 extra.Append("}")
-                Dim f0 = _formats(d.Formats(d.MarkAt(0)))
-                extra.Append(If(f0.Landscape, "\landscape\paperw15840\paperh12240", "\paperw12240\paperh15840"))
-                extra.Append("\margl" & f0.MarL & "\margr" & f0.MarR & "\margt" & f0.MarT & "\margb" & f0.MarB & "\sectd" & SectProps(f0))
+                Dim firstFormat As Fmt = _formats(doc.Formats(doc.MarkAt(0)))
+                extra.Append(If(firstFormat.Landscape, "\landscape\paperw15840\paperh12240", "\paperw12240\paperh15840"))
+                extra.Append("\margl" & firstFormat.MarL & "\margr" & firstFormat.MarR & "\margt" & firstFormat.MarT & "\margb" & firstFormat.MarB & "\sectd" & SectProps(firstFormat))
                 If _pageBack <> Color.Empty Then extra.Append("{\*\background{\shp{\*\shpinst{\sp{\sn fillColor}{\sv " & (_pageBack.R + _pageBack.G * 256 + _pageBack.B * 65536) & "}}}}}")
-                For Each hf In {_header, _footer}
-                    If hf.Text.Length > 1 Then
-                        extra.Append(If(hf Is _header, "{\header ", "{\footer "))
-                        WriteParas(extra, hf, 0, hf.Text.Length, False, False, fonts, colors)
+                For Each band As TDoc In {_header, _footer}
+                    If band.Text.Length > 1 Then
+                        extra.Append(If(band Is _header, "{\header ", "{\footer "))
+                        WriteParas(extra, band, 0, band.Text.Length, False, False, fonts, colors)
                         extra.Append("}")
                     End If
                 Next
             End If
-            Dim o As New StringBuilder("{\rtf1\ansi\ansicpg1252\deff0{\fonttbl")
-            For i = 0 To fonts.Count - 1
-                o.Append("{\f" & i & "\fnil " & fonts(i) & ";}")
+            Dim rtf As New StringBuilder("{\rtf1\ansi\ansicpg1252\deff0{\fonttbl")
+            For i As Integer = 0 To fonts.Count - 1
+                rtf.Append("{\f" & i & "\fnil " & fonts(i) & ";}")
             Next
-            o.Append("}{\colortbl;")
-            For Each c In colors
-                Dim cc = Color.FromArgb(c)
-                o.Append("\red" & cc.R & "\green" & cc.G & "\blue" & cc.B & ";")
+            rtf.Append("}{\colortbl;")
+            For Each argb As Integer In colors
+                Dim tableColor As Color = Color.FromArgb(argb)
+                rtf.Append("\red" & tableColor.R & "\green" & tableColor.G & "\blue" & tableColor.B & ";")
             Next
-            o.Append("}").Append(extra).Append(vbCrLf).Append(body).Append("}")
-            Return o.ToString()
+            rtf.Append("}").Append(extra).Append(vbCrLf).Append(body).Append("}")
+            Return rtf.ToString()
         End Function
 
-        Private Sub WriteParas(ByVal o As StringBuilder, ByVal d As TDoc, ByVal a As Integer, ByVal b As Integer, ByVal whole As Boolean, ByVal view As Boolean, ByVal fonts As List(Of String), ByVal colors As List(Of Integer))
-            If b <= a Then Return
-            Dim nums = If(view, Nothing, ListNumbers(d))
-            Dim lastRow = ""
-            For line = d.LineOf(a) To d.LineOf(b - 1)
-                Dim ls = d.Starts(line), m = d.MarkAt(line), mf = _formats(d.Formats(m))
+        Private Sub WriteParas(ByVal output As StringBuilder, ByVal doc As TDoc, ByVal rangeStart As Integer, ByVal rangeEnd As Integer, ByVal whole As Boolean, ByVal view As Boolean, ByVal fonts As List(Of String), ByVal colors As List(Of Integer))
+            If rangeEnd <= rangeStart Then Return
+            Dim numbers As Dictionary(Of Integer, String) = If(view, Nothing, ListNumbers(doc))
+            Dim lastRow As String = ""
+            For line As Integer = doc.LineOf(rangeStart) To doc.LineOf(rangeEnd - 1)
+                Dim lineStart As Integer = doc.Starts(line)
+                Dim mark As Integer = doc.MarkAt(line)
+                Dim markFormat As Fmt = _formats(doc.Formats(mark))
                 If Not view Then
-                    If whole AndAlso mf.SectBreak AndAlso line > 0 Then o.Append("\sect\sectd" & SectProps(mf))
-                    Dim rk = If(mf.Table <> 0, mf.Table & "." & mf.Row, "")
-                    If rk <> "" AndAlso rk <> lastRow Then o.Append(RowDef(d, line))
-                    lastRow = rk
+                    If whole AndAlso markFormat.SectBreak AndAlso line > 0 Then output.Append("\sect\sectd" & SectProps(markFormat))
+                    Dim rowKey As String = If(markFormat.Table <> 0, markFormat.Table & "." & markFormat.Row, "")
+                    If rowKey <> "" AndAlso rowKey <> lastRow Then output.Append(RowDef(doc, line))
+                    lastRow = rowKey
                 End If
-                o.Append("\pard" & ParaProps(mf, view, fonts))
-                If Not view AndAlso nums.ContainsKey(line) Then o.Append("{\listtext " & Esc(nums(line)) & "\tab}")
-                WriteRuns(o, d, Math.Max(ls, a), Math.Min(m, b), view, fonts, colors)
-                If m >= b OrElse (view AndAlso m = d.Text.Length - 1) Then Continue For
-                If view OrElse mf.Table = 0 Then
-                    o.Append(If(view AndAlso _marks, "\u182?", "") & "\par" & vbCrLf)
+                output.Append("\pard" & ParaProps(markFormat, view, fonts))
+                If Not view AndAlso numbers.ContainsKey(line) Then output.Append("{\listtext " & Esc(numbers(line)) & "\tab}")
+                WriteRuns(output, doc, Math.Max(lineStart, rangeStart), Math.Min(mark, rangeEnd), view, fonts, colors)
+                If mark >= rangeEnd OrElse (view AndAlso mark = doc.Text.Length - 1) Then Continue For
+                If view OrElse markFormat.Table = 0 Then
+                    output.Append(If(view AndAlso _marks, "\u182?", "") & "\par" & vbCrLf)
                 Else
-                    Dim nf = If(line + 1 < d.Lines, _formats(d.Formats(d.MarkAt(line + 1))), Nothing)
-                    If nf IsNot Nothing AndAlso nf.Table = mf.Table AndAlso nf.Row = mf.Row AndAlso nf.Col = mf.Col Then
-                        o.Append("\par" & vbCrLf)
+                    Dim nextFormat As Fmt = If(line + 1 < doc.Lines, _formats(doc.Formats(doc.MarkAt(line + 1))), Nothing)
+                    If nextFormat IsNot Nothing AndAlso nextFormat.Table = markFormat.Table AndAlso nextFormat.Row = markFormat.Row AndAlso nextFormat.Col = markFormat.Col Then
+                        output.Append("\par" & vbCrLf)
                     Else
-                        o.Append("\cell" & If(nf Is Nothing OrElse nf.Table <> mf.Table OrElse nf.Row <> mf.Row, "\row", "") & vbCrLf)
+                        output.Append("\cell" & If(nextFormat Is Nothing OrElse nextFormat.Table <> markFormat.Table OrElse nextFormat.Row <> markFormat.Row, "\row", "") & vbCrLf)
                     End If
                 End If
             Next
         End Sub
 
         ''' <summary>Row definition for the table row that starts at line: one \cellx per cell.</summary>
-        Private Function RowDef(ByVal d As TDoc, ByVal line As Integer) As String
-            Dim f = _formats(d.Formats(d.MarkAt(line)))
+        Private Function RowDef(ByVal doc As TDoc, ByVal line As Integer) As String
+            Dim rowFormat As Fmt = _formats(doc.Formats(doc.MarkAt(line)))
             Dim cells As New List(Of Fmt)
-            For l = line To d.Lines - 1
-                Dim g = _formats(d.Formats(d.MarkAt(l)))
-                If g.Table <> f.Table OrElse g.Row <> f.Row Then Exit For
-                If cells.Count = 0 OrElse cells(cells.Count - 1).Col <> g.Col Then cells.Add(g)
+            For cellLine As Integer = line To doc.Lines - 1
+                Dim cellFormat As Fmt = _formats(doc.Formats(doc.MarkAt(cellLine)))
+                If cellFormat.Table <> rowFormat.Table OrElse cellFormat.Row <> rowFormat.Row Then Exit For
+                If cells.Count = 0 OrElse cells(cells.Count - 1).Col <> cellFormat.Col Then cells.Add(cellFormat)
             Next
-            Dim s As New StringBuilder("\trowd\trgaph108\trleft0")
-            Dim x = 0, defW = Math.Max(600, (12240 - f.MarL - f.MarR) \ Math.Max(1, cells.Count))
-            For Each c In cells
-                If c.Border > 0 Then
-                    For Each side In {"t", "l", "b", "r"}
-                        s.Append("\clbrdr" & side & "\brdrs\brdrw" & Math.Min(75, c.Border * 2))
+            Dim definition As New StringBuilder("\trowd\trgaph108\trleft0")
+            Dim cellRight As Integer = 0
+            Dim defaultWidth As Integer = Math.Max(600, (12240 - rowFormat.MarL - rowFormat.MarR) \ Math.Max(1, cells.Count))
+            For Each cell As Fmt In cells
+                If cell.Border > 0 Then
+                    For Each side As String In {"t", "l", "b", "r"}
+                        definition.Append("\clbrdr" & side & "\brdrs\brdrw" & Math.Min(75, cell.Border * 2))
                     Next
                 End If
-                x += If(c.CellWidth > 0, c.CellWidth, defW)
-                s.Append("\cellx" & x)
+                cellRight += If(cell.CellWidth > 0, cell.CellWidth, defaultWidth)
+                definition.Append("\cellx" & cellRight)
             Next
-            Return s.ToString()
+            Return definition.ToString()
         End Function
 
-        Private Sub WriteRuns(ByVal o As StringBuilder, ByVal d As TDoc, ByVal a As Integer, ByVal b As Integer, ByVal view As Boolean, ByVal fonts As List(Of String), ByVal colors As List(Of Integer), Optional ByVal inField As Boolean = False)
-            Dim k = a
-            While k < b
-                Dim f = _formats(d.Formats(k))
-                If Not view AndAlso Not inField AndAlso (f.Link IsNot Nothing OrElse f.Field IsNot Nothing) Then
-                    Dim j = k + 1
-                    While j < b AndAlso _formats(d.Formats(j)).Link = f.Link AndAlso _formats(d.Formats(j)).Field = f.Field
-                        j += 1
+        Private Sub WriteRuns(ByVal output As StringBuilder, ByVal doc As TDoc, ByVal rangeStart As Integer, ByVal rangeEnd As Integer, ByVal view As Boolean, ByVal fonts As List(Of String), ByVal colors As List(Of Integer), Optional ByVal inField As Boolean = False)
+            Dim position As Integer = rangeStart
+            While position < rangeEnd
+                Dim format As Fmt = _formats(doc.Formats(position))
+                If Not view AndAlso Not inField AndAlso (format.Link IsNot Nothing OrElse format.Field IsNot Nothing) Then
+                    Dim fieldEnd As Integer = position + 1
+                    While fieldEnd < rangeEnd AndAlso _formats(doc.Formats(fieldEnd)).Link = format.Link AndAlso _formats(doc.Formats(fieldEnd)).Field = format.Field
+                        fieldEnd += 1
                     End While
-                    o.Append("{\field{\*\fldinst " & If(f.Link IsNot Nothing, "HYPERLINK """ & Esc(f.Link) & """", Esc(f.Field)) & "}{\fldrslt ")
-                    WriteRuns(o, d, k, j, False, fonts, colors, True)
-                    o.Append("}}")
-                    k = j
+                    output.Append("{\field{\*\fldinst " & If(format.Link IsNot Nothing, "HYPERLINK """ & Esc(format.Link) & """", Esc(format.Field)) & "}{\fldrslt ")
+                    WriteRuns(output, doc, position, fieldEnd, False, fonts, colors, True)
+                    output.Append("}}")
+                    position = fieldEnd
                     Continue While
                 End If
-                Dim e = k + 1
-                While e < b AndAlso (d.Formats(e) = d.Formats(k) OrElse _formats(d.Formats(e)).CharKey() = f.CharKey())
-                    e += 1
+                Dim runEnd As Integer = position + 1
+                While runEnd < rangeEnd AndAlso (doc.Formats(runEnd) = doc.Formats(position) OrElse _formats(doc.Formats(runEnd)).CharKey() = format.CharKey())
+                    runEnd += 1
                 End While
-                o.Append("{" & CharProps(f, view, fonts, colors) & " ")
-                For i = k To e - 1
-                    Dim ch = d.Text(i)
-                    Dim p = _formats(d.Formats(i)).Pict
-                    If p > 0 AndAlso p <= _pictures.Count AndAlso Not view Then
-                        Dim pc = _pictures(p - 1)
-                        o.Append("{\pict\" & If(pc.Kind = "jpeg", "jpegblip", If(pc.Kind = "emf", "emfblip", If(pc.Kind = "wmf", "wmetafile8", "pngblip"))))
-                        o.Append("\picwgoal" & pc.Width & "\pichgoal" & pc.Height & vbCrLf)
-                        For Each bt In pc.Data
-                            o.Append(bt.ToString("x2"))
+                output.Append("{" & CharProps(format, view, fonts, colors) & " ")
+                For i As Integer = position To runEnd - 1
+                    Dim character As Char = doc.Text(i)
+                    Dim pictureNumber As Integer = _formats(doc.Formats(i)).Pict
+                    If pictureNumber > 0 AndAlso pictureNumber <= _pictures.Count AndAlso Not view Then
+                        Dim picture As Pic = _pictures(pictureNumber - 1)
+                        output.Append("{\pict\" & If(picture.Kind = "jpeg", "jpegblip", If(picture.Kind = "emf", "emfblip", If(picture.Kind = "wmf", "wmetafile8", "pngblip"))))
+                        output.Append("\picwgoal" & picture.Width & "\pichgoal" & picture.Height & vbCrLf)
+                        For Each dataByte As Byte In picture.Data
+                            output.Append(dataByte.ToString("x2"))
                         Next
-                        o.Append("}")
+                        output.Append("}")
                     Else
-                        o.Append(Esc(ch))
+                        output.Append(Esc(character))
                     End If
                 Next
-                o.Append("}")
-                k = e
+                output.Append("}")
+                position = runEnd
             End While
         End Sub
 
-        Private Function CharProps(ByVal f As Fmt, ByVal view As Boolean, ByVal fonts As List(Of String), ByVal colors As List(Of Integer)) As String
-            Dim fi = fonts.IndexOf(f.Font)
-            If fi < 0 Then fonts.Add(f.Font) : fi = fonts.Count - 1
-            Dim s = "\f" & fi & "\fs" & CInt(f.Size * 2)
-            If (f.Bits And 2) <> 0 Then s &= "\b"
-            If (f.Bits And 4) <> 0 Then s &= "\i"
-            If (f.Bits And 1) <> 0 Then s &= "\ul"
-            If (f.Bits And 8) <> 0 Then s &= "\strike"
-            If (f.Bits And 512) <> 0 AndAlso Not view Then s &= "\protect"
-            If (f.Bits And 256) <> 0 AndAlso Not view Then s &= "\tegrey"
-            Dim fore = If(f.Fore.IsEmpty AndAlso (f.Bits And 256) <> 0, Color.Gray, f.Fore)
-            If Not fore.IsEmpty Then s &= "\cf" & ColorNo(fore, colors)
-            If Not f.Back.IsEmpty AndAlso Not view Then s &= "\highlight" & ColorNo(f.Back, colors)
-            Return s
+        Private Function CharProps(ByVal format As Fmt, ByVal view As Boolean, ByVal fonts As List(Of String), ByVal colors As List(Of Integer)) As String
+            Dim fontIndex As Integer = fonts.IndexOf(format.Font)
+            If fontIndex < 0 Then
+                fonts.Add(format.Font)
+                fontIndex = fonts.Count - 1
+            End If
+            Dim props As String = "\f" & fontIndex & "\fs" & CInt(format.Size * 2)
+            If (format.Bits And 2) <> 0 Then props &= "\b"
+            If (format.Bits And 4) <> 0 Then props &= "\i"
+            If (format.Bits And 1) <> 0 Then props &= "\ul"
+            If (format.Bits And 8) <> 0 Then props &= "\strike"
+            If (format.Bits And 512) <> 0 AndAlso Not view Then props &= "\protect"
+            If (format.Bits And 256) <> 0 AndAlso Not view Then props &= "\tegrey"
+            Dim fore As Color = If(format.Fore.IsEmpty AndAlso (format.Bits And 256) <> 0, Color.Gray, format.Fore)
+            If Not fore.IsEmpty Then props &= "\cf" & ColorNo(fore, colors)
+            If Not format.Back.IsEmpty AndAlso Not view Then props &= "\highlight" & ColorNo(format.Back, colors)
+            Return props
         End Function
 
-        Private Shared Function ColorNo(ByVal c As Color, ByVal colors As List(Of Integer)) As Integer
-            Dim i = colors.IndexOf(c.ToArgb())
-            If i < 0 Then colors.Add(c.ToArgb()) : i = colors.Count - 1
-            Return i + 1
+        Private Shared Function ColorNo(ByVal color As Color, ByVal colors As List(Of Integer)) As Integer
+            Dim index As Integer = colors.IndexOf(color.ToArgb())
+            If index < 0 Then
+                colors.Add(color.ToArgb())
+                index = colors.Count - 1
+            End If
+            Return index + 1
         End Function
 
-        Private Shared Function ParaProps(ByVal f As Fmt, ByVal view As Boolean, ByVal fonts As List(Of String)) As String
-            Dim s = If(view OrElse f.Style = 0, "", "\s" & f.Style)
-            s &= {"", "\qc", "\qr", "\qj"}(Math.Max(0, Math.Min(f.Align, 3)))
-            If view Then Return s
-            If f.LeftInd <> 0 Then s &= "\li" & f.LeftInd
-            If f.RightInd <> 0 Then s &= "\ri" & f.RightInd
-            If f.FirstInd <> 0 Then s &= "\fi" & f.FirstInd
-            If f.SpBefore <> 0 Then s &= "\sb" & f.SpBefore
-            If f.SpAfter <> 0 Then s &= "\sa" & f.SpAfter
-            If f.LineSp <> 0 Then s &= "\sl" & f.LineSp & "\slmult0"
-            If f.List > 0 Then s &= "\ls" & f.List & "\ilvl" & f.Level
-            If f.Bullet = 1 Then s &= "{\*\pn\pnlvlblt{\pntxtb\'b7}}"
-            If f.Bullet = 2 Then s &= "{\*\pn\pnlvlbody\pndec\pnstart1{\pntxta .}}"
-            If f.PageBreak Then s &= "\pagebb"
-            If f.Table <> 0 Then s &= "\intbl"
-            Return s
+        Private Shared Function ParaProps(ByVal format As Fmt, ByVal view As Boolean, ByVal fonts As List(Of String)) As String
+            Dim props As String = If(view OrElse format.Style = 0, "", "\s" & format.Style)
+            props &= {"", "\qc", "\qr", "\qj"}(Math.Max(0, Math.Min(format.Align, 3)))
+            If view Then Return props
+            If format.LeftInd <> 0 Then props &= "\li" & format.LeftInd
+            If format.RightInd <> 0 Then props &= "\ri" & format.RightInd
+            If format.FirstInd <> 0 Then props &= "\fi" & format.FirstInd
+            If format.SpBefore <> 0 Then props &= "\sb" & format.SpBefore
+            If format.SpAfter <> 0 Then props &= "\sa" & format.SpAfter
+            If format.LineSp <> 0 Then props &= "\sl" & format.LineSp & "\slmult0"
+            If format.List > 0 Then props &= "\ls" & format.List & "\ilvl" & format.Level
+            If format.Bullet = 1 Then props &= "{\*\pn\pnlvlblt{\pntxtb\'b7}}"
+            If format.Bullet = 2 Then props &= "{\*\pn\pnlvlbody\pndec\pnstart1{\pntxta .}}"
+            If format.PageBreak Then props &= "\pagebb"
+            If format.Table <> 0 Then props &= "\intbl"
+            Return props
         End Function
 
-        Private Shared Function SectProps(ByVal f As Fmt) As String
-            Return If(f.Landscape, "\lndscpsxn\pgwsxn15840\pghsxn12240", "\pgwsxn12240\pghsxn15840") &
-                "\marglsxn" & f.MarL & "\margrsxn" & f.MarR & "\margtsxn" & f.MarT & "\margbsxn" & f.MarB
+        Private Shared Function SectProps(ByVal format As Fmt) As String
+            Return If(format.Landscape, "\lndscpsxn\pgwsxn15840\pghsxn12240", "\pgwsxn12240\pghsxn15840") &
+                "\marglsxn" & format.MarL & "\margrsxn" & format.MarR & "\margtsxn" & format.MarT & "\margbsxn" & format.MarB
         End Function
 
-        Private Shared Function Esc(ByVal s As String) As String
-            Dim o As New StringBuilder
-            For Each ch In s
-                Select Case ch
-                    Case "\"c, "{"c, "}"c : o.Append("\" & ch)
-                    Case vbTab(0) : o.Append("\tab ")
-                    Case LF : o.Append("\line ")
+        Private Shared Function Esc(ByVal text As String) As String
+            Dim escaped As New StringBuilder
+            For Each character As Char In text
+                Select Case character
+                    Case "\"c, "{"c, "}"c
+                        escaped.Append("\" & character)
+                    Case vbTab(0)
+                        escaped.Append("\tab ")
+                    Case LF
+                        escaped.Append("\line ")
                     Case Else
-                        If AscW(ch) > 127 OrElse AscW(ch) < 32 Then o.Append("\u" & CShort(If(AscW(ch) > 32767, AscW(ch) - 65536, AscW(ch))) & "?") Else o.Append(ch)
+                        If AscW(character) > 127 OrElse AscW(character) < 32 Then
+                            escaped.Append("\u" & CShort(If(AscW(character) > 32767, AscW(character) - 65536, AscW(character))) & "?")
+                        Else
+                            escaped.Append(character)
+                        End If
                 End Select
             Next
-            Return o.ToString()
+            Return escaped.ToString()
         End Function
 
         ''' <summary>The number or bullet text of each listed paragraph, by line.</summary>
-        Friend Function ListNumbers(ByVal d As TDoc) As Dictionary(Of Integer, String)
-            Dim res As New Dictionary(Of Integer, String), counts As New Dictionary(Of Integer, Integer()), run = 0
-            For line = 0 To d.Lines - 1
-                Dim f = _formats(d.Formats(d.MarkAt(line)))
-                If f.List > 0 Then
+        Friend Function ListNumbers(ByVal doc As TDoc) As Dictionary(Of Integer, String)
+            Dim numbers As New Dictionary(Of Integer, String)
+            Dim counts As New Dictionary(Of Integer, Integer())
+            Dim numberedRun As Integer = 0
+            For line As Integer = 0 To doc.Lines - 1
+                Dim format As Fmt = _formats(doc.Formats(doc.MarkAt(line)))
+                If format.List > 0 Then
                     ' The paragraphs of every override of one list number on together.
-                    Dim list As Integer = If(f.List <= _listOverrides.Count, _listOverrides(f.List - 1), -f.List)
+                    Dim list As Integer = If(format.List <= _listOverrides.Count, _listOverrides(format.List - 1), -format.List)
                     If Not counts.ContainsKey(list) Then counts(list) = New Integer(8) {}
-                    Dim c = counts(list), lv = Math.Max(0, Math.Min(8, f.Level))
-                    c(lv) += 1
-                    For k = lv + 1 To 8
-                        c(k) = 0
+                    Dim levelCounts As Integer() = counts(list)
+                    Dim level As Integer = Math.Max(0, Math.Min(8, format.Level))
+                    levelCounts(level) += 1
+                    For k As Integer = level + 1 To 8
+                        levelCounts(k) = 0
                     Next
-                    Dim t = ListTemplate(f.List, lv)
-                    For k = 1 To 9
-                        t = t.Replace("~" & k & "~", Math.Max(1, c(k - 1)).ToString())
+                    Dim text As String = ListTemplate(format.List, level)
+                    For k As Integer = 1 To 9
+                        text = text.Replace("~" & k & "~", Math.Max(1, levelCounts(k - 1)).ToString())
                     Next
-                    res(line) = t
-                    run = 0
-                ElseIf f.Bullet = 1 Then
-                    res(line) = ChrW(8226)
-                ElseIf f.Bullet = 2 Then
-                    run += 1
-                    res(line) = run & "."
+                    numbers(line) = text
+                    numberedRun = 0
+                ElseIf format.Bullet = 1 Then
+                    numbers(line) = ChrW(8226)
+                ElseIf format.Bullet = 2 Then
+                    numberedRun += 1
+                    numbers(line) = numberedRun & "."
                 Else
-                    run = 0
+                    numberedRun = 0
                 End If
             Next
-            Return res
+            Return numbers
         End Function
 
         Private Function ListTemplate(ByVal orId As Integer, ByVal level As Integer) As String
             If orId <= _listOverrides.Count Then
-                Dim lst = _listOverrides(orId - 1)
-                If lst > 0 AndAlso lst <= _lists.Count AndAlso Not String.IsNullOrEmpty(_lists(lst - 1)(level)) Then Return _lists(lst - 1)(level)
+                Dim listId As Integer = _listOverrides(orId - 1)
+                If listId > 0 AndAlso listId <= _lists.Count AndAlso Not String.IsNullOrEmpty(_lists(listId - 1)(level)) Then Return _lists(listId - 1)(level)
             End If
-            Dim t = "~1~"
-            For k = 2 To level + 1
-                t &= ".~" & k & "~"
+            Dim template As String = "~1~"
+            For k As Integer = 2 To level + 1
+                template &= ".~" & k & "~"
             Next
-            Return t
+            Return template
         End Function
 
         Private Function ToHtml() As String
@@ -246,8 +266,8 @@ Namespace SubSystems.TE
 #End Region
 
 #Region "Reading"
-        Friend Shared Function IsRtf(ByVal s As String) As Boolean
-            Return s IsNot Nothing AndAlso s.TrimStart().StartsWith("{\rtf", StringComparison.Ordinal)
+        Friend Shared Function IsRtf(ByVal text As String) As Boolean
+            Return text IsNot Nothing AndAlso text.TrimStart().StartsWith("{\rtf", StringComparison.Ordinal)
         End Function
 
         ''' <summary>Reads RTF into text and format indexes of this control (styles and pictures join its tables).</summary>
@@ -257,320 +277,470 @@ Namespace SubSystems.TE
             End Class
             Private Class Tables
                 Public Fonts As New Dictionary(Of Integer, String), Colors As New List(Of Color), Styles As New Dictionary(Of Integer, Integer)
-                Public Deff As Integer, Name As New StringBuilder, R, G, B As Integer, HaveRgb As Boolean
+                Public DefaultFont As Integer, FontName As New StringBuilder, Red, Green, Blue As Integer, HaveRgb As Boolean
             End Class
             Private Class Field
-                Public Inst As New StringBuilder, Emitted As Boolean
+                Public Instruction As New StringBuilder, Emitted As Boolean
             End Class
             Private Class PicCtx
                 Public Hex As New StringBuilder, Kind As String, Width, Height As Integer
             End Class
-            Private Class St
-                Public F As New Fmt, Tb As New Tables, Dest As String = "", Tg As Target, Fld As Field, Pic As PicCtx
-                Public Uc As Integer = 1, InTbl, Star As Boolean, FontNo, StyleNo As Integer, Buf As StringBuilder
-                Function Clone() As St
-                    Dim c = DirectCast(MemberwiseClone(), St)
-                    c.F = F.Clone()
-                    Return c
+            Private Class GroupState
+                Public Format As New Fmt, Tables As New Tables, Destination As String = "", Output As Target, OpenField As Field, Picture As PicCtx
+                Public UnicodeSkip As Integer = 1, InTable, Star As Boolean, FontNo, StyleNo As Integer, StyleText As StringBuilder
+                Function Clone() As GroupState
+                    Dim copy As GroupState = DirectCast(MemberwiseClone(), GroupState)
+                    copy.Format = Format.Clone()
+                    Return copy
                 End Function
             End Class
 
-            Private ReadOnly _t As Tern, _s As String
-            Private _i, _tbl, _row, _col, _ver, _cacheVer, _cacheIdx As Integer, _inTbl, _sawRtf As Boolean, _cacheSt As St
+            Private ReadOnly _owner As Tern, _rtf As String
+            Private _position, _table, _row, _column, _version, _cacheVersion, _cacheFormat As Integer, _inTable, _sawRtf As Boolean, _cacheState As GroupState
             Public Body As New Target, Header, Footer As Target, Last As Fmt
 
-            Sub New(ByVal t As Tern, ByVal s As String)
-                _t = t : _s = s
+            Sub New(ByVal owner As Tern, ByVal rtf As String)
+                _owner = owner
+                _rtf = rtf
                 Parse()
             End Sub
 
             Private Sub Parse()
-                Dim st As New St With {.Tg = Body}
-                st.F.Size = 12
-                Dim stack As New Stack(Of St)
-                While _i < _s.Length
-                    Dim c = _s(_i)
-                    If c = "{"c Then
-                        _i += 1
-                        stack.Push(st)
-                        st = st.Clone()
-                        If st.Dest = "stylesheet" Then st.Dest = "style" : st.Buf = New StringBuilder : st.F = New Fmt : st.StyleNo = 0
-                    ElseIf c = "}"c Then
-                        _i += 1
+                Dim state As New GroupState With {.Output = Body}
+                state.Format.Size = 12
+                Dim stack As New Stack(Of GroupState)
+                While _position < _rtf.Length
+                    Dim character As Char = _rtf(_position)
+                    If character = "{"c Then
+                        _position += 1
+                        stack.Push(state)
+                        state = state.Clone()
+                        If state.Destination = "stylesheet" Then
+                            state.Destination = "style"
+                            state.StyleText = New StringBuilder
+                            state.Format = New Fmt
+                            state.StyleNo = 0
+                        End If
+                    ElseIf character = "}"c Then
+                        _position += 1
                         If stack.Count = 0 Then Exit While
-                        Dim p = stack.Pop()
-                        EndGroup(st, p)
-                        st = p
-                    ElseIf c = "\"c Then
-                        Control(st)
+                        Dim parent As GroupState = stack.Pop()
+                        EndGroup(state, parent)
+                        state = parent
+                    ElseIf character = "\"c Then
+                        Control(state)
                     Else
-                        _i += 1
-                        If c <> vbCr(0) AndAlso c <> LF Then Txt(st, c)
+                        _position += 1
+                        If character <> vbCr(0) AndAlso character <> LF Then Txt(state, character)
                     End If
                 End While
-                Last = st.F
+                Last = state.Format
             End Sub
 
-            Private Sub EndGroup(ByVal st As St, ByVal p As St)
-                If st.Dest = p.Dest Then Return
-                Select Case st.Dest
+            Private Sub EndGroup(ByVal state As GroupState, ByVal parent As GroupState)
+                If state.Destination = parent.Destination Then Return
+                Select Case state.Destination
                     Case "style"
-                        Dim name = st.Buf.ToString().Trim().TrimEnd(";"c).Trim()
-                        If name <> "" Then st.Tb.Styles(st.StyleNo) = _t.StyleFromRtf(name, st.F)
+                        Dim name As String = state.StyleText.ToString().Trim().TrimEnd(";"c).Trim()
+                        If name <> "" Then state.Tables.Styles(state.StyleNo) = _owner.StyleFromRtf(name, state.Format)
                     Case "pict"
-                        If st.Pic.Kind IsNot Nothing AndAlso st.Pic.Hex.Length > 1 Then
-                            Dim h = st.Pic.Hex.ToString(), bytes(h.Length \ 2 - 1) As Byte
-                            For k = 0 To bytes.Length - 1
-                                bytes(k) = Convert.ToByte(h.Substring(k * 2, 2), 16)
+                        If state.Picture.Kind IsNot Nothing AndAlso state.Picture.Hex.Length > 1 Then
+                            Dim hex As String = state.Picture.Hex.ToString()
+                            Dim bytes(hex.Length \ 2 - 1) As Byte
+                            For k As Integer = 0 To bytes.Length - 1
+                                bytes(k) = Convert.ToByte(hex.Substring(k * 2, 2), 16)
                             Next
-                            Dim f = p.F.CharOnly()
-                            f.Pict = _t.AddPic(New Pic With {.Data = bytes, .Kind = st.Pic.Kind, .Width = st.Pic.Width, .Height = st.Pic.Height})
-                            Add(p.Tg, ChrW(&HFFFC), _t.Intern(f))
+                            Dim format As Fmt = parent.Format.CharOnly()
+                            format.Pict = _owner.AddPic(New Pic With {.Data = bytes, .Kind = state.Picture.Kind, .Width = state.Picture.Width, .Height = state.Picture.Height})
+                            Add(parent.Output, ChrW(&HFFFC), _owner.Intern(format))
                         End If
                     Case "field"
-                        Dim inst = FieldInst(st.Fld)
-                        If Not st.Fld.Emitted AndAlso inst IsNot Nothing AndAlso Not inst.StartsWith("HYPERLINK") Then
-                            Dim f = p.F.CharOnly()
-                            f.Field = inst
-                            For Each ch In If(inst = "PAGE", "#", ChrW(171) & inst.Substring(inst.IndexOf(" "c) + 1) & ChrW(187))
-                                Add(p.Tg, ch, _t.Intern(f))
+                        Dim instruction As String = FieldInst(state.OpenField)
+                        If Not state.OpenField.Emitted AndAlso instruction IsNot Nothing AndAlso Not instruction.StartsWith("HYPERLINK") Then
+                            Dim format As Fmt = parent.Format.CharOnly()
+                            format.Field = instruction
+                            For Each character As Char In If(instruction = "PAGE", "#", ChrW(171) & instruction.Substring(instruction.IndexOf(" "c) + 1) & ChrW(187))
+                                Add(parent.Output, character, _owner.Intern(format))
                             Next
                         End If
-                    Case "header" : Header = st.Tg
-                    Case "footer" : Footer = st.Tg
-                    Case "pn" : p.F.Bullet = st.F.Bullet
+                    Case "header"
+                        Header = state.Output
+                    Case "footer"
+                        Footer = state.Output
+                    Case "pn"
+                        parent.Format.Bullet = state.Format.Bullet
                 End Select
             End Sub
 
-            Private Sub Control(ByVal st As St)
-                _i += 1
-                If _i >= _s.Length Then Return
-                Dim c = _s(_i)
-                If Not Char.IsLetter(c) Then
-                    _i += 1
-                    Select Case c
+            Private Sub Control(ByVal state As GroupState)
+                _position += 1
+                If _position >= _rtf.Length Then Return
+                Dim character As Char = _rtf(_position)
+                If Not Char.IsLetter(character) Then
+                    _position += 1
+                    Select Case character
                         Case "'"c
-                            If _i + 2 <= _s.Length AndAlso Uri.IsHexDigit(_s(_i)) AndAlso Uri.IsHexDigit(_s(_i + 1)) Then
-                                Dim v = Convert.ToByte(_s.Substring(_i, 2), 16)
-                                _i += 2
-                                Txt(st, If(v < 128, ChrW(v), Ansi.GetString(New Byte() {v})(0)))
+                            If _position + 2 <= _rtf.Length AndAlso Uri.IsHexDigit(_rtf(_position)) AndAlso Uri.IsHexDigit(_rtf(_position + 1)) Then
+                                Dim code As Byte = Convert.ToByte(_rtf.Substring(_position, 2), 16)
+                                _position += 2
+                                Txt(state, If(code < 128, ChrW(code), Ansi.GetString(New Byte() {code})(0)))
                             End If
-                        Case "\"c, "{"c, "}"c : Txt(st, c)
-                        Case "~"c : Txt(st, ChrW(160))
-                        Case "_"c : Txt(st, "-"c)
-                        Case "*"c : st.Star = True
-                        Case vbCr(0), LF : Word(st, "par", 0, False)
+                        Case "\"c, "{"c, "}"c
+                            Txt(state, character)
+                        Case "~"c
+                            Txt(state, ChrW(160))
+                        Case "_"c
+                            Txt(state, "-"c)
+                        Case "*"c
+                            state.Star = True
+                        Case vbCr(0), LF
+                            Word(state, "par", 0, False)
                     End Select
                     Return
                 End If
-                Dim s0 = _i
-                While _i < _s.Length AndAlso Char.IsLetter(_s(_i))
-                    _i += 1
+                Dim wordStart As Integer = _position
+                While _position < _rtf.Length AndAlso Char.IsLetter(_rtf(_position))
+                    _position += 1
                 End While
-                Dim w = _s.Substring(s0, _i - s0), neg = False, hasP = False, p As Long = 0
-                If _i < _s.Length AndAlso _s(_i) = "-"c Then neg = True : _i += 1
-                While _i < _s.Length AndAlso Char.IsDigit(_s(_i))
-                    If p < 100000000 Then p = p * 10 + AscW(_s(_i)) - 48
-                    hasP = True : _i += 1
+                Dim controlWord As String = _rtf.Substring(wordStart, _position - wordStart)
+                Dim negative As Boolean = False
+                Dim hasParameter As Boolean = False
+                Dim parameter As Long = 0
+                If _position < _rtf.Length AndAlso _rtf(_position) = "-"c Then
+                    negative = True
+                    _position += 1
+                End If
+                While _position < _rtf.Length AndAlso Char.IsDigit(_rtf(_position))
+                    If parameter < 100000000 Then parameter = parameter * 10 + AscW(_rtf(_position)) - 48
+                    hasParameter = True
+                    _position += 1
                 End While
-                If _i < _s.Length AndAlso _s(_i) = " "c Then _i += 1
-                Word(st, w, CInt(If(neg, -p, p)), hasP)
+                If _position < _rtf.Length AndAlso _rtf(_position) = " "c Then _position += 1
+                Word(state, controlWord, CInt(If(negative, -parameter, parameter)), hasParameter)
             End Sub
 
-            Private Sub Word(ByVal st As St, ByVal w As String, ByVal p As Integer, ByVal hasP As Boolean)
-                If w = "bin" Then _i += Math.Max(0, p) : Return
-                If st.Dest = "skip" Then Return
-                _ver += 1
-                Dim star = st.Star, isOn = Not hasP OrElse p <> 0
-                st.Star = False
-                Dim f = st.F
-                Select Case w
+            Private Sub Word(ByVal state As GroupState, ByVal controlWord As String, ByVal parameter As Integer, ByVal hasParameter As Boolean)
+                If controlWord = "bin" Then
+                    _position += Math.Max(0, parameter)
+                    Return
+                End If
+                If state.Destination = "skip" Then Return
+                _version += 1
+                Dim star As Boolean = state.Star
+                Dim isOn As Boolean = Not hasParameter OrElse parameter <> 0
+                state.Star = False
+                Dim format As Fmt = state.Format
+                Select Case controlWord
                     Case "rtf"
-                        If _sawRtf Then st.Tb = New Tables
+                        If _sawRtf Then state.Tables = New Tables
                         _sawRtf = True
-                    Case "fonttbl" : st.Dest = "fonttbl"
-                    Case "colortbl" : st.Dest = "colortbl"
-                    Case "stylesheet" : st.Dest = "stylesheet"
-                    Case "pict" : st.Dest = "pict" : st.Pic = New PicCtx
-                    Case "field" : st.Dest = "field" : st.Fld = New Field
-                    Case "fldinst" : st.Dest = "fldinst"
-                    Case "fldrslt" : st.Dest = ""
+                    Case "fonttbl"
+                        state.Destination = "fonttbl"
+                    Case "colortbl"
+                        state.Destination = "colortbl"
+                    Case "stylesheet"
+                        state.Destination = "stylesheet"
+                    Case "pict"
+                        state.Destination = "pict"
+                        state.Picture = New PicCtx
+                    Case "field"
+                        state.Destination = "field"
+                        state.OpenField = New Field
+                    Case "fldinst"
+                        state.Destination = "fldinst"
+                    Case "fldrslt"
+                        state.Destination = ""
                     Case "header", "headerl", "headerr", "headerf", "footer", "footerl", "footerr", "footerf"
-                        st.Dest = If(w.StartsWith("h"), "header", "footer") : st.Tg = New Target
-                    Case "pn" : st.Dest = "pn"
+                        state.Destination = If(controlWord.StartsWith("h"), "header", "footer")
+                        state.Output = New Target
+                    Case "pn"
+                        state.Destination = "pn"
                     Case "shppict", "shprslt", "result", "fldrslts" ' content kept
                     Case "info", "listtable", "listoverridetable", "listtext", "pntext", "nonshppict", "shpinst", "footnote", "objdata", "themedata",
                          "colorschememapping", "latentstyles", "datastore", "xmlnstbl", "rsidtbl", "generator", "bkmkstart", "bkmkend",
                          "pgdsctbl", "mmathPr", "filetbl", "revtbl", "xe", "tc", "annotation", "atnid", "atnauthor", "falt", "panose", "background"
-                        st.Dest = "skip"
-                    Case "deff" : st.Tb.Deff = p
-                    Case "par", "line" : Par(st, False)
-                    Case "cell" : Par(st, True)
-                    Case "row" : _row += 1 : _col = 0
+                        state.Destination = "skip"
+                    Case "deff"
+                        state.Tables.DefaultFont = parameter
+                    Case "par", "line"
+                        Par(state, False)
+                    Case "cell"
+                        Par(state, True)
+                    Case "row"
+                        _row += 1
+                        _column = 0
                     Case "trowd"
-                        If Not _inTbl Then _tbl = _t.NewTableId() : _row = 0 : _col = 0 : _inTbl = True
+                        If Not _inTable Then
+                            _table = _owner.NewTableId()
+                            _row = 0
+                            _column = 0
+                            _inTable = True
+                        End If
                     Case "page", "sect"
-                        If st.Dest <> "" AndAlso st.Dest <> "header" AndAlso st.Dest <> "footer" Then Return
-                        If st.Tg.Text.Length > 0 AndAlso st.Tg.Text(st.Tg.Text.Length - 1) <> LF Then Par(st, False)
-                        If w = "page" Then st.Tg.PendPage = True Else st.Tg.PendSect = True
-                    Case "tab" : Txt(st, vbTab(0))
-                    Case "emdash" : Txt(st, ChrW(8212))
-                    Case "endash" : Txt(st, ChrW(8211))
-                    Case "bullet" : Txt(st, ChrW(8226))
-                    Case "lquote" : Txt(st, ChrW(8216))
-                    Case "rquote" : Txt(st, ChrW(8217))
-                    Case "ldblquote" : Txt(st, ChrW(8220))
-                    Case "rdblquote" : Txt(st, ChrW(8221))
+                        If state.Destination <> "" AndAlso state.Destination <> "header" AndAlso state.Destination <> "footer" Then Return
+                        If state.Output.Text.Length > 0 AndAlso state.Output.Text(state.Output.Text.Length - 1) <> LF Then Par(state, False)
+                        If controlWord = "page" Then
+                            state.Output.PendPage = True
+                        Else
+                            state.Output.PendSect = True
+                        End If
+                    Case "tab"
+                        Txt(state, vbTab(0))
+                    Case "emdash"
+                        Txt(state, ChrW(8212))
+                    Case "endash"
+                        Txt(state, ChrW(8211))
+                    Case "bullet"
+                        Txt(state, ChrW(8226))
+                    Case "lquote"
+                        Txt(state, ChrW(8216))
+                    Case "rquote"
+                        Txt(state, ChrW(8217))
+                    Case "ldblquote"
+                        Txt(state, ChrW(8220))
+                    Case "rdblquote"
+                        Txt(state, ChrW(8221))
                     Case "u"
-                        Txt(st, ChrW(p And &HFFFF))
-                        For k = 1 To st.Uc ' skip the stand-in characters
-                            If _i < _s.Length AndAlso _s(_i) = "\"c AndAlso _i + 1 < _s.Length AndAlso _s(_i + 1) = "'"c Then
-                                _i += 4
-                            ElseIf _i < _s.Length AndAlso _s(_i) <> "\"c AndAlso _s(_i) <> "{"c AndAlso _s(_i) <> "}"c Then
-                                _i += 1
+                        Txt(state, ChrW(parameter And &HFFFF))
+                        For k As Integer = 1 To state.UnicodeSkip ' skip the stand-in characters
+                            If _position < _rtf.Length AndAlso _rtf(_position) = "\"c AndAlso _position + 1 < _rtf.Length AndAlso _rtf(_position + 1) = "'"c Then
+                                _position += 4
+                            ElseIf _position < _rtf.Length AndAlso _rtf(_position) <> "\"c AndAlso _rtf(_position) <> "{"c AndAlso _rtf(_position) <> "}"c Then
+                                _position += 1
                             End If
                         Next
-                    Case "uc" : st.Uc = p
+                    Case "uc"
+                        state.UnicodeSkip = parameter
                     Case "chpgn"
-                        Dim g = f.CharOnly()
-                        g.Field = "PAGE"
-                        Add(st.Tg, "#"c, _t.Intern(g))
+                        Dim pageField As Fmt = format.CharOnly()
+                        pageField.Field = "PAGE"
+                        Add(state.Output, "#"c, _owner.Intern(pageField))
                     Case "plain"
-                        Dim nf As New Fmt With {.Size = 12}
-                        nf.TakePara(f) : nf.Style = f.Style : nf.PageBreak = f.PageBreak : nf.Landscape = f.Landscape
-                        nf.MarL = f.MarL : nf.MarR = f.MarR : nf.MarT = f.MarT : nf.MarB = f.MarB
-                        If st.Tb.Fonts.ContainsKey(st.Tb.Deff) Then nf.Font = st.Tb.Fonts(st.Tb.Deff)
-                        st.F = nf
-                    Case "b" : SetBit(f, 2, isOn)
-                    Case "i" : SetBit(f, 4, isOn)
-                    Case "ul", "uld", "uldb", "ulw" : SetBit(f, 1, isOn)
-                    Case "ulnone" : SetBit(f, 1, False)
-                    Case "strike" : SetBit(f, 8, isOn)
-                    Case "protect" : SetBit(f, 512, isOn)
-                    Case "tegrey" : SetBit(f, 256, isOn)
+                        Dim plainFormat As New Fmt With {.Size = 12}
+                        plainFormat.TakePara(format)
+                        plainFormat.Style = format.Style
+                        plainFormat.PageBreak = format.PageBreak
+                        plainFormat.Landscape = format.Landscape
+                        plainFormat.MarL = format.MarL
+                        plainFormat.MarR = format.MarR
+                        plainFormat.MarT = format.MarT
+                        plainFormat.MarB = format.MarB
+                        If state.Tables.Fonts.ContainsKey(state.Tables.DefaultFont) Then plainFormat.Font = state.Tables.Fonts(state.Tables.DefaultFont)
+                        state.Format = plainFormat
+                    Case "b"
+                        SetBit(format, 2, isOn)
+                    Case "i"
+                        SetBit(format, 4, isOn)
+                    Case "ul", "uld", "uldb", "ulw"
+                        SetBit(format, 1, isOn)
+                    Case "ulnone"
+                        SetBit(format, 1, False)
+                    Case "strike"
+                        SetBit(format, 8, isOn)
+                    Case "protect"
+                        SetBit(format, 512, isOn)
+                    Case "tegrey"
+                        SetBit(format, 256, isOn)
                     Case "f"
-                        If st.Dest = "fonttbl" Then
-                            st.FontNo = p
-                        ElseIf st.Tb.Fonts.ContainsKey(p) Then
-                            f.Font = st.Tb.Fonts(p)
+                        If state.Destination = "fonttbl" Then
+                            state.FontNo = parameter
+                        ElseIf state.Tables.Fonts.ContainsKey(parameter) Then
+                            format.Font = state.Tables.Fonts(parameter)
                         End If
-                    Case "fs" : If p > 0 Then f.Size = p / 2.0F
-                    Case "cf" : f.Fore = ColorOf(st, p)
-                    Case "cb", "highlight", "chcbpat" : f.Back = ColorOf(st, p)
-                    Case "red" : st.Tb.R = p : st.Tb.HaveRgb = True
-                    Case "green" : st.Tb.G = p : st.Tb.HaveRgb = True
-                    Case "blue" : st.Tb.B = p : st.Tb.HaveRgb = True
+                    Case "fs"
+                        If parameter > 0 Then format.Size = parameter / 2.0F
+                    Case "cf"
+                        format.Fore = ColorOf(state, parameter)
+                    Case "cb", "highlight", "chcbpat"
+                        format.Back = ColorOf(state, parameter)
+                    Case "red"
+                        state.Tables.Red = parameter
+                        state.Tables.HaveRgb = True
+                    Case "green"
+                        state.Tables.Green = parameter
+                        state.Tables.HaveRgb = True
+                    Case "blue"
+                        state.Tables.Blue = parameter
+                        state.Tables.HaveRgb = True
                     Case "pard"
-                        f.TakePara(New Fmt) : f.Style = 0 : f.PageBreak = False : st.InTbl = False
-                    Case "ql" : f.Align = 0
-                    Case "qc" : f.Align = 1
-                    Case "qr" : f.Align = 2
-                    Case "qj" : f.Align = 3
-                    Case "li" : f.LeftInd = p
-                    Case "ri" : f.RightInd = p
-                    Case "fi" : f.FirstInd = p
-                    Case "sb" : f.SpBefore = p
-                    Case "sa" : f.SpAfter = p
-                    Case "sl" : f.LineSp = p
+                        format.TakePara(New Fmt)
+                        format.Style = 0
+                        format.PageBreak = False
+                        state.InTable = False
+                    Case "ql"
+                        format.Align = 0
+                    Case "qc"
+                        format.Align = 1
+                    Case "qr"
+                        format.Align = 2
+                    Case "qj"
+                        format.Align = 3
+                    Case "li"
+                        format.LeftInd = parameter
+                    Case "ri"
+                        format.RightInd = parameter
+                    Case "fi"
+                        format.FirstInd = parameter
+                    Case "sb"
+                        format.SpBefore = parameter
+                    Case "sa"
+                        format.SpAfter = parameter
+                    Case "sl"
+                        format.LineSp = parameter
                     Case "s"
-                        If st.Dest = "style" Then
-                            st.StyleNo = p
-                        ElseIf st.Tb.Styles.ContainsKey(p) Then
-                            f.Style = st.Tb.Styles(p)
+                        If state.Destination = "style" Then
+                            state.StyleNo = parameter
+                        ElseIf state.Tables.Styles.ContainsKey(parameter) Then
+                            format.Style = state.Tables.Styles(parameter)
                         End If
-                    Case "ls" : f.List = p
-                    Case "ilvl" : f.Level = p
-                    Case "pnlvlblt" : f.Bullet = 1
-                    Case "pnlvlbody" : f.Bullet = 2
-                    Case "pagebb" : f.PageBreak = True
-                    Case "intbl" : st.InTbl = True
-                    Case "sectd" : f.Landscape = False
-                    Case "lndscpsxn", "landscape" : f.Landscape = True
-                    Case "margl", "marglsxn" : f.MarL = p
-                    Case "margr", "margrsxn" : f.MarR = p
-                    Case "margt", "margtsxn" : f.MarT = p
-                    Case "margb", "margbsxn" : f.MarB = p
-                    Case "pngblip" : If st.Pic IsNot Nothing Then st.Pic.Kind = "png"
-                    Case "jpegblip" : If st.Pic IsNot Nothing Then st.Pic.Kind = "jpeg"
-                    Case "emfblip" : If st.Pic IsNot Nothing Then st.Pic.Kind = "emf"
-                    Case "wmetafile" : If st.Pic IsNot Nothing Then st.Pic.Kind = "wmf"
-                    Case "picwgoal" : If st.Pic IsNot Nothing Then st.Pic.Width = p
-                    Case "pichgoal" : If st.Pic IsNot Nothing Then st.Pic.Height = p
+                    Case "ls"
+                        format.List = parameter
+                    Case "ilvl"
+                        format.Level = parameter
+                    Case "pnlvlblt"
+                        format.Bullet = 1
+                    Case "pnlvlbody"
+                        format.Bullet = 2
+                    Case "pagebb"
+                        format.PageBreak = True
+                    Case "intbl"
+                        state.InTable = True
+                    Case "sectd"
+                        format.Landscape = False
+                    Case "lndscpsxn", "landscape"
+                        format.Landscape = True
+                    Case "margl", "marglsxn"
+                        format.MarL = parameter
+                    Case "margr", "margrsxn"
+                        format.MarR = parameter
+                    Case "margt", "margtsxn"
+                        format.MarT = parameter
+                    Case "margb", "margbsxn"
+                        format.MarB = parameter
+                    Case "pngblip"
+                        If state.Picture IsNot Nothing Then state.Picture.Kind = "png"
+                    Case "jpegblip"
+                        If state.Picture IsNot Nothing Then state.Picture.Kind = "jpeg"
+                    Case "emfblip"
+                        If state.Picture IsNot Nothing Then state.Picture.Kind = "emf"
+                    Case "wmetafile"
+                        If state.Picture IsNot Nothing Then state.Picture.Kind = "wmf"
+                    Case "picwgoal"
+                        If state.Picture IsNot Nothing Then state.Picture.Width = parameter
+                    Case "pichgoal"
+                        If state.Picture IsNot Nothing Then state.Picture.Height = parameter
                     Case Else
-                        If star Then st.Dest = "skip"
+                        If star Then state.Destination = "skip"
                 End Select
             End Sub
 
-            Private Shared Sub SetBit(ByVal f As Fmt, ByVal bit As Integer, ByVal isOn As Boolean)
-                f.Bits = If(isOn, f.Bits Or bit, f.Bits And Not bit)
+            Private Shared Sub SetBit(ByVal format As Fmt, ByVal bit As Integer, ByVal isOn As Boolean)
+                format.Bits = If(isOn, format.Bits Or bit, format.Bits And Not bit)
             End Sub
 
-            Private Shared Function ColorOf(ByVal st As St, ByVal n As Integer) As Color
-                Return If(n > 0 AndAlso n < st.Tb.Colors.Count, st.Tb.Colors(n), Color.Empty)
+            Private Shared Function ColorOf(ByVal state As GroupState, ByVal number As Integer) As Color
+                Return If(number > 0 AndAlso number < state.Tables.Colors.Count, state.Tables.Colors(number), Color.Empty)
             End Function
 
-            Private Sub Txt(ByVal st As St, ByVal c As Char)
-                Select Case st.Dest
+            Private Sub Txt(ByVal state As GroupState, ByVal character As Char)
+                Select Case state.Destination
                     Case "", "header", "footer"
-                        If st Is _cacheSt AndAlso _ver = _cacheVer Then Add(st.Tg, c, _cacheIdx) : Return
-                        Dim f = st.F.CharOnly()
-                        If st.Fld IsNot Nothing Then
-                            Dim inst = FieldInst(st.Fld)
-                            If inst IsNot Nothing AndAlso inst.StartsWith("HYPERLINK") Then
-                                f.Link = inst.Substring(9).Trim().Trim(""""c)
+                        If state Is _cacheState AndAlso _version = _cacheVersion Then
+                            Add(state.Output, character, _cacheFormat)
+                            Return
+                        End If
+                        Dim format As Fmt = state.Format.CharOnly()
+                        If state.OpenField IsNot Nothing Then
+                            Dim instruction As String = FieldInst(state.OpenField)
+                            If instruction IsNot Nothing AndAlso instruction.StartsWith("HYPERLINK") Then
+                                format.Link = instruction.Substring(9).Trim().Trim(""""c)
                             Else
-                                f.Field = inst
+                                format.Field = instruction
                             End If
-                            st.Fld.Emitted = True
+                            state.OpenField.Emitted = True
                         End If
-                        _cacheSt = st : _cacheVer = _ver : _cacheIdx = _t.Intern(f)
-                        Add(st.Tg, c, _cacheIdx)
+                        _cacheState = state
+                        _cacheVersion = _version
+                        _cacheFormat = _owner.Intern(format)
+                        Add(state.Output, character, _cacheFormat)
                     Case "fonttbl"
-                        If c = ";"c Then st.Tb.Fonts(st.FontNo) = st.Tb.Name.ToString().Trim() : st.Tb.Name.Clear() Else st.Tb.Name.Append(c)
-                    Case "colortbl"
-                        If c = ";"c Then
-                            st.Tb.Colors.Add(If(st.Tb.HaveRgb, Color.FromArgb(st.Tb.R, st.Tb.G, st.Tb.B), Color.Empty))
-                            st.Tb.HaveRgb = False : st.Tb.R = 0 : st.Tb.G = 0 : st.Tb.B = 0
+                        If character = ";"c Then
+                            state.Tables.Fonts(state.FontNo) = state.Tables.FontName.ToString().Trim()
+                            state.Tables.FontName.Clear()
+                        Else
+                            state.Tables.FontName.Append(character)
                         End If
-                    Case "style" : st.Buf.Append(c)
-                    Case "fldinst" : st.Fld.Inst.Append(c)
-                    Case "pict" : If Uri.IsHexDigit(c) Then st.Pic.Hex.Append(c)
+                    Case "colortbl"
+                        If character = ";"c Then
+                            state.Tables.Colors.Add(If(state.Tables.HaveRgb, Color.FromArgb(state.Tables.Red, state.Tables.Green, state.Tables.Blue), Color.Empty))
+                            state.Tables.HaveRgb = False
+                            state.Tables.Red = 0
+                            state.Tables.Green = 0
+                            state.Tables.Blue = 0
+                        End If
+                    Case "style"
+                        state.StyleText.Append(character)
+                    Case "fldinst"
+                        state.OpenField.Instruction.Append(character)
+                    Case "pict"
+                        If Uri.IsHexDigit(character) Then state.Picture.Hex.Append(character)
                 End Select
             End Sub
 
             ''' <summary>The field instruction as kept in a format: HYPERLINK "x", MERGEFIELD name, PAGE, or the
             ''' program's own name; Nothing for fields whose result is plain text (TOC, REF...).</summary>
-            Private Shared Function FieldInst(ByVal fl As Field) As String
-                Dim s = fl.Inst.ToString().Trim()
-                Dim w = s.Split(" "c)(0).ToUpperInvariant()
-                Select Case w
-                    Case "HYPERLINK" : Return s
-                    Case "MERGEFIELD" : Return "MERGEFIELD " & s.Substring(10).Trim().Split(" "c)(0).Trim(""""c)
-                    Case "PAGE" : Return "PAGE"
-                    Case "", "TOC", "REF", "PAGEREF", "SEQ", "DATE", "TIME", "NUMPAGES", "INCLUDEPICTURE", "SYMBOL", "FORMTEXT", "EQ" : Return Nothing
-                    Case Else : Return s
+            Private Shared Function FieldInst(ByVal openField As Field) As String
+                Dim instruction As String = openField.Instruction.ToString().Trim()
+                Dim keyword As String = instruction.Split(" "c)(0).ToUpperInvariant()
+                Select Case keyword
+                    Case "HYPERLINK"
+                        Return instruction
+                    Case "MERGEFIELD"
+                        Return "MERGEFIELD " & instruction.Substring(10).Trim().Split(" "c)(0).Trim(""""c)
+                    Case "PAGE"
+                        Return "PAGE"
+                    Case "", "TOC", "REF", "PAGEREF", "SEQ", "DATE", "TIME", "NUMPAGES", "INCLUDEPICTURE", "SYMBOL", "FORMTEXT", "EQ"
+                        Return Nothing
+                    Case Else
+                        Return instruction
                 End Select
             End Function
 
-            Private Sub Par(ByVal st As St, ByVal cell As Boolean)
-                If st.Dest <> "" AndAlso st.Dest <> "header" AndAlso st.Dest <> "footer" Then Return
-                Dim f = st.F.Clone(), tg = st.Tg
-                f.Link = Nothing : f.Field = Nothing : f.Pict = 0
-                If tg.PendPage Then f.PageBreak = True : tg.PendPage = False
-                If tg.PendSect Then f.SectBreak = True : tg.PendSect = False
-                If st.InTbl OrElse cell Then
-                    If Not _inTbl Then _tbl = _t.NewTableId() : _row = 0 : _col = 0 : _inTbl = True
-                    f.Table = _tbl : f.Row = _row : f.Col = _col
-                Else
-                    _inTbl = False
+            Private Sub Par(ByVal state As GroupState, ByVal cell As Boolean)
+                If state.Destination <> "" AndAlso state.Destination <> "header" AndAlso state.Destination <> "footer" Then Return
+                Dim markFormat As Fmt = state.Format.Clone()
+                Dim output As Target = state.Output
+                markFormat.Link = Nothing
+                markFormat.Field = Nothing
+                markFormat.Pict = 0
+                If output.PendPage Then
+                    markFormat.PageBreak = True
+                    output.PendPage = False
                 End If
-                Add(tg, LF, _t.Intern(f))
-                If cell Then _col += 1
+                If output.PendSect Then
+                    markFormat.SectBreak = True
+                    output.PendSect = False
+                End If
+                If state.InTable OrElse cell Then
+                    If Not _inTable Then
+                        _table = _owner.NewTableId()
+                        _row = 0
+                        _column = 0
+                        _inTable = True
+                    End If
+                    markFormat.Table = _table
+                    markFormat.Row = _row
+                    markFormat.Col = _column
+                Else
+                    _inTable = False
+                End If
+                Add(output, LF, _owner.Intern(markFormat))
+                If cell Then _column += 1
             End Sub
 
-            Private Shared Sub Add(ByVal tg As Target, ByVal c As Char, ByVal fi As Integer)
-                tg.Text.Append(c)
-                tg.Formats.Add(fi)
+            Private Shared Sub Add(ByVal output As Target, ByVal character As Char, ByVal formatIndex As Integer)
+                output.Text.Append(character)
+                output.Formats.Add(formatIndex)
             End Sub
 
             Private Shared ReadOnly Ansi As Encoding = GetAnsi()
