@@ -26,15 +26,17 @@ Namespace SubSystems.TE
         ''' <summary>Redraws the view from the body; the view's text always equals the body's (less its last mark, and
         ''' with a ¶ before each paragraph end while the marks are shown).</summary>
         Private Sub Render()
-            Dim d = _body, txt = d.Text.Substring(0, d.Text.Length - 1), t0 = Environment.TickCount
-            If _marks Then txt = txt.Replace(vbLf, ChrW(182) & vbLf)
+            Dim doc As TDoc = _body
+            Dim viewText As String = doc.Text.Substring(0, doc.Text.Length - 1)
+            Dim startTicks As Integer = Environment.TickCount
+            If _marks Then viewText = viewText.Replace(vbLf, ChrW(182) & vbLf)
             _rendering = True
             Try
                 Try
-                    _textBox.Rtf = WriteRtf(d, 0, d.Text.Length - 1, False, True)
+                    _textBox.Rtf = WriteRtf(doc, 0, doc.Text.Length - 1, False, True)
                 Catch
                 End Try
-                If _textBox.Text <> txt Then _textBox.Text = txt
+                If _textBox.Text <> viewText Then _textBox.Text = viewText
                 TerSetZoom(_zoom)
                 _viewDirty = False
                 ShowSel()
@@ -42,69 +44,83 @@ Namespace SubSystems.TE
             Finally
                 _rendering = False
             End Try
-            _timer.Interval = Math.Max(100, Math.Min(3000, 2 * (Environment.TickCount - t0)))
+            _timer.Interval = Math.Max(100, Math.Min(3000, 2 * (Environment.TickCount - startTicks)))
             RaiseEvent UpdateToolbar(Me)
         End Sub
         Private Sub ShowSel()
-            Dim was = _rendering
+            Dim wasRendering As Boolean = _rendering
             _rendering = True
-            Dim a = Math.Min(ViewPos(_body.SelStart), _textBox.TextLength), b = Math.Min(ViewPos(_body.SelEnd), _textBox.TextLength)
-            _textBox.Select(a, b - a)
+            Dim selStart As Integer = Math.Min(ViewPos(_body.SelStart), _textBox.TextLength)
+            Dim selEnd As Integer = Math.Min(ViewPos(_body.SelEnd), _textBox.TextLength)
+            _textBox.Select(selStart, selEnd - selStart)
             _selDirty = False
-            _rendering = was
+            _rendering = wasRendering
         End Sub
 
         ''' <summary>Takes what the user changed in the view into the body: the span between the common start and end.</summary>
         Private Sub _textBox_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles _textBox.TextChanged
             If _rendering OrElse _viewDirty Then Return
-            Dim d = _body, v = If(_marks, _textBox.Text.Replace(ChrW(182), ""), _textBox.Text), m = d.Text.Length - 1, p = 0, s = 0
-            Dim lim = Math.Min(v.Length, m)
-            While p < lim AndAlso v(p) = d.Text(p)
-                p += 1
+            Dim doc As TDoc = _body
+            Dim viewText As String = If(_marks, _textBox.Text.Replace(ChrW(182), ""), _textBox.Text)
+            Dim bodyLength As Integer = doc.Text.Length - 1
+            Dim prefix As Integer = 0
+            Dim suffix As Integer = 0
+            Dim limit As Integer = Math.Min(viewText.Length, bodyLength)
+            While prefix < limit AndAlso viewText(prefix) = doc.Text(prefix)
+                prefix += 1
             End While
-            While s < lim - p AndAlso v(v.Length - 1 - s) = d.Text(m - 1 - s)
-                s += 1
+            While suffix < limit - prefix AndAlso viewText(viewText.Length - 1 - suffix) = doc.Text(bodyLength - 1 - suffix)
+                suffix += 1
             End While
-            Dim keep = _insertFormat
-            d.Anchor = p : d.Caret = p
-            Delete(d, p, m - s - p)
+            Dim keep As Integer = _insertFormat
+            doc.Anchor = prefix
+            doc.Caret = prefix
+            Delete(doc, prefix, bodyLength - suffix - prefix)
             _insertFormat = keep
-            InsertPlain(d, p, v.Substring(p, v.Length - s - p))
-            _viewDirty = _marks OrElse d.Text.Length - 1 <> v.Length ' the view held characters the model drops (CR, NUL) or lacks marks: redraw it
+            InsertPlain(doc, prefix, viewText.Substring(prefix, viewText.Length - suffix - prefix))
+            _viewDirty = _marks OrElse doc.Text.Length - 1 <> viewText.Length ' the view held characters the model drops (CR, NUL) or lacks marks: redraw it
             If Not _viewDirty Then TakeSel()
             RaiseEvent UpdateToolbar(Me)
         End Sub
         ''' <summary>A body position in the view, and a view position in the body, counting the shown ¶ marks.</summary>
-        Private Function ViewPos(ByVal i As Integer) As Integer
-            Return If(_marks, i + _body.Text.Substring(0, Math.Min(i, _body.Text.Length)).Count(Function(c) c = vbLf), i)
+        Private Function ViewPos(ByVal position As Integer) As Integer
+            Return If(_marks, position + _body.Text.Substring(0, Math.Min(position, _body.Text.Length)).Count(Function(character) character = vbLf), position)
         End Function
-        Private Function BodyPos(ByVal i As Integer) As Integer
-            Return If(_marks, i - _textBox.Text.Substring(0, Math.Min(i, _textBox.TextLength)).Count(Function(c) c = ChrW(182)), i)
+        Private Function BodyPos(ByVal position As Integer) As Integer
+            Return If(_marks, position - _textBox.Text.Substring(0, Math.Min(position, _textBox.TextLength)).Count(Function(character) character = ChrW(182)), position)
         End Function
         Private Sub _textBox_SelectionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles _textBox.SelectionChanged, _textBox.MouseUp, _textBox.KeyUp
             If _rendering OrElse _viewDirty Then Return
             If TakeSel() Then RaiseEvent UpdateToolbar(Me)
         End Sub
         Private Function TakeSel() As Boolean
-            Dim a = BodyPos(_textBox.SelectionStart), b = BodyPos(_textBox.SelectionStart + _textBox.SelectionLength)
-            If a = _body.SelStart AndAlso b = _body.SelEnd AndAlso _current Is _body Then Return False
+            Dim selStart As Integer = BodyPos(_textBox.SelectionStart)
+            Dim selEnd As Integer = BodyPos(_textBox.SelectionStart + _textBox.SelectionLength)
+            If selStart = _body.SelStart AndAlso selEnd = _body.SelEnd AndAlso _current Is _body Then Return False
             _current = _body
-            _body.Anchor = Math.Min(a, _body.Text.Length - 1) : _body.Caret = Math.Min(b, _body.Text.Length - 1)
-            _insertFormat = -1 : _columnSelection = Nothing : _selDirty = False
+            _body.Anchor = Math.Min(selStart, _body.Text.Length - 1)
+            _body.Caret = Math.Min(selEnd, _body.Text.Length - 1)
+            _insertFormat = -1
+            _columnSelection = Nothing
+            _selDirty = False
             Return True
         End Function
 
         Private Sub _textBox_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles _textBox.KeyDown
             OnKeyDown(e)
-            If e.Handled OrElse e.SuppressKeyPress Then e.SuppressKeyPress = True : Return
+            If e.Handled OrElse e.SuppressKeyPress Then
+                e.SuppressKeyPress = True
+                Return
+            End If
             If _viewDirty Then Render()
             _undoArmed = True
-            Dim id = 0
+            Dim id As Integer = 0
             If e.Control AndAlso Not e.Alt Then
                 id = If(e.KeyCode = Keys.C OrElse e.KeyCode = Keys.Insert, 629, If(e.KeyCode = Keys.X, 628, If(e.KeyCode = Keys.V, 630,
                      If(e.KeyCode = Keys.Z, 638, If(e.KeyCode = Keys.Y, 747, If(e.KeyCode = Keys.A, 625, 0))))))
                 If id <> 0 Then
-                    e.SuppressKeyPress = True : e.Handled = True
+                    e.SuppressKeyPress = True
+                    e.Handled = True
                     If id = 629 OrElse id = 625 OrElse Not (_textBox.ReadOnly OrElse ((id = 628 OrElse id = 630) AndAlso Protects(0))) Then TerCommand(id)
                     Return
                 End If
@@ -114,7 +130,10 @@ Namespace SubSystems.TE
             _ignore = False
             RaiseEvent Preprocess(Me, 1, id)
             If _ignore OrElse (Not _textBox.ReadOnly AndAlso Protects(If(id = 606, 1, If(id = 607, -1, 0)))) Then
-                _ignore = False : e.SuppressKeyPress = True : e.Handled = True : Return
+                _ignore = False
+                e.SuppressKeyPress = True
+                e.Handled = True
+                Return
             End If
             RaiseEvent Action(Me, 1, id)
         End Sub
@@ -125,15 +144,21 @@ Namespace SubSystems.TE
         ''' <summary>True (with the program's message 32) when the user's edit would touch protected text:
         ''' kind 0 types at the caret or over the selection, 1 deletes forward, -1 backward.</summary>
         Private Function Protects(ByVal kind As Integer) As Boolean
-            Dim d = _body, a = d.SelStart, b = d.SelEnd, hit = False
-            Dim prot = Function(i As Integer) i >= 0 AndAlso i < d.Text.Length AndAlso (_formats(d.Formats(i)).Bits And 512) <> 0
-            If a = b AndAlso kind = 0 Then
-                hit = prot(a) AndAlso (a = 0 OrElse prot(a - 1))
+            Dim doc As TDoc = _body
+            Dim rangeStart As Integer = doc.SelStart
+            Dim rangeEnd As Integer = doc.SelEnd
+            Dim hit As Boolean = False
+            Dim isProtected As Func(Of Integer, Boolean) = Function(position As Integer) position >= 0 AndAlso position < doc.Text.Length AndAlso (_formats(doc.Formats(position)).Bits And 512) <> 0
+            If rangeStart = rangeEnd AndAlso kind = 0 Then
+                hit = isProtected(rangeStart) AndAlso (rangeStart = 0 OrElse isProtected(rangeStart - 1))
             Else
-                If a = b AndAlso kind = 1 Then b = a + 1
-                If a = b AndAlso kind = -1 Then a = b - 1
-                For i = a To b - 1
-                    If prot(i) Then hit = True : Exit For
+                If rangeStart = rangeEnd AndAlso kind = 1 Then rangeEnd = rangeStart + 1
+                If rangeStart = rangeEnd AndAlso kind = -1 Then rangeStart = rangeEnd - 1
+                For i As Integer = rangeStart To rangeEnd - 1
+                    If isProtected(i) Then
+                        hit = True
+                        Exit For
+                    End If
                 Next
             End If
             If hit AndAlso _messages.ContainsKey(32) Then MessageBox.Show(_messages(32), "", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -156,29 +181,31 @@ Namespace SubSystems.TE
         End Sub
         ''' <summary>Raises Hypertext for the link at the selection or caret.</summary>
         Private Sub FollowLink()
-            Dim d = _body, a, b As Integer, caret = d.Caret
-            d.Caret = d.SelStart
-            Dim code = RunAt(d, Function(f) f.Link, a, b)
-            d.Caret = caret
+            Dim doc As TDoc = _body
+            Dim runStart, runEnd As Integer
+            Dim caret As Integer = doc.Caret
+            doc.Caret = doc.SelStart
+            Dim code As String = RunAt(doc, Function(format) format.Link, runStart, runEnd)
+            doc.Caret = caret
             If code Is Nothing Then Return
             Dim link As New tc.StrHyperlink With {.code = code}
             RaiseEvent Hypertext(Me, link)
         End Sub
 
         Private Sub _textBox_DragOver(ByVal sender As Object, ByVal e As DragEventArgs) Handles _textBox.DragEnter, _textBox.DragOver
-            Dim eff = DragDropEffects.None
+            Dim effects As DragDropEffects = DragDropEffects.None
             If Not _textBox.ReadOnly AndAlso e.Data.GetDataPresent(DataFormats.Text) Then
-                eff = e.AllowedEffect And (DragDropEffects.Copy Or DragDropEffects.Move)
-                RaiseEvent TextDrag(Me, eff)
+                effects = e.AllowedEffect And (DragDropEffects.Copy Or DragDropEffects.Move)
+                RaiseEvent TextDrag(Me, effects)
             End If
-            e.Effect = eff
+            e.Effect = effects
         End Sub
         Private Sub _textBox_DragDrop(ByVal sender As Object, ByVal e As DragEventArgs) Handles _textBox.DragDrop
             If e.Effect = DragDropEffects.None Then Return
             If _viewDirty Then Render()
-            Dim p = _textBox.GetCharIndexFromPosition(_textBox.PointToClient(New Point(e.X, e.Y)))
+            Dim position As Integer = _textBox.GetCharIndexFromPosition(_textBox.PointToClient(New Point(e.X, e.Y)))
             _current = _body
-            SetSel(_body, p, p)
+            SetSel(_body, position, position)
             InsertTerText(CStr(e.Data.GetData(DataFormats.Text)))
         End Sub
 
@@ -209,68 +236,87 @@ Namespace SubSystems.TE
         Public Sub TerCommand(ByVal id As Integer)
             _ignore = False
             RaiseEvent Preprocess(Me, 1, id)
-            If _ignore Then _ignore = False : Return
-            Dim d = _current
+            If _ignore Then
+                _ignore = False
+                Return
+            End If
+            Dim doc As TDoc = _current
             _undoArmed = _undoArmed OrElse id = 606 OrElse id = 607 OrElse id = 628 OrElse id = 630 OrElse id = 763
             Select Case id
                 Case 606, 607 ' delete, backspace
-                    If d.SelStart < d.SelEnd Then
-                        Delete(d, d.SelStart, d.SelEnd - d.SelStart)
+                    If doc.SelStart < doc.SelEnd Then
+                        Delete(doc, doc.SelStart, doc.SelEnd - doc.SelStart)
                     ElseIf id = 606 Then
-                        Delete(d, d.Caret, 1)
-                    ElseIf d.Caret > 0 Then
-                        Delete(d, d.Caret - 1, 1)
+                        Delete(doc, doc.Caret, 1)
+                    ElseIf doc.Caret > 0 Then
+                        Delete(doc, doc.Caret - 1, 1)
                     End If
-                    SetSel(d, d.Caret, d.Caret)
+                    SetSel(doc, doc.Caret, doc.Caret)
                 Case 763 ' new paragraph
-                    If d.SelStart < d.SelEnd Then Delete(d, d.SelStart, d.SelEnd - d.SelStart)
+                    If doc.SelStart < doc.SelEnd Then Delete(doc, doc.SelStart, doc.SelEnd - doc.SelStart)
                     InsertTerText(vbLf)
-                Case 625 : SetSel(d, 0, d.Text.Length - 1) ' select all
-                Case 629 : CopySel()
-                Case 628 : CopySel() : Delete(d, d.SelStart, d.SelEnd - d.SelStart)
-                Case 630 : Paste()
+                Case 625 ' select all
+                    SetSel(doc, 0, doc.Text.Length - 1)
+                Case 629
+                    CopySel()
+                Case 628
+                    CopySel()
+                    Delete(doc, doc.SelStart, doc.SelEnd - doc.SelStart)
+                Case 630
+                    Paste()
                 Case 638, 747 ' undo, redo
-                    Dim from = If(id = 638, _undo, _redo), [to] = If(id = 638, _redo, _undo)
-                    If from.Count > 0 Then
-                        [to].Add(_body.Snapshot())
-                        _body = from(from.Count - 1) : from.RemoveAt(from.Count - 1)
-                        _current = _body : Changed(_body) : SetSel(_body, _body.Anchor, _body.Caret)
+                    Dim source As List(Of TDoc) = If(id = 638, _undo, _redo)
+                    Dim target As List(Of TDoc) = If(id = 638, _redo, _undo)
+                    If source.Count > 0 Then
+                        target.Add(_body.Snapshot())
+                        _body = source(source.Count - 1)
+                        source.RemoveAt(source.Count - 1)
+                        _current = _body
+                        Changed(_body)
+                        SetSel(_body, _body.Anchor, _body.Caret)
                     End If
-                Case 643 : TerPrint(True)
-                Case 717 : TogglePreview()
-                Case 677 : _current = _body ' leave the header or footer
-                Case 719 : InsertSpecial("#", Sub(f) f.Field = "PAGE") ' page number field
-                Case 692 : _marks = Not _marks : _viewDirty = True : Kick() ' show or hide the paragraph marks
+                Case 643
+                    TerPrint(True)
+                Case 717
+                    TogglePreview()
+                Case 677 ' leave the header or footer
+                    _current = _body
+                Case 719 ' page number field
+                    InsertSpecial("#", Sub(format) format.Field = "PAGE")
+                Case 692 ' show or hide the paragraph marks
+                    _marks = Not _marks
+                    _viewDirty = True
+                    Kick()
             End Select
             RaiseEvent Action(Me, 1, id)
         End Sub
 
         Private Sub CopySel()
-            Dim d = _current
-            If d.SelStart >= d.SelEnd Then Return
+            Dim doc As TDoc = _current
+            If doc.SelStart >= doc.SelEnd Then Return
             Try
-                Dim o As New DataObject
-                o.SetData(DataFormats.Rtf, TerGetRtfSel())
-                o.SetData(DataFormats.UnicodeText, TerGetTextSel())
-                o.SetData(DataFormats.Text, TerGetTextSel())
-                Clipboard.SetDataObject(o, True)
+                Dim clipboardData As New DataObject
+                clipboardData.SetData(DataFormats.Rtf, TerGetRtfSel())
+                clipboardData.SetData(DataFormats.UnicodeText, TerGetTextSel())
+                clipboardData.SetData(DataFormats.Text, TerGetTextSel())
+                Clipboard.SetDataObject(clipboardData, True)
             Catch
             End Try
         End Sub
         Private Sub Paste()
-            Dim d = _current
+            Dim doc As TDoc = _current
             Try
-                Dim rtf = If(Clipboard.ContainsData(DataFormats.Rtf), TryCast(Clipboard.GetData(DataFormats.Rtf), String), Nothing)
-                Dim txt = If(rtf Is Nothing AndAlso Clipboard.ContainsText(), Clipboard.GetText(), Nothing)
-                Dim img = If(rtf Is Nothing AndAlso txt Is Nothing AndAlso Clipboard.ContainsImage(), Clipboard.GetImage(), Nothing)
-                If rtf Is Nothing AndAlso txt Is Nothing AndAlso img Is Nothing Then Return
-                If d.SelStart < d.SelEnd Then Delete(d, d.SelStart, d.SelEnd - d.SelStart)
+                Dim rtf As String = If(Clipboard.ContainsData(DataFormats.Rtf), TryCast(Clipboard.GetData(DataFormats.Rtf), String), Nothing)
+                Dim text As String = If(rtf Is Nothing AndAlso Clipboard.ContainsText(), Clipboard.GetText(), Nothing)
+                Dim picture As Image = If(rtf Is Nothing AndAlso text Is Nothing AndAlso Clipboard.ContainsImage(), Clipboard.GetImage(), Nothing)
+                If rtf Is Nothing AndAlso text Is Nothing AndAlso picture Is Nothing Then Return
+                If doc.SelStart < doc.SelEnd Then Delete(doc, doc.SelStart, doc.SelEnd - doc.SelStart)
                 If rtf IsNot Nothing Then
-                    InsertRtf(d, d.Caret, rtf, False)
-                ElseIf txt IsNot Nothing Then
-                    InsertTerText(txt)
+                    InsertRtf(doc, doc.Caret, rtf, False)
+                ElseIf text IsNot Nothing Then
+                    InsertTerText(text)
                 Else
-                    InsertPicture(img)
+                    InsertPicture(picture)
                 End If
             Catch
             End Try
