@@ -229,7 +229,7 @@ Namespace SubSystems.TE
             Dim mark As Integer = doc.MarkAt(line)
             Dim markFormat As Fmt = _formats(doc.Formats(mark))
             Dim left As Single = markFormat.LeftInd / 14.4F
-            Dim avail As Single = Math.Max(50, width - left - markFormat.RightInd / 14.4F)
+            Dim available As Single = Math.Max(50, width - left - markFormat.RightInd / 14.4F)
             Dim items As New List(Of Item)
             If Not band AndAlso state.Numbers.ContainsKey(line) Then items.Add(New Item With {.Text = state.Numbers(line) & "  ", .FormatIndex = doc.Formats(If(mark > lineStart, lineStart, mark))})
             Dim position As Integer = lineStart
@@ -237,7 +237,7 @@ Namespace SubSystems.TE
                 Dim format As Fmt = _formats(doc.Formats(position))
                 If format.Pict > 0 AndAlso format.Pict <= _pictures.Count Then
                     Dim picture As Pic = _pictures(format.Pict - 1)
-                    Dim scale As Single = Math.Min(1.0F, avail / Math.Max(1, picture.Width / 14.4F))
+                    Dim scale As Single = Math.Min(1.0F, available / Math.Max(1, picture.Width / 14.4F))
                     items.Add(New Item With {.Picture = picture.Img(), .Width = picture.Width / 14.4F * scale, .Height = picture.Height / 14.4F * scale, .FormatIndex = doc.Formats(position)})
                     position += 1
                     Continue While
@@ -259,7 +259,7 @@ Namespace SubSystems.TE
                     item.Width = canvas.MeasureString(item.Text, itemFont, PointF.Empty, measureFormat).Width
                     item.Height = itemFont.GetHeight(canvas)
                 End If
-                If row.Items.Count > 0 AndAlso row.Width + item.Width > avail AndAlso Not band Then
+                If row.Items.Count > 0 AndAlso row.Width + item.Width > available AndAlso Not band Then
                     rows.Add(row)
                     row = New PRow
                 End If
@@ -270,7 +270,7 @@ Namespace SubSystems.TE
             If row.Items.Count = 0 Then row.Height = FontOf(doc.Formats(mark), state).GetHeight(canvas)
             rows.Add(row)
             For Each laidRow As PRow In rows
-                laidRow.Left = left + If(markFormat.Align = 1, (avail - laidRow.Width) / 2, If(markFormat.Align = 2, avail - laidRow.Width, 0))
+                laidRow.Left = left + If(markFormat.Align = 1, (available - laidRow.Width) / 2, If(markFormat.Align = 2, available - laidRow.Width, 0))
                 If markFormat.LineSp > 0 Then laidRow.Height = Math.Max(laidRow.Height, markFormat.LineSp / 14.4F)
             Next
             rows(0).Left += If(markFormat.Align = 0, markFormat.FirstInd / 14.4F, 0)

@@ -248,9 +248,9 @@ Namespace SubSystems.TE
             Return numbers
         End Function
 
-        Private Function ListTemplate(ByVal orId As Integer, ByVal level As Integer) As String
-            If orId <= _listOverrides.Count Then
-                Dim listId As Integer = _listOverrides(orId - 1)
+        Private Function ListTemplate(ByVal overrideId As Integer, ByVal level As Integer) As String
+            If overrideId <= _listOverrides.Count Then
+                Dim listId As Integer = _listOverrides(overrideId - 1)
                 If listId > 0 AndAlso listId <= _lists.Count AndAlso Not String.IsNullOrEmpty(_lists(listId - 1)(level)) Then Return _lists(listId - 1)(level)
             End If
             Dim template As String = "~1~"
