@@ -103,6 +103,12 @@ Public Class PM
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             f.Dispose()
         Next
+        ' Dialogs closed after ShowDialog (the user guide among them) are never disposed. The finalizer
+        ' of such a dialog's WebBrowser switches Mono's browser engine off for every WebBrowser that
+        ' has not used it yet, and the next test's main window would then throw when a dialog
+        ' disables it: those finalizers run here.
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
         Try
             If Root IsNot Nothing Then Directory.Delete(Root, True)
         Catch
