@@ -171,7 +171,8 @@ Namespace SubSystems.TE
 
         Private Shared Function ParaProps(ByVal format As Fmt, ByVal view As Boolean, ByVal fonts As List(Of String)) As String
             Dim props As String = If(view OrElse format.Style = 0, "", "\s" & format.Style)
-            props &= {"", "\qc", "\qr", "\qj"}(Math.Max(0, Math.Min(format.Align, 3)))
+            ' The view's RichTextBox has no justified alignment (Mono reads \qj as centred): on screen it is left aligned.
+            props &= {"", "\qc", "\qr", If(view, "", "\qj")}(Math.Max(0, Math.Min(format.Align, 3)))
             If view Then Return props
             If format.LeftInd <> 0 Then props &= "\li" & format.LeftInd
             If format.RightInd <> 0 Then props &= "\ri" & format.RightInd

@@ -242,6 +242,23 @@ Public Class EditorTests
         Assert.That(mf.Tern1.Data, Does.Contain("\landscape\paperw15840\paperh12240\margl1701\margr1050"))
     End Sub
 
+    <Test>
+    Public Sub AJustifiedParagraphShowsFromTheLeftEdgeAndIsSavedJustified()
+        Dim mf As MainForm = OpenEditablePolicy()
+        SelectInView(mf, "All staff", 0)
+        Assert.IsTrue(mf.JustifyToolStripButton.Checked)
+        Assert.AreEqual(HorizontalAlignment.Left, View(mf).SelectionAlignment)
+
+        SelectInView(mf, "To set out", 0)
+        mf.CenterToolStripButton.PerformClick()
+        SelectInView(mf, "To set out", 0)
+        Assert.AreEqual(HorizontalAlignment.Center, View(mf).SelectionAlignment)
+        mf.JustifyToolStripButton.PerformClick()
+        SelectInView(mf, "To set out", 0)
+        Assert.AreEqual(HorizontalAlignment.Left, View(mf).SelectionAlignment)
+        Assert.That(mf.Tern1.Data, Does.Contain("\pard\qj{\f0\fs22\cf1 To set out"))
+    End Sub
+
 #Region "helpers"
     ''' <summary>A new handbook from the sample template, its tree shown through the sidebar, the named node opened.</summary>
     Private Shared Function OpenPolicy(ByVal name As String) As MainForm
