@@ -173,7 +173,7 @@ Public Class AddNewPolicyForm
             ' Makes step-by-step the default route, so page 1 shows Next unless the user picks an
             ' import option.
             stepByStepRadioButton.Checked = True
-            ' Cleared so that page 1 keeps OK disabled for the file route until a file is chosen.
+            ' Cleared so the file dialog opens with no file preselected.
             ' The Import buttons on pages 2 to 4 share this dialog and also set FileName.
             OpenFileDialog1.FileName = String.Empty
 
@@ -261,9 +261,9 @@ Public Class AddNewPolicyForm
         Try
             ' The caption, not the page index, decides completion: SelectionChanged and the radio
             ' handlers set "OK" on page 1 for the import routes and on page 4 for step-by-step.
-            ' After From Library, the caption is already "OK" on page 0, so this branch runs
-            ' before the page-0 checks.
-            If nextButton.Text.ToUpper = "OK" Then
+            ' After From Library, the caption is already "OK" on page 0; that case completes
+            ' after the page-0 checks below.
+            If nextButton.Text.ToUpper = "OK" AndAlso TabControl1.SelectedIndex <> 0 Then
 
                 ' The resource-library route sets no text here; the caller takes the content from
                 ' SelectResourceForm.
@@ -327,6 +327,13 @@ Public Class AddNewPolicyForm
                         MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
                         policyTitleTextBox.SelectAll()
                         policyTitleTextBox.Focus()
+                        Exit Sub
+                    End If
+
+                    ' From Library sets "OK" on page 0, so the wizard completes once the checks pass.
+                    If nextButton.Text.ToUpper = "OK" Then
+                        Me.DialogResult = Windows.Forms.DialogResult.OK
+                        Me.Close()
                         Exit Sub
                     End If
 
@@ -416,9 +423,9 @@ Public Class AddNewPolicyForm
 
                 ElseIf importFromFileRadioButton.Checked Then
                     nextButton.Text = "OK"
-                    ' FileName is empty until browseButton or one of the Import buttons picks a
-                    ' file, because Load and those buttons clear it first.
-                    If String.IsNullOrEmpty(OpenFileDialog1.FileName) Then
+                    ' _resourceFileName is set only when browseButton loads a file into the
+                    ' temporary editor.
+                    If String.IsNullOrEmpty(_resourceFileName) Then
                         nextButton.Enabled = False
                     Else
                         nextButton.Enabled = True
@@ -575,6 +582,7 @@ Public Class AddNewPolicyForm
             ' Reading happens at browse time, so a file changed after this point is not reread on
             ' OK.
             _mainForm.TempTern.ReadTerFile(OpenFileDialog1.FileName)
+            _resourceFileName = OpenFileDialog1.FileName
             nextButton.Enabled = True
         End If
     End Sub
@@ -922,6 +930,7 @@ Public Class AddNewPolicyForm
                 End If
             Next
         End If
+        employeeForm.Dispose()
 
     End Sub
 
@@ -1001,6 +1010,7 @@ Public Class AddNewPolicyForm
         If employeeForm.ShowDialog = Windows.Forms.DialogResult.OK AndAlso employeeForm.ListView1.Items.Count > 0 Then
             createdByTextBox.Text = employeeForm.ListView1.Items(0).Text
         End If
+        employeeForm.Dispose()
     End Sub
 
     ''' <summary>
@@ -1016,6 +1026,7 @@ Public Class AddNewPolicyForm
         If employeeForm.ShowDialog = Windows.Forms.DialogResult.OK AndAlso employeeForm.ListView1.Items.Count > 0 Then
             modifiedByTextBox.Text = employeeForm.ListView1.Items(0).Text
         End If
+        employeeForm.Dispose()
 
 
     End Sub
@@ -1044,6 +1055,7 @@ Public Class AddNewPolicyForm
                     ' exposes.
                     _whomToApply = employeesForm.WhomToApply()
                 End If
+                employeesForm.Dispose()
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error in selectEmployeesButton_Click", MessageBoxButtons.OK, MessageBoxIcon.Error, _
@@ -1071,6 +1083,7 @@ Public Class AddNewPolicyForm
                 _tagsArrayList.Add(CInt(tagsForm.ListView2.Items.Item(i).Tag))
             Next
         End If
+        tagsForm.Dispose()
     End Sub
 #End Region
 
