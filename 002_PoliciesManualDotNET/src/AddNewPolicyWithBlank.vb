@@ -117,7 +117,7 @@ Public Class AddNewPolicyWithBlank
         Try
             ' When no default employee row was found, the click does nothing.
             If _whomToApply IsNot Nothing Then
-                Dim selectEmployeesForm As New SelectEmployeesForm
+                Using selectEmployeesForm As New SelectEmployeesForm
                 selectEmployeesForm.MainForm = _mainForm
                 selectEmployeesForm.WhomToApply = _whomToApply
 
@@ -125,6 +125,7 @@ Public Class AddNewPolicyWithBlank
                     ' The list is replaced only on OK; on Cancel, _whomToApply is not reassigned.
                     _whomToApply = selectEmployeesForm.WhomToApply
                 End If
+                End Using
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error in selectEmployeesButton_Click", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
@@ -132,7 +133,7 @@ Public Class AddNewPolicyWithBlank
     End Sub
 
     Private Sub selectTagsButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles selectTagsButton.Click
-        Dim sform As New AssignToTagsForm
+        Using sform As New AssignToTagsForm
         sform.MainForm = _mainForm
         ' May pass Nothing on the first use, before any tags were chosen.
         sform.TagsArrayList = _tagsArrayList
@@ -145,6 +146,7 @@ Public Class AddNewPolicyWithBlank
                 _tagsArrayList.Add(CInt(sform.ListView2.Items.Item(i).Tag))
             Next
         End If
+        End Using
     End Sub
 
 End Class
