@@ -15,8 +15,8 @@ Public Class AssignToTagsForm
     ''' </summary>
     Private _tagDataTable As DataTable
     ''' <summary>
-    ''' Tag ids assigned when the dialog opens, read only by PopulateListView2; Nothing leaves
-    ''' ListView2 empty.
+    ''' Tag ids assigned when the dialog opens, replaced by the ids in ListView2 before the rebuild
+    ''' after the tag editor, and read only by PopulateListView2; Nothing leaves ListView2 empty.
     ''' </summary>
     Private _tagsArrayList As ArrayList
 
@@ -158,8 +158,13 @@ Public Class AssignToTagsForm
         Dim editForm As New EditTagsForm
         editForm.MainForm = _mainForm
         If editForm.ShowDialog = Windows.Forms.DialogResult.OK Then
-            ' After the sync, both lists are rebuilt from the database, with ListView2 taken again
-            ' from _tagsArrayList.
+            ' After the sync, both lists are rebuilt from the database, with ListView2 taken from
+            ' the ids it held before the editor opened.
+            Dim currentIds As New ArrayList
+            For Each item As ListViewItem In ListView2.Items
+                currentIds.Add(item.Tag)
+            Next
+            _tagsArrayList = currentIds
             TagTree.SyncBetweenTagsAndPolicyTreeTags(_mainForm)
             ' Just refresh _tagDataTable locally instead of updating the tree on mainform
             _tagDataTable = _mainForm.PMFile.Database.ExecuteReader("SELECT * FROM Tags ORDER BY TagOrder ASC")
