@@ -151,25 +151,25 @@ Public Class BradanorCommonData
                 End If
 
                 ' Default groups are added after any migrated employees, under the root with
-                ' NodeOrder 1 to 5.
+                ' NodeOrder continuing after them; i holds the number of migrated rows.
                 sql = "INSERT INTO EmployeeTree (GroupName, Depth, NodeOrder, PNodeID, NodeType) "
-                sql = sql & "VALUES ('Sales Department', 2, 1, " & empId & ", 'Group')"
+                sql = sql & "VALUES ('Sales Department', 2, " & (i + 1).ToString & ", " & empId & ", 'Group')"
                 _empListDb.ExecuteNonQuery(sql)
 
                 sql = "INSERT INTO EmployeeTree (GroupName, Depth, NodeOrder, PNodeID, NodeType) "
-                sql = sql & "VALUES ('Administration Department', 2, 2, " & empId & ", 'Group')"
+                sql = sql & "VALUES ('Administration Department', 2, " & (i + 2).ToString & ", " & empId & ", 'Group')"
                 _empListDb.ExecuteNonQuery(sql)
 
                 sql = "INSERT INTO EmployeeTree (GroupName, Depth, NodeOrder, PNodeID, NodeType) "
-                sql = sql & "VALUES ('IT Department', 2, 3, " & empId & ", 'Group')"
+                sql = sql & "VALUES ('IT Department', 2, " & (i + 3).ToString & ", " & empId & ", 'Group')"
                 _empListDb.ExecuteNonQuery(sql)
 
                 sql = "INSERT INTO EmployeeTree (GroupName, Depth, NodeOrder, PNodeID, NodeType) "
-                sql = sql & "VALUES ('HR Department', 2, 4, " & empId & ", 'Group')"
+                sql = sql & "VALUES ('HR Department', 2, " & (i + 4).ToString & ", " & empId & ", 'Group')"
                 _empListDb.ExecuteNonQuery(sql)
 
                 sql = "INSERT INTO EmployeeTree (GroupName, Depth, NodeOrder, PNodeID, NodeType) "
-                sql = sql & "VALUES ('Contractors', 2, 5, " & empId & ", 'Group')"
+                sql = sql & "VALUES ('Contractors', 2, " & (i + 5).ToString & ", " & empId & ", 'Group')"
                 _empListDb.ExecuteNonQuery(sql)
             Else
                 Dim empDr As DataRow
