@@ -169,10 +169,10 @@ Public Class ChooseEmployeeForm
     Private Sub addButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles addButton.Click
         ' For CreatedBy and ModifiedBy the list is cleared first, so the new name replaces the old
         ' one and only one name is kept. ApprovedBy accumulates names.
-        If _textFieldType = FieldType.CreatedBy Or _textFieldType = FieldType.ModifiedBy Then
-            ListView1.Items.Clear()
-        End If
         If ListView2.SelectedItems.Count > 0 Then
+            If _textFieldType = FieldType.CreatedBy Or _textFieldType = FieldType.ModifiedBy Then
+                ListView1.Items.Clear()
+            End If
             ' Only the first selected item is used; MultiSelect is off, so there is at most one.
             ListView1.Items.Add(ListView2.SelectedItems(0).Text)
         End If
@@ -215,6 +215,7 @@ Public Class ChooseEmployeeForm
         Dim form As New EditEmployeesForm
         form.MainForm = _mainForm
         Dim result As System.Windows.Forms.DialogResult = form.ShowDialog()
+        form.Dispose()
 
         If result = Windows.Forms.DialogResult.OK Then
             ' Only an OK result triggers the sync and reload. ListView1 keeps its text as is, so
