@@ -337,9 +337,9 @@ Public Class CompileHandbookForm
                         .Items.Add("Company Name Short")
                         .Items.Add("Company Name Long")
                 End Select
-                ' The stored CompanyFormat is used directly as the index, so it must fall within
-                ' this edition's item count. A value outside that range throws into the Catch.
-                .SelectedIndex = CInt(row("CompanyFormat"))
+                ' The stored CompanyFormat is used as the index, capped to this edition's last
+                ' item as for the footer. A negative value throws into the Catch.
+                .SelectedIndex = Math.Min(CInt(row("CompanyFormat")), .Items.Count - 1)
 
             End With
 
@@ -702,11 +702,13 @@ Public Class CompileHandbookForm
 
             End If
 
-            ' In publish mode, tab 1 is the last step. The list is rebuilt from the policy tree,
-            ' replacing whatever the block above built, and Compile runs.
+            ' In publish mode, tab 1 is the last step. For a new publish the list is rebuilt from
+            ' the locked policy tree, replacing whatever the block above built, and Compile runs.
             If (TabControl1.SelectedIndex = 1) And (_isPublishTool = True) Then
-                _whatToCompileArr = New ArrayList
-                TraverseTreeControlToPopArrayList()
+                If _isNewPublish Then
+                    _whatToCompileArr = New ArrayList
+                    TraverseTreeControlToPopArrayList()
+                End If
                 Compile()
             ElseIf (TabControl1.SelectedIndex = 1) And (RadioButton2.Checked = True) Then
                 ' display page tab to select should amender table be inserted or not
@@ -887,6 +889,8 @@ Public Class CompileHandbookForm
                         ' Ticking anything in the policy tree switches the wizard to the
                         ' part-of-handbook option.
                         RadioButton3.Checked = True
+                        _afterCheckDisalbled = True
+                        e.Node.Checked = bCurChecked
                         CheckOrUncheckChildNode(e.Node, bCurChecked)
 
                         If bCurChecked Then
