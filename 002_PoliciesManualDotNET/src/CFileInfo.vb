@@ -16,4 +16,20 @@ Public Class CFileInfo
 		End Try
 	End Function
 
+	''' <summary>
+	''' Waits, for at most five minutes, until a printer has written the file: it exists, is not in
+	''' use, is not empty, and its size no longer changes between two checks half a second apart.
+	''' </summary>
+	Public Shared Sub WaitUntilWritten(ByVal filePath As String)
+		Dim lastLength As Long = -1
+		For check As Integer = 1 To 600
+			Threading.Thread.Sleep(500)
+			Application.DoEvents()
+			If File.Exists(filePath) AndAlso Not FileInUse(filePath) AndAlso New FileInfo(filePath).Length > 0 Then
+				If New FileInfo(filePath).Length = lastLength Then Exit For
+				lastLength = New FileInfo(filePath).Length
+			End If
+		Next
+	End Sub
+
 End Class

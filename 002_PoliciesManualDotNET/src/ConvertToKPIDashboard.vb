@@ -693,9 +693,9 @@ Public Class ConvertToKPIDashboard
             ' Printing the report. Passing False so that the printing process will take place silently
             If _mainForm.Tern1.TerPrint(False) Then
 
-                ' The caller opens ExpFilePath right after this returns. This fixed six-second
-                ' pause is the only wait between sending the job and reading the file.
-                Threading.Thread.Sleep(6000)
+                ' The caller opens ExpFilePath right after this returns, so this waits until the
+                ' printer has written it.
+                CFileInfo.WaitUntilWritten(ExpFilePath)
 
                 'The value will be true if all the above commands are executed successfully
                 Return True

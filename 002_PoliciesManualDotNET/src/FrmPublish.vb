@@ -760,7 +760,7 @@ noAccess:
             myPS.Landscape = False
             _tern1.TerSetPrinter(myP, myPS, False)
             If _tern1.TerPrint(False) Then
-                System.Threading.Thread.Sleep(6000)
+                CFileInfo.WaitUntilWritten(ExpFilePath)
                 Return True
             Else
                 Return False

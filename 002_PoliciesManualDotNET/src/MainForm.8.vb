@@ -48,10 +48,9 @@ Partial Public Class MainForm
             ' order would send the document to whatever printer Tern1 had before.
             Tern1.TerSetPrinter(ps, ps1, False)
             If Tern1.TerPrint(False) Then
-                ' Sleeps 6000 ms on the calling thread, which is the form's UI thread when called
-                ' from a handler, before reporting success. The form does not repaint during this
-                ' wait. A False from TerPrint returns at once without waiting.
-                Thread.Sleep(6000)
+                ' Waits until the printer has written the file before reporting success. A False
+                ' from TerPrint returns at once without waiting.
+                CFileInfo.WaitUntilWritten(ExpFilePath)
                 Return True
             Else
                 Return False
