@@ -1,7 +1,7 @@
-' Stand-in for System.Data.OleDb.OleDbConnection over the Jet provider, with OleDbSchemaGuid:
-' the Data Source of the connection string names the database file, which is opened as a SQLite
-' database through Mono.Data.Sqlite (an empty file is an empty database). Provider, User Id and
-' Password are accepted and not used.
+' Stand-in for System.Data.OleDb.OleDbConnection over the Jet provider, with OleDbTransaction and
+' OleDbSchemaGuid: the Data Source of the connection string names the database file, which is opened
+' as a SQLite database through Mono.Data.Sqlite (an empty file is an empty database). Provider, User
+' Id and Password are accepted and not used.
 Imports System.Data.Common
 Imports Mono.Data.Sqlite
 
@@ -9,6 +9,38 @@ Namespace Global.System.Data.OleDb
 
     Public NotInheritable Class OleDbSchemaGuid
         Public Shared ReadOnly Tables As Guid = Guid.NewGuid()
+    End Class
+
+    Public NotInheritable Class OleDbTransaction
+        Inherits DbTransaction
+
+        Private ReadOnly _connection As OleDbConnection
+        Private ReadOnly _sqlite As SqliteTransaction
+
+        Friend Sub New(ByVal connection As OleDbConnection, ByVal sqlite As SqliteTransaction)
+            _connection = connection
+            _sqlite = sqlite
+        End Sub
+
+        Protected Overrides ReadOnly Property DbConnection() As DbConnection
+            Get
+                Return _connection
+            End Get
+        End Property
+
+        Public Overrides ReadOnly Property IsolationLevel() As IsolationLevel
+            Get
+                Return _sqlite.IsolationLevel
+            End Get
+        End Property
+
+        Public Overrides Sub Commit()
+            _sqlite.Commit()
+        End Sub
+
+        Public Overrides Sub Rollback()
+            _sqlite.Rollback()
+        End Sub
     End Class
 
     Public NotInheritable Class OleDbConnection
@@ -104,8 +136,15 @@ Namespace Global.System.Data.OleDb
             Return CreateCommand()
         End Function
 
+        ''' <summary>
+        ''' Like Jet, one transaction at a time; the commands on this connection run inside it.
+        ''' </summary>
+        Public Shadows Function BeginTransaction() As OleDbTransaction
+            Return New OleDbTransaction(Me, Sqlite.BeginTransaction())
+        End Function
+
         Protected Overrides Function BeginDbTransaction(ByVal isolationLevel As IsolationLevel) As DbTransaction
-            Throw New NotSupportedException()
+            Return BeginTransaction()
         End Function
 
         Public Overrides Sub ChangeDatabase(ByVal databaseName As String)
