@@ -269,6 +269,7 @@ Partial Public Class EditCoverHeaderPolicyForm
                 Dim appPath As String = System.IO.Path.Combine(Application.StartupPath, "Logo")
                 Dim fileName As String = Path.Combine(appPath, Path.GetFileName(OpenFileDialog1.FileName))
                 If Logo.CopyLogoFileToSubDirectory(OpenFileDialog1.FileName) Then
+                    Dim image As System.Drawing.Bitmap = Nothing
                     Try
                         If IO.File.Exists(fileName) = False Then
                             MessageBox.Show("Fail to copy logo", "Error in logoPolicyButton_Click", MessageBoxButtons.OK, MessageBoxIcon.Stop, MessageBoxDefaultButton.Button1)
@@ -276,7 +277,7 @@ Partial Public Class EditCoverHeaderPolicyForm
                             ' its previous FileName.
                             Return
                         End If
-                        Dim image As New System.Drawing.Bitmap(fileName)
+                        image = New System.Drawing.Bitmap(fileName)
                         Dim resizedImage As System.Drawing.Bitmap = Nothing
                         Const standardHight As Integer = 120
                         Const standardWidth As Integer = 200
@@ -310,8 +311,8 @@ Partial Public Class EditCoverHeaderPolicyForm
 
                             ' Convert.ToInt16 rounds to the nearest integer (halves go to even).
                             ' The results are at most 200 and 120, so they fit in Int16.
-                            Dim width As Integer = Convert.ToInt16(image.Width - (image.Width * percentage))
-                            Dim height As Integer = Convert.ToInt16(image.Height - (image.Height * percentage))
+                            Dim width As Integer = Math.Max(1, Convert.ToInt16(image.Width - (image.Width * percentage)))
+                            Dim height As Integer = Math.Max(1, Convert.ToInt16(image.Height - (image.Height * percentage)))
 
                             resizedImage = New System.Drawing.Bitmap(width, height)
 
@@ -338,11 +339,16 @@ Partial Public Class EditCoverHeaderPolicyForm
                             IO.File.Delete(fileName)
                         End If
                         resizedImage.Save(fileName)
+                        resizedImage.Dispose()
                         resizedImage = Nothing
                     Catch ex As Exception
                         ' A resize failure is reported but does not stop the file name being
                         ' recorded below. The copied file stays in whatever state the failure left
                         ' it.
+                        If image IsNot Nothing Then
+                            image.Dispose()
+                            image = Nothing
+                        End If
                         MessageBox.Show("Runtime error while resizing the logo" + vbCrLf + vbCrLf + ex.Message, "Error in logoPolicyButton_Click", MessageBoxButtons.OK, MessageBoxIcon.Stop, MessageBoxDefaultButton.Button1)
                     End Try
 
