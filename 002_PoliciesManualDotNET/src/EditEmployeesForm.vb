@@ -615,7 +615,7 @@ Public Class EditEmployeesForm
         ' mark the employee details as changed.
         If (e.KeyCode = Keys.Enter) Then
             saveEmployeeButton.PerformClick()
-        ElseIf (Not e.KeyCode = Keys.ControlKey) And (Not e.KeyCode = Keys.Alt) Then
+        ElseIf (Not e.KeyCode = Keys.ControlKey) And (Not e.KeyCode = Keys.Menu) Then
             _employeeTextChanged = True
         End If
     End Sub
@@ -760,6 +760,7 @@ Public Class EditEmployeesForm
             GlobalINIInst.GlobalINIDBInst.ExecuteNonQuery(cmdStr)
             UpdateEmployeeDetailsLabels()
         End If
+        dlg.Dispose()
     End Sub
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         ' Disabling the timer first makes the tick run once per Load.
