@@ -93,12 +93,16 @@ Public Class EditTagsForm
     End Sub
 
     Private Sub OkButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles OkButton.Click
-        Me.DialogResult = DialogResult.OK
-        ' Nothing reaches the database before this call. Cancel discards every add, rename, delete
-        ' and move simply because Update is never called.
-        _da.Update(_dt)
-        If _cn IsNot Nothing Then _cn.Close() : _cn = Nothing
-        Me.Close()
+        Try
+            ' Nothing reaches the database before this call. Cancel discards every add, rename, delete
+            ' and move simply because Update is never called.
+            _da.Update(_dt)
+            Me.DialogResult = DialogResult.OK
+            If _cn IsNot Nothing Then _cn.Close() : _cn = Nothing
+            Me.Close()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error in OkButton_Click", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+        End Try
     End Sub
 
     Private Sub CancelButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CancelButton.Click
