@@ -403,7 +403,9 @@ Public Class EmailLogForPolicyForm
                 If TabControl2.TabPages.Count > 1 Then
                     ' Index 0 is always the designer's Detail 1 tab. Removing index 1 keeps at
                     ' most one Detail 2 tab, and it always belongs to the current selection.
+                    Dim oldPage As Crownwood.DotNetMagic.Controls.TabPage = TabControl2.TabPages(1)
                     TabControl2.TabPages.RemoveAt(1)
+                    oldPage.Dispose()
                 End If
 
                 ' Add a second tab to TabControl2.
