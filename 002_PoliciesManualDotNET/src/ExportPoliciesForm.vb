@@ -182,6 +182,7 @@ Public Class ExportPoliciesForm
             End If
          End If
       Catch ex As Exception
+         If TabControl1.SelectedIndex = 2 Then TabControl1.SelectedIndex = 0
          MessageBox.Show(ex.Message, "Error in NextButton_Click", _
                          MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
       End Try
