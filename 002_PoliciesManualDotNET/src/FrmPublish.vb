@@ -529,7 +529,7 @@ noAccess:
 
                     Dim fs As FileStream = System.IO.File.Open(filepath, FileMode.Open, FileAccess.Read)
                     Dim br As New BinaryReader(fs)
-                    Dim bytes(fs.Length) As Byte
+                    Dim bytes(fs.Length - 1) As Byte
                     Dim bytesRead As Long = fs.Read(bytes, 0, fs.Length)
                     strfile = Convert.ToBase64String(bytes, 0, (bytes.Length))
                     fs.Close()
@@ -863,6 +863,12 @@ noAccess:
         Dim strWhatToCompileArr As String
         Dim dt As DataTable
         Try
+            strCompanyID = cboCompany.SelectedValue
+            strTemplateName = InputBox("Input the Template Name", "")
+            If strTemplateName.Trim = "" Then
+                MsgBox("You must fill the template name.")
+                Exit Sub
+            End If
             strWhatToCompileArr = ""
             For Each itm As String In _whatToCompileArr
                 strWhatToCompileArr &= IIf(strWhatToCompileArr.Trim.Length = 0, "", ", ") & itm
@@ -881,7 +887,7 @@ noAccess:
             _mainForm.PMFile.Database.ExecuteNonQuery(strsql)
 
         Catch ex As Exception
-
+            MsgBox("Runtime error in btnNewTemplate_Click." & vbCrLf & ex.Message, MsgBoxStyle.Information)
         End Try
     End Sub
 
