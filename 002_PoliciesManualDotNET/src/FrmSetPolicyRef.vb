@@ -23,8 +23,6 @@ Public Class FrmSetPolicyRef
         ' Answering No returns before any change is made.
         If MsgBox("Do you want to set with style " & TabStyle.SelectedTab.Title, MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
 
-        Me.DialogResult = Windows.Forms.DialogResult.OK
-
         ' Tab index 0 is "Group and Sequence"; any other tab uses the single running sequence.
         If TabStyle.SelectedIndex = 0 Then
             Call ProcessStyle1()
@@ -78,6 +76,7 @@ Public Class FrmSetPolicyRef
 
                 Next
             Next
+            Me.DialogResult = Windows.Forms.DialogResult.OK
             Me.Close()
 
         Catch ex As Exception
@@ -152,6 +151,7 @@ Public Class FrmSetPolicyRef
                 iStart += 1
 
             Next
+            Me.DialogResult = Windows.Forms.DialogResult.OK
             Me.Close()
 
         Catch ex As Exception
