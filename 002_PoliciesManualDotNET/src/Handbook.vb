@@ -1368,6 +1368,7 @@ Public Class Handbook
             ' The progress bar advances once per call whether the node succeeded or failed,
             ' matching the Maximum set by the caller.
             _progressBarForm.ProgressBar1.Value += 1
+            TE.Dispose()
 
         End Try
 
@@ -1551,7 +1552,7 @@ Public Class Handbook
 
         ' A second pass sets body borders. The first body row gets the heavier top edge under the
         ' header, and the last column keeps border_Down on its outer side.
-        For x As Integer = 1 To extraRow
+        For x As Integer = 1 To extraRow - 1
             _TE.TerPosTable(tableTopLine, x, 0, extracol, True)
             If x = 1 Then
                 _TE.TerCellBorder2(extramerg, border_Up, 1, 3, 1, False, True)
@@ -2335,6 +2336,13 @@ Public Class Handbook
             ' On error the message is shown and IsDraftingSuccessful keeps the False value set in
             ' CompileToEmail.
             MessageBox.Show(ex.Message, "Error in _progressBarFormToEmail_RunCompilation", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+
+            _progressBarFormToEmail.Close()
+            _mainForm.PolicyTree.OpenSelectedTreeNode(False)
+            _mainForm.DockingManager.ShowContent(_mainForm.C)
+            _mainForm.SplitContainer1.Panel1Collapsed = False
+            _mainForm.TableLayoutPanel1.RowStyles(0).Height = 0
+            _mainForm.TabControl1.SelectedIndex = 1
 
         Finally
 
