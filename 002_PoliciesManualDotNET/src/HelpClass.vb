@@ -93,9 +93,11 @@ Public Class ImportData
 
                     'if can extract word doc from worksheet
                     If WorkSheet.ExtractWordDocToFile(wdApp, xlSheet, al) Then
+                        Try
                         dbAdap = New OleDb.OleDbDataAdapter("SELECT * FROM PolicyText WHERE PolicyTreeID = " & item.ItemID, dbConn)
                         ' Loads the stored PolicyText row for this item, so the columns not
                         ' replaced below keep their database values when the row is updated.
+                        dt = New DataTable
                         dbAdap.Fill(dt)
                         Dim cnt As Integer
 
@@ -151,6 +153,7 @@ Public Class ImportData
                         ' OLE DB uses positional "?"-style binding, so these parameters bind in
                         ' the order added. That order must match the order of the placeholders in
                         ' the SET clause.
+                        dbComd.Parameters.Clear()
                         dbComd.Parameters.Add("@Description", OleDbType.Char).SourceColumn = "Description"
                         dbComd.Parameters.Add("@Purpose", OleDbType.Char).SourceColumn = "Purpose"
                         dbComd.Parameters.Add("@Scope", OleDbType.Char).SourceColumn = "Scope"
@@ -161,14 +164,15 @@ Public Class ImportData
                         ' SourceColumn.
                         dbAdap.Update(dt)
 
+                        Finally
                         'delete temp files
                         For k As Integer = 0 To al.Count - 1
-                            ' Temporary files are deleted only after the update succeeds. If an
-                            ' exception happens earlier, they stay on disk.
+                            ' Temporary files are deleted whether or not the update succeeds.
                             If IO.File.Exists(CStr(al.Item(k))) Then
                                 Kill(CStr(al.Item(k)))
                             End If
                         Next
+                        End Try
                     End If
 
                 End If
@@ -199,7 +203,7 @@ Public Class ImportData
 
             ' Runs on success and on failure, so the connection borrowed from PMFile is closed
             ' after every run.
-            If dbConn.State <> ConnectionState.Closed Then dbConn.Close()
+            If dbConn IsNot Nothing AndAlso dbConn.State <> ConnectionState.Closed Then dbConn.Close()
 
             ' Runs last on every path, after Word has been asked to quit and the database is
             ' closed.
@@ -211,7 +215,7 @@ Public Class ImportData
 
     ''' <summary>
     ''' Follows the same list-view and database flow as Import, but with the Office 9 interop types.
-    ''' It sets no file-validation mode, loads from UserText by NodeID, and leaves a column
+    ''' It sets no file-validation mode, loads from PolicyText by PolicyTreeID, and leaves a column
     ''' unchanged when its extracted section has no words.
     ''' </summary>
     Public Function ImportEx9(ByVal ImpXlsFilePath As String) As Boolean
@@ -259,9 +263,11 @@ Public Class ImportData
 
                     'if can extract word doc from worksheet
                     If WorkSheet.ExtractWordDocToFile(wdApp, xlSheet, al) Then
-                        ' The row is loaded from UserText by NodeID, while the UPDATE below
-                        ' targets PolicyText by PolicyTreeID using the same item ID.
-                        dbAdap = New OleDb.OleDbDataAdapter("SELECT * FROM UserText WHERE NodeID = " & item.ItemID, dbConn)
+                        ' The row is loaded from PolicyText by PolicyTreeID, the same row the
+                        ' UPDATE below targets using the same item ID.
+                        Try
+                        dbAdap = New OleDb.OleDbDataAdapter("SELECT * FROM PolicyText WHERE PolicyTreeID = " & item.ItemID, dbConn)
+                        dt = New DataTable
                         dbAdap.Fill(dt)
                         Dim cnt As Integer
 
@@ -298,6 +304,7 @@ Public Class ImportData
                                 "Document" & " = @Document " & _
                                 "WHERE PolicyTreeID" & " = " & item.ItemID
 
+                        dbComd.Parameters.Clear()
                         dbComd.Parameters.Add("@Description", OleDbType.Char).SourceColumn = "Description"
                         dbComd.Parameters.Add("@Purpose", OleDbType.Char).SourceColumn = "Purpose"
                         dbComd.Parameters.Add("@Scope", OleDbType.Char).SourceColumn = "Scope"
@@ -307,12 +314,14 @@ Public Class ImportData
                         ' untouched are still written back with their loaded values.
                         dbAdap.Update(dt)
 
+                        Finally
                         'delete temp files
                         For k As Integer = 0 To al.Count - 1
                             If IO.File.Exists(CStr(al.Item(k))) Then
                                 Kill(CStr(al.Item(k)))
                             End If
                         Next
+                        End Try
                     End If
 
                 End If
@@ -338,7 +347,7 @@ Public Class ImportData
                 wdApp.Quit()
             End If
 
-            If dbConn.State <> ConnectionState.Closed Then dbConn.Close()
+            If dbConn IsNot Nothing AndAlso dbConn.State <> ConnectionState.Closed Then dbConn.Close()
 
             _importPoliciesForm.KillWordAndExcelProcess()
         End Try
