@@ -280,6 +280,16 @@ Public Class ImportPoliciesForm
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error in LoadWorksheetList2", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
+        Finally
+            Try
+                If wb IsNot Nothing Then wb.Close(False)
+                If appXLS IsNot Nothing Then appXLS.Quit()
+            Catch ex As Exception
+            End Try
+            If index IsNot Nothing Then releaseObject(index)
+            If ws IsNot Nothing Then releaseObject(ws)
+            If wb IsNot Nothing Then releaseObject(wb)
+            If appXLS IsNot Nothing Then releaseObject(appXLS)
         End Try
     End Function
 
@@ -404,6 +414,16 @@ Public Class ImportPoliciesForm
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error in LoadWorksheetList2_Ex9", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
+        Finally
+            Try
+                If wb IsNot Nothing Then wb.Close(False)
+                If appXLS IsNot Nothing Then appXLS.Quit()
+            Catch ex As Exception
+            End Try
+            If index IsNot Nothing Then releaseObject(index)
+            If ws IsNot Nothing Then releaseObject(ws)
+            If wb IsNot Nothing Then releaseObject(wb)
+            If appXLS IsNot Nothing Then releaseObject(appXLS)
         End Try
     End Function
 
@@ -624,7 +644,7 @@ Public Class ImportPoliciesForm
                 If Not bResult Then
                     ' Clearing the remembered path lets the same file be picked and tried again.
                     _impXlsFilePath = String.Empty
-                    TabControl1.SelectedIndex = TabControl1.SelectedIndex - 1
+                    If TabControl1.SelectedIndex > 0 Then TabControl1.SelectedIndex = TabControl1.SelectedIndex - 1
                     MessageBox.Show("Selected file is not exported by " & _mainForm.ProdTitle & "." & vbCrLf & "Please, select the file again.", _mainForm.ProdTitle, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                 Else
                     Panel2.Visible = True
