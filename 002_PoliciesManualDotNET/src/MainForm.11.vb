@@ -241,6 +241,7 @@ Partial Public Class MainForm
             strResourcesDir = Application.StartupPath & "\Resources"
         End If
 
+        Try
         fbd = New FolderBrowserDialog
         With fbd
             .Description = "Setting Resources directory"
@@ -267,12 +268,17 @@ Partial Public Class MainForm
                 End If
             End If
         End With
+        Finally
+            If File.Exists(Path.Combine(Decrypted_FileDir, tmpfn & ".ini")) Then
+                Kill(Path.Combine(Decrypted_FileDir, tmpfn & ".ini"))
+            End If
+        End Try
     End Sub
     ''' <summary>
     ''' Lets the Consultant and ConsultantAuthor editions change the admin password through
     ''' FrmChangePassword against the mapped employee database, opened under the ADMIN user name.
     ''' Other editions, and assemblies not named PMDotNET, get no response. Any exception ends the
-    ''' handler without a message.
+    ''' handler with an error message.
     ''' </summary>
     Private Sub ChangeAdminPasswordToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ChangeAdminPasswordToolStripMenuItem.Click
         If Not My.Application.Info.AssemblyName = "PMDotNET" Then Exit Sub
@@ -313,7 +319,8 @@ Partial Public Class MainForm
                 oDB = Nothing
                 frm = Nothing
             Catch exc As Exception
-                ' Do nothing
+                ' Report the error to the user
+                MessageBox.Show(exc.Message, "Error in ChangeAdminPasswordToolStripMenuItem_Click", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             End Try
         End If
 
@@ -700,6 +707,8 @@ End Function 'isValidAdminPassword
                 If replaced Then
                     _policyTree.SaveCurrentTreeNode(True, Nothing)
                 End If
+                ' The search runs backward, and from 0 it would start again at the end.
+                If ResultPos = 0 Then Exit While
             End If
         End While
     End Sub
