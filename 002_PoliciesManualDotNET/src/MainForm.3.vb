@@ -358,7 +358,9 @@ Partial Public Class MainForm
 
         ' Reads the horizontal DPI once. Every later scale factor in this form is GCurDpi / 96,
         ' for example 1.25 at 120 DPI.
-        GCurDpi = CInt(Me.CreateGraphics().DpiX)
+        Using g As System.Drawing.Graphics = Me.CreateGraphics()
+            GCurDpi = CInt(g.DpiX)
+        End Using
 
         InitTabbedGroups()
     End Sub
