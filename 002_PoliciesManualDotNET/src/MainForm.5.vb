@@ -515,8 +515,8 @@ Partial Public Class MainForm
 #End Region
 
     ''' <summary>
-    ''' Clears the pushed state and white-backs every button in all bars, records the neighbours of
-    ''' the clicked button in _prevButton and _nextButton, then opens the bar that holds it.
+    ''' Clears the pushed state and white-backs every other button in all bars, pushes the clicked
+    ''' one, records its neighbours in _prevButton and _nextButton, then opens the bar that holds it.
     ''' Neighbours wrap across bars and around the ends of the sidebar.
     ''' </summary>
     Private Sub SetButtonClicked(ByVal button As ButtonWithStyle)
@@ -559,10 +559,10 @@ Partial Public Class MainForm
                         End If
                         prevCurTabGroupLeaf = curTabGroupLeaf
                         indexBtn = iOption
-                        ' The clicked button is cleared like all the others, so after this method
-                        ' no sidebar button is left pushed.
-                        arrButtons(iOption).Pushed = False
-                        arrTextBox(iOption).BackColor = Color.White
+                        ' The clicked button is left pushed, so after this method it is the only
+                        ' sidebar button shown as selected.
+                        arrButtons(iOption).Pushed = True
+                        arrTextBox(iOption).BackColor = arrButtons(iOption).BackColor
                         ' After a bar's last button, the next button is the first one in the
                         ' following bar. After the last leaf, it wraps to FirstLeaf. For example,
                         ' Publish is followed by the Reports button.
