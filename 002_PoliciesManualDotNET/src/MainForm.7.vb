@@ -36,7 +36,7 @@ Partial Public Class MainForm
             ' While this flag is off, typing only changes the box text. No lookup is done and
             ' nothing is applied to the editor.
             If _doFontComboBoxTextUpdate Then
-                TmpText = Trim(FontToolStripComboBox.Text)
+                TmpText = LTrim(FontToolStripComboBox.Text)
                 ' The length is taken from the trimmed text. It is the start of the highlighted
                 ' tail once the box shows the full matched name.
                 TextLen = TmpText.Length
@@ -354,9 +354,10 @@ Partial Public Class MainForm
             Exit Sub
         End If
 
-        ' Applies justification and checks only this button. Unlike the other three alignment
-        ' branches, this branch does not set PolicyBodyTextStyleModified.
+        ' Applies justification and checks only this button. Like the other three alignment
+        ' branches, this branch sets PolicyBodyTextStyleModified.
         If JustifyToolStripButton.CheckState = CheckState.Unchecked Then
+            _policyTree.PolicyBodyTextStyleModified = True
             Tern1.SetTerParaFmt(2048, True, True)
             LeftToolStripButton.CheckState = CheckState.Unchecked
             CenterToolStripButton.CheckState = CheckState.Unchecked
@@ -723,6 +724,8 @@ Partial Public Class MainForm
             ' Failures from the dialogs, the writers or Process.Start all end up in this message
             ' box.
             MessageBox.Show(ex.Message, "Error in ExpRepToolStripButton_Click", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+        Finally
+            frmExportToc.Dispose()
         End Try
     End Sub
 
