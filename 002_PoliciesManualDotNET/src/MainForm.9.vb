@@ -81,9 +81,10 @@ Partial Public Class MainForm
                     policyToolStripSplitButton.Enabled = True
                 End If
                 goForwardToolStripButton.Enabled = True
-            ' EditToolStripMenuItem is not touched here, because TabControl3_SelectionChanged sets
-            ' it by the library's RTF or PDF sub-tab.
+            ' EditToolStripMenuItem follows the library's RTF or PDF sub-tab, as in
+            ' TabControl3_SelectionChanged.
             Case 2
+                EditToolStripMenuItem.Enabled = (TabControl3.SelectedIndex = 0)
                 ToolStripLabel4.Visible = False
                 styleListToolStripComboBox.Visible = False
                 ToolStripLabel5.Visible = False
@@ -219,9 +220,9 @@ Partial Public Class MainForm
             If (UCase(Path.GetExtension(OpenFileDialog1.FileName)) = ".RTF") Then
                 Tern1.TerInsertRtfFile(OpenFileDialog1.FileName, -1, -1, True)
             ElseIf (UCase(Path.GetExtension(OpenFileDialog1.FileName)) = ".TXT") Then
-                ' Text files are read as ASCII, so any byte above 127 is inserted as "?" rather
-                ' than as an accented or other non-ASCII character.
-                Tern1.InsertTerText(File.ReadAllText(OpenFileDialog1.FileName, System.Text.Encoding.ASCII), True)
+                ' Text files are read in the system code page unless a byte order mark names
+                ' another encoding, so accented and other non-ASCII characters are kept.
+                Tern1.InsertTerText(File.ReadAllText(OpenFileDialog1.FileName, System.Text.Encoding.Default), True)
             Else
                 ' The file is loaded into a separate editor, and its Data buffer is then inserted
                 ' at the current position of Tern1. A file it cannot read shows a message and
@@ -233,6 +234,7 @@ Partial Public Class MainForm
                 Catch e2 As Exception
                     MsgBox("Fail to insert MS Word." & vbCrLf & e2.Message, MsgBoxStyle.Information, "Fail insert")
                 End Try
+                Tern7Inst.Dispose()
                 Tern7Inst = Nothing
             End If
             ' Repagination runs after every successful dialog choice, including one whose Word
@@ -807,8 +809,12 @@ Partial Public Class MainForm
         SaveFileDialog1.Filter = ProdTitle & " File (*" & ProdFileExt & ")|*" & ProdFileExt
         SaveFileDialog1.FileName = String.Empty
         If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            ' Saving the current policy before copying the file
+            If _policyTree.SaveCurrentTreeNode(False, Nothing) = True Then _policyTree.UpdatePolicyVersionTextBoxAndModifiedDateTextBox(_policyTree.CurPolicyTreeId)
             ' Copy source PM file to destination PM file
-            File.Copy(_pmFile.PmFilePath, SaveFileDialog1.FileName, True)
+            If String.Compare(Path.GetFullPath(_pmFile.PmFilePath), Path.GetFullPath(SaveFileDialog1.FileName), True) <> 0 Then
+                File.Copy(_pmFile.PmFilePath, SaveFileDialog1.FileName, True)
+            End If
             _newOpenForm.IsNew = False
             _newOpenForm.pmFilePath = SaveFileDialog1.FileName
             OpenPMFile(False)
