@@ -292,7 +292,7 @@ Public Class NotificationViaEmailForm
                                 ' first or last name therefore leaves a lone leading or trailing
                                 ' space instead of failing.
                                 _Item.Add("FullName", employeesFound(0).Item("FirstName").ToString + " " + employeesFound(0).Item("LastName").ToString)
-                                _Item.Add("Email", employeesFound(0).Item("Email"))
+                                _Item.Add("Email", employeesFound(0).Item("Email").ToString)
                                 _whomToNotifyArr.Add(_Item)
                             End If
                         End If
@@ -314,7 +314,7 @@ Public Class NotificationViaEmailForm
                                 _Item = New Dictionary(Of String, String)
                                 _Item.Add("EmployeeTreeID", employeesFound(0).Item("EmployeeTreeID"))
                                 _Item.Add("FullName", employeesFound(0).Item("FirstName").ToString + " " + employeesFound(0).Item("LastName").ToString)
-                                _Item.Add("Email", employeesFound(0).Item("Email"))
+                                _Item.Add("Email", employeesFound(0).Item("Email").ToString)
                                 _whomToNotifyArr.Add(_Item)
                             End If
                         End If
