@@ -751,7 +751,7 @@ Public Class PMFile
         Dim dataTable As DataTable
         Dim dataRow As DataRow
 
-        Dim fs As FileStream
+        Dim fs As FileStream = Nothing
         Dim empDbFileBinary() As Byte
         Dim numElements As Long
 
@@ -791,6 +791,10 @@ Public Class PMFile
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error in ExtractEmployeeDatabaseFromPMFile", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
+        Finally
+            If fs Is Nothing = False Then
+                fs.Close()
+            End If
         End Try
     End Function
 
@@ -804,7 +808,7 @@ Public Class PMFile
         Dim dataRow As DataRow
         Dim empDbFilePath As String
 
-        Dim fs As FileStream
+        Dim fs As FileStream = Nothing
         Dim fsBin() As Byte
         Dim fileInfo As FileInfo
 
@@ -877,6 +881,10 @@ Public Class PMFile
 
             If conn Is Nothing = False Then
                 conn.Close()
+            End If
+
+            If fs Is Nothing = False Then
+                fs.Close()
             End If
 
         End Try
