@@ -396,7 +396,7 @@ Partial Public Class PolicyTree
                         counter += 1
                         If counter = newNodeOrder Then
                             newOrder.Add(nodeInfo.PolicyTreeID)
-                            If _mainForm.SwapPolicyRefWhenMovingToolStripMenuItem.Checked And Not policyNo = "*NULL*" Then
+                            If _mainForm.SwapPolicyRefWhenMovingToolStripMenuItem.Checked And Not policyNo = "*NULL*" And Not IsDBNull(dt.Rows(counter - 1)("PolicyNo")) Then
                                 ' The sibling currently at the target position is the one
                                 ' displaced, so the two nodes exchange PolicyNo values and the
                                 ' numbers keep their positional order. Single quotes are doubled
@@ -476,7 +476,7 @@ Partial Public Class PolicyTree
                         counter += 1
                         If counter = newNodeOrder Then
                             newOrder.Add(nodeInfo.PolicyTreeID)
-                            If _mainForm.SwapPolicyRefWhenMovingToolStripMenuItem.Checked And Not policyNo = "*NULL*" Then
+                            If _mainForm.SwapPolicyRefWhenMovingToolStripMenuItem.Checked And Not policyNo = "*NULL*" And Not IsDBNull(dt.Rows(counter - 1)("PolicyNo")) Then
                                 swapPolicyNo = CStr(dt.Rows(counter - 1)("PolicyNo"))
                                 sql = "UPDATE PolicyTree SET PolicyNo='" & Replace(policyNo, "'", "''") & "' where PolicyTreeID=" & dt.Rows(counter - 1)("PolicyTreeID")
                                 _mainForm.PMFile.Database.ExecuteNonQuery(sql)
