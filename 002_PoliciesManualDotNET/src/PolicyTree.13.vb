@@ -164,6 +164,7 @@ Partial Public Class PolicyTree
                     sqlText = "UPDATE PolicyTree SET Depth = " & n & ", PNodeID = " & pNode & _
                               " WHERE PolicyTreeID = " & _cutTreeNodeInfo.PolicyTreeID
                     _mainForm.PMFile.Database.ExecuteNonQuery(sqlText)
+                    UpdateSubNodeDepths(_cutTreeNodeInfo.PolicyTreeID, n)
 
                     'Update sibling nodes
                     sqlText = "SELECT * FROM PolicyTree WHERE PNodeID = " & pNodeId & " ORDER BY NodeOrder ASC"
@@ -284,6 +285,27 @@ Partial Public Class PolicyTree
         Return False
 
     End Function
+
+    'Sets Depth of every sub node below pNode, one level deeper than its parent
+    Private Sub UpdateSubNodeDepths(pNode As Integer, depth As Integer)
+        Dim dataTable As New DataTable
+        Dim dbConn As OleDb.OleDbConnection = _mainForm.PMFile.Database.Connection
+        Try
+            dbConn.Open()
+            Dim dbComm As New OleDb.OleDbCommand("UPDATE PolicyTree SET Depth = ? WHERE PNodeID = ?", dbConn)
+            dbComm.Parameters.Add("@Depth", OleDb.OleDbType.Integer).Value = depth + 1
+            dbComm.Parameters.Add("@PNodeID", OleDb.OleDbType.Integer).Value = pNode
+            dbComm.ExecuteNonQuery()
+            dbComm.CommandText = "SELECT PolicyTreeID FROM PolicyTree WHERE PNodeID = ?"
+            dbComm.Parameters.RemoveAt(0)
+            dataTable.Load(dbComm.ExecuteReader())
+        Finally
+            dbConn.Close()
+        End Try
+        For Each row As DataRow In dataTable.Rows
+            UpdateSubNodeDepths(CInt(row("PolicyTreeID")), depth + 1)
+        Next
+    End Sub
 
     ''' <summary>
     ''' Counts ancestors, starting from level's default of 0. The root gives 0, and a child of a
@@ -489,7 +511,7 @@ Partial Public Class PolicyTree
                     If isUpdateResourceFolder Then
                         path1 = dirPath
                     Else
-                        path1 = Path.Combine(dirPath, dataRow("PolicyName").ToString)
+                        path1 = Path.Combine(dirPath, SafeFileName(dataRow("PolicyName").ToString))
                     End If
 
                     If String.Compare(CType(dataRow("NodeType"), String), [Enum].GetName(GetType(EnumNodeType), EnumNodeType.Policy), True) = 0 Then
@@ -636,7 +658,7 @@ Partial Public Class PolicyTree
 
                             ' Saves in dirPath, not path1, so a policy's file sits in its parent
                             ' group's folder. The list row shows whether the save succeeded.
-                            If _mainForm.TempTern.SaveTerFile(Path.Combine(dirPath, (dataRow("PolicyName").ToString & ".rtf"))) Then
+                            If _mainForm.TempTern.SaveTerFile(Path.Combine(dirPath, (SafeFileName(dataRow("PolicyName").ToString) & ".rtf"))) Then
                                 lvi1.SubItems(1).Text = "Completed"
                                 _noOfCompletedPolicies = _noOfCompletedPolicies + 1
                             Else
@@ -661,6 +683,14 @@ Partial Public Class PolicyTree
             MessageBox.Show(ex.Message, "Error in ExtractPolicies", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
         End Try
     End Sub
+
+    'Replaces characters that are not allowed in file or folder names
+    Private Function SafeFileName(name As String) As String
+        For Each c As Char In Path.GetInvalidFileNameChars()
+            name = name.Replace(c, "_"c)
+        Next
+        Return name
+    End Function
 
 #End Region
 
