@@ -398,15 +398,15 @@ Partial Public Class PolicyTree
             Dim policyRef As String
             Dim maxCount As Integer
             Dim dt As DataTable = _mainForm.PMFile.Database.ExecuteReader("SELECT * FROM PolicyTree WHERE PolicyNo LIKE 'PN%'")
-            Dim value As String, num As String
+            Dim value As String, num As String, parsed As Integer
             For j As Integer = 0 To dt.Rows.Count - 1
                 value = dt.Rows(j)("PolicyNo").ToString
                 ' LIKE 'PN%' guarantees at least two characters, so Substring(2) cannot run past
                 ' the end.
                 num = value.Substring(2)
                 ' Suffixes that are not numeric are skipped and do not affect the count.
-                If IsNumeric(num) AndAlso Integer.Parse(num) > maxCount Then
-                    maxCount = Integer.Parse(num)
+                If IsNumeric(num) AndAlso Integer.TryParse(num, parsed) AndAlso parsed > maxCount Then
+                    maxCount = parsed
                 End If
             Next
             maxCount += 1
@@ -573,20 +573,33 @@ Partial Public Class PolicyTree
             newLine = lastLine
             newCol = len
 
-            _mainForm.TempTern.SelectTerText(startLine, startCol, newLine, newCol, True)
-            _mergeTern.Data = String.Empty
-            _mergeTern.InsertRtfBuf(_mainForm.TempTern.TerGetRtfSel(), -1, -1, True)
-            Select Case fieldName
-                Case "Policy"
-                    newRow("Description") = _mergeTern.GetTerBuffer
-                Case "Purpose"
-                    newRow("Purpose") = _mergeTern.GetTerBuffer
-                Case "Scope"
-                    newRow("Scope") = _mergeTern.GetTerBuffer
-                Case "Procedure"
-                    newRow("Document") = _mergeTern.GetTerBuffer
-            End Select
-            _mainForm.TempTern.DeselectTerText(True)
+            If startLine <= newLine Then
+                _mainForm.TempTern.SelectTerText(startLine, startCol, newLine, newCol, True)
+                _mergeTern.Data = String.Empty
+                _mergeTern.InsertRtfBuf(_mainForm.TempTern.TerGetRtfSel(), -1, -1, True)
+                Select Case fieldName
+                    Case "Policy"
+                        newRow("Description") = _mergeTern.GetTerBuffer
+                    Case "Purpose"
+                        newRow("Purpose") = _mergeTern.GetTerBuffer
+                    Case "Scope"
+                        newRow("Scope") = _mergeTern.GetTerBuffer
+                    Case "Procedure"
+                        newRow("Document") = _mergeTern.GetTerBuffer
+                End Select
+                _mainForm.TempTern.DeselectTerText(True)
+            Else
+                Select Case fieldName
+                    Case "Policy"
+                        newRow("Description") = Nothing
+                    Case "Purpose"
+                        newRow("Purpose") = Nothing
+                    Case "Scope"
+                        newRow("Scope") = Nothing
+                    Case "Procedure"
+                        newRow("Document") = Nothing
+                End Select
+            End If
         End If
     End Sub
 
