@@ -26,8 +26,9 @@ Partial Public Class PolicyTree
     'First the TextBoxes are made empty and then appropriate fields are displayed by
     'making considerations of the Product type
     Public Sub OpenPolicy(ByVal policyTreeID As Integer)
-        ' The busy panel and disabled tree set here are not reset in this method; _timer1_Tick
-        ' restores them in its Finally block once the deferred work is done.
+        ' The busy panel and disabled tree set here are reset in this method only when the timer
+        ' is not started; otherwise _timer1_Tick restores them in its Finally block once the
+        ' deferred work is done.
         Try
             _mainForm.TmpBPanel.Visible = True
             _mainForm.TreeControl1.Enabled = False
@@ -186,7 +187,7 @@ Partial Public Class PolicyTree
                                 groupName = groupDRArray(0)("GroupName").ToString
                             End If
 
-                            If index = 0 Then
+                            If employeeTreeIDList.Count = 0 Then
                                 _mainForm.whomToApplyTextBox.Text = groupName
                             Else
                                 _mainForm.whomToApplyTextBox.Text &= "/" & groupName
@@ -219,6 +220,11 @@ Partial Public Class PolicyTree
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error in OpenPolicy", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            If Not _timer1.Enabled Then
+                _mainForm.TmpBPanel.Visible = False
+                _mainForm.TreeControl1.Enabled = True
+            End If
         End Try
     End Sub
 
