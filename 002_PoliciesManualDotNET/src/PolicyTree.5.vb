@@ -243,12 +243,12 @@ Partial Public Class PolicyTree
                             Dim SaveWarningForm As New SavePolicyWarningForm(_mainForm.ProdTitle, False)
                             If SaveWarningForm.ShowDialog() = DialogResult.Yes Then
                                 SavePolicyInfo(_curTreeNodeInfo.PolicyTreeID, SaveWarningForm.CheckBox1.Checked)
+                                headingSaved = True
                             End If
                         Else
                             Me.SavePolicyInfo(_curTreeNodeInfo.PolicyTreeID, False)
+                            headingSaved = True
                         End If
-
-                        headingSaved = True
                     Else
                         If e Is Nothing Then
                             If PolicyVersion.ModeOn Then
