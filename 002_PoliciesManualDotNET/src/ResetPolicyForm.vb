@@ -287,6 +287,7 @@ Public Class ResetPolicyForm
         ' that file's FileInfo.
         frm.SelectedFileInfo = TreeControl1.SelectedNode.Tag
         frm.ShowDialog()
+        frm.Dispose()
 
     End Sub
 
