@@ -174,7 +174,7 @@ Public Class SelectEmployeesForm
 
                     ' If ALL groupSiblings are checked, then all sub-groups are NOT starred, 
                     ' then this group is NOT starred and is checked
-                    If nodeChecked > 1 Then
+                    If nodeChecked > 0 Then
                         ' Becomes False as soon as one sibling group is unchecked. For example,
                         ' with sibling groups B and C, checking B while C is unchecked leaves the
                         ' parent alone; checking C afterwards checks the parent.
