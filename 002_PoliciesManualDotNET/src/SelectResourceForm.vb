@@ -62,7 +62,13 @@ Public Class SelectResourceForm
             End If
         End If
         Me.TreeControl1.Nodes.Clear()
-        AddNodes(dirInfoInst)
+        Try
+            AddNodes(dirInfoInst)
+        Catch ex As IOException
+            MessageBox.Show(ex.Message, Me.Text)
+        Catch ex As UnauthorizedAccessException
+            MessageBox.Show(ex.Message, Me.Text)
+        End Try
     End Sub
 
     ''' <summary>
@@ -111,6 +117,7 @@ Public Class SelectResourceForm
         ' The preview gets the FileInfo stored in the selected node's Tag.
         tempFrm.SelectedFileInfo = Me.TreeControl1.SelectedNode.Tag
         tempFrm.ShowDialog()
+        tempFrm.Dispose()
 
     End Sub
 
@@ -125,7 +132,7 @@ Public Class SelectResourceForm
         Me.Close()
     End Sub
 
-    Private Sub TreeControl1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TreeControl1.Click
+    Private Sub TreeControl1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TreeControl1.Click, TreeControl1.KeyUp
         ' Both buttons are enabled only for a node with a Tag, meaning a file; a folder or no
         ' selection disables them.
         If Not Me.TreeControl1.SelectedNode Is Nothing Then
