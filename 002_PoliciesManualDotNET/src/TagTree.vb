@@ -297,11 +297,12 @@ Public Class TagTree
                     Return False
                 End If
 
-                origTagOrder = foundRow.Item("TagOrder")
+                foundRows = _tagsDataTable.Select("", "TagOrder ASC")
+                origTagOrder = Array.IndexOf(foundRows, foundRow) + 1
                 newTagOrder = origTagOrder - 1
 
-                ' Positions in the list follow TagOrder values, which line up with row positions
-                ' only while the orders run 1..n without gaps.
+                ' Positions in the list follow the row's place in TagOrder-sorted order, so gaps
+                ' in the TagOrder values do not matter.
                 If newTagOrder > 0 Then
 
 
@@ -367,10 +368,9 @@ Public Class TagTree
                     Return False
                 End If
 
-                origTagOrder = foundRow.Item("TagOrder")
-                newTagOrder = origTagOrder + 1
-
                 foundRows = _tagsDataTable.Select("", "TagOrder ASC")
+                origTagOrder = Array.IndexOf(foundRows, foundRow) + 1
+                newTagOrder = origTagOrder + 1
 
                 If newTagOrder <= foundRows.GetLength(0) Then
 
