@@ -482,6 +482,10 @@ Public Class TernWin
             Case 10
                 _mainForm.BoldToolStripButton.CheckState = CheckState.Checked
                 _fontStyleForFontDiag = Drawing.FontStyle.Bold Or Drawing.FontStyle.Strikeout
+            Case 11
+                _mainForm.BoldToolStripButton.CheckState = CheckState.Checked
+                _mainForm.UnderlineToolStripButton.CheckState = CheckState.Checked
+                _fontStyleForFontDiag = Drawing.FontStyle.Bold Or Drawing.FontStyle.Underline Or Drawing.FontStyle.Strikeout
             Case 7
                 _mainForm.BoldToolStripButton.CheckState = CheckState.Checked
                 _mainForm.ItalicToolStripButton.CheckState = CheckState.Checked
@@ -667,7 +671,9 @@ Public Class TernWin
             toc.SetTerPointSize(14, True)
             toc.SetTerCharStyle(2, True, True)
             toc.SetTerParaFmt(1024, True, True)
-            toc.TerSetParaList(False, -1, listOrId, 1, True)
+            If listOrId > 0 Then
+                toc.TerSetParaList(False, -1, listOrId, 1, True)
+            End If
             toc.TerEditStyle(False, "heading 2", True, 2, True)
             idCol.Add(sty, "heading2")
 
@@ -792,7 +798,9 @@ Public Class TernWin
             _mainForm.Tern1.SetTerPointSize(14, True)
             _mainForm.Tern1.SetTerCharStyle(2, True, True)
             _mainForm.Tern1.SetTerParaFmt(1024, True, True)
-            _mainForm.Tern1.TerSetParaList(False, -1, listOrId, 1, True)
+            If listOrId > 0 Then
+                _mainForm.Tern1.TerSetParaList(False, -1, listOrId, 1, True)
+            End If
             _mainForm.Tern1.TerEditStyle(False, "heading 2", True, 2, True)
             _headingIdCol.Add(sty, "heading2")
 
@@ -966,14 +974,16 @@ Public Class TernWin
     End Sub
     ''' <summary>
     ''' Builds ProtectedFieldStyle from the same "Policy"/"Fields" row that the field style uses.
-    ''' FontName is passed straight to SetTerFont without an empty check.
+    ''' A DBNull FontName skips SetTerFont and leaves the editor's current font.
     ''' </summary>
     Sub EditProtectedFieldStyle(ByVal styleId As Integer, ByVal tern1 As SubSystems.TE.Tern)
         ' get the initial values for the protected field style from fontset_table
         Dim dr As DataRow = FontSet.GetFontSetDataRow(styleId, "Policy", "Fields")
 
         _protectedFieldStyleId = tern1.TerEditStyle(True, "ProtectedFieldStyle", True, 2, True)
-        tern1.SetTerFont(dr("FontName"), True)
+        If Not IsDBNull(dr("FontName")) Then
+            tern1.SetTerFont(dr("FontName"), True)
+        End If
         tern1.SetTerPointSize(dr("FontSize"), True)
         If Not IsDBNull(dr("FontColor")) AndAlso Not String.IsNullOrEmpty(dr("FontColor")) Then
             tern1.SetTerColor(System.Drawing.Color.FromName(dr("FontColor").ToString), True)
