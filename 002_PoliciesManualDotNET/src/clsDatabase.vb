@@ -110,7 +110,7 @@ Public Class clsDatabase
                 reader.Close()
             End If
 
-            If (Not connection.State = ConnectionState.Closed) Then
+            If (connection IsNot Nothing AndAlso Not connection.State = ConnectionState.Closed) Then
                 connection.Close()
             End If
         End Try
@@ -148,7 +148,7 @@ Public Class clsDatabase
                 reader.Close()
             End If
 
-            If (Not connection.State = ConnectionState.Closed) Then
+            If (connection IsNot Nothing AndAlso Not connection.State = ConnectionState.Closed) Then
                 connection.Close()
             End If
         End Try
@@ -174,7 +174,7 @@ Public Class clsDatabase
             ' Description is the same text as ex.Message.
             MessageBox.Show("Error Number: " & Err.Number & vbCrLf & "Error Description: " & Err.Description, "Error in ExecuteNonQuery", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
         Finally
-            If (Not connection.State = ConnectionState.Closed) Then
+            If (connection IsNot Nothing AndAlso Not connection.State = ConnectionState.Closed) Then
                 connection.Close()
             End If
         End Try
@@ -199,7 +199,7 @@ Public Class clsDatabase
             MessageBox.Show(ex.Message, "Error in ExecuteScalar", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             Return Nothing
         Finally
-            If (Not connection.State = ConnectionState.Closed) Then
+            If (connection IsNot Nothing AndAlso Not connection.State = ConnectionState.Closed) Then
                 connection.Close()
             End If
         End Try
@@ -278,7 +278,7 @@ Public Class clsDatabase
                 reader.Close()
             End If
 
-            If (Not connection.State = ConnectionState.Closed) Then
+            If (connection IsNot Nothing AndAlso Not connection.State = ConnectionState.Closed) Then
                 connection.Close()
             End If
         End Try
@@ -353,7 +353,7 @@ Public Class clsDatabase
                 reader.Close()
             End If
 
-            If (Not connection.State = ConnectionState.Closed) Then
+            If (connection IsNot Nothing AndAlso Not connection.State = ConnectionState.Closed) Then
                 connection.Close()
             End If
         End Try
@@ -392,7 +392,7 @@ Public Class clsDatabase
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error in UpdateFieldWithParameters", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
         Finally
-            If (Not connection.State = ConnectionState.Closed) Then
+            If (connection IsNot Nothing AndAlso Not connection.State = ConnectionState.Closed) Then
                 connection.Close()
             End If
         End Try
@@ -423,7 +423,7 @@ Public Class clsDatabase
             MessageBox.Show(ex.Message, "Error in CheckIfTableExists", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             Return False
         Finally
-            If (Not connection.State = ConnectionState.Closed) Then
+            If (connection IsNot Nothing AndAlso Not connection.State = ConnectionState.Closed) Then
                 connection.Close()
             End If
         End Try
@@ -437,6 +437,10 @@ Public Class clsDatabase
         ' Goes through ExecuteReader, so a query failure shows that method's dialog and yields
         ' Nothing here.
         Dim spreadsheetTbl As DataTable = Me.ExecuteReader("SELECT * FROM SpreadSheet")
+        If (spreadsheetTbl Is Nothing) Then
+            Return False
+        End If
+
         If (spreadsheetTbl.Columns.Count < 3) Then
             Return False
         End If
@@ -485,7 +489,7 @@ Public Class clsDatabase
             MessageBox.Show(ex.Message, "Error in DoesFieldExist", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             Return False
         Finally
-            If (Not connection.State = ConnectionState.Closed) Then
+            If (connection IsNot Nothing AndAlso Not connection.State = ConnectionState.Closed) Then
                 connection.Close()
                 connection.Dispose()
             End If
@@ -527,7 +531,7 @@ Public Class clsDatabase
                 reader.Close()
             End If
 
-            If (Not connection.State = ConnectionState.Closed) Then
+            If (connection IsNot Nothing AndAlso Not connection.State = ConnectionState.Closed) Then
                 connection.Close()
             End If
         End Try
@@ -563,7 +567,7 @@ Public Class clsDatabase
             MessageBox.Show(ex.Message, "Error in CheckIfTableExists2", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             Return False
         Finally
-            If (Not connection.State = ConnectionState.Closed) Then
+            If (connection IsNot Nothing AndAlso Not connection.State = ConnectionState.Closed) Then
                 connection.Close()
             End If
         End Try
