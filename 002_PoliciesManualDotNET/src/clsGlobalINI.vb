@@ -165,10 +165,12 @@ Public Class clsGlobalINI
                 ' is set to True to match without reading it back.
                 _globalINIDBInst.ExecuteNonQuery("INSERT INTO QuickStartGuide(GuideText, Display) VALUES ('', 'Show')")
                 _doDisplayUG = True
+                _quickStartGuideString = ""
             Else
                 Dim tblQSG As DataTable
 
                 tblQSG = _globalINIDBInst.ExecuteReader("SELECT * FROM QuickStartGuide")
+                _quickStartGuideString = tblQSG.Rows(0).Item("GuideText").ToString
                 ' The comparison is on upper-cased text: 'Show', 'SHOW' and 'show' all give
                 ' True, and 'Hide' or any other value gives False. If the table exists but has
                 ' no rows, Rows(0) throws and the Catch below handles it.
