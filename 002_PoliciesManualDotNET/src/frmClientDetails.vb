@@ -108,7 +108,7 @@ Public Class frmClientDetails
     End Enum
 
     ''' <summary>
-    ''' OK marks a successful save, Close and ProgramEnd come only from the cancel button's caption.
+    ''' OK marks a successful save, Close also marks a failed save, and the cancel button's caption sets Close or ProgramEnd.
     ''' </summary>
     Public Enum FormDisposeType
         OK
@@ -269,7 +269,8 @@ Public Class frmClientDetails
                 Me.Close()
             Else
                 ' A failed store goes through the cancel handler; with the designer caption
-                ' "Cancel" neither branch there matches, so _formDispType is left as it was.
+                ' "Cancel" neither branch there matches, so _formDispType stays Close.
+                _formDispType = FormDisposeType.Close
                 Me.btnCancel_Click(sender, e)
             End If
 
