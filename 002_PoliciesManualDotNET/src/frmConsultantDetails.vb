@@ -4,10 +4,10 @@
 ''' </summary>
 Public Class frmConsultantDetails
     ''' <summary>
-    ''' Starts as OK, the enum's zero value, until the OK or Cancel path changes it. Both the
+    ''' Starts as Close until the OK or Cancel path changes it. Both the
     ''' timer-raised event and the FormDispType property report this value.
     ''' </summary>
-    Private _formDispType As FormDisposeType
+    Private _formDispType As FormDisposeType = FormDisposeType.Close
     Private _isFromMainProgram As Boolean
     ''' <summary>
     ''' Must be assigned through UserDetailsInst before the form loads, because Load calls
@@ -126,14 +126,16 @@ Public Class frmConsultantDetails
         End Try
     End Sub
     ''' <summary>
-    ''' The result depends on the button text. With the designer's text "Cancel", neither branch
-    ''' runs and _formDispType keeps its current value.
+    ''' The result depends on the button text. With the designer's text "Cancel", the close type
+    ''' is Close.
     ''' </summary>
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         If btnCancel.Text.ToUpper = "CLOSE" Then
             _formDispType = FormDisposeType.Close
         ElseIf btnCancel.Text.ToUpper = "EXIT" Then
             _formDispType = FormDisposeType.ProgramEnd
+        Else
+            _formDispType = FormDisposeType.Close
         End If
         Me.Close()
 
