@@ -60,13 +60,13 @@ Public Class frmPageSetup
     End Property
 
     ''' <summary>
-    ''' Sets the Orientation group (GroupBox2) visible to the value given; only True shrinks the
-    ''' form to 278 pixels high.
+    ''' Hides the Orientation group (GroupBox2) when True and shows it when False; only True
+    ''' shrinks the form to 278 pixels high.
     ''' </summary>
     Public WriteOnly Property HidePreview() As Boolean
         Set(ByVal value As Boolean)
             _HidePreview = value
-            GroupBox2.Visible = value
+            GroupBox2.Visible = Not value
             If value Then
                 Me.Size = New Size(Me.Width, 278)
             End If
