@@ -618,6 +618,7 @@ End Function 'isValidAdminPassword
 
             If clsCommonMod.EncryptFile(Decrypted_FileDir & "\" & tmpfn & ".ini", CommonAppDataProductDir & "\" & SettingsINIFileName) _
                        = False Then
+                File.Delete(Decrypted_FileDir & "\" & tmpfn & ".ini")
                 Throw New Exception("File Encryption failed in routine 'VerifyRecentFile'.")
             End If
             If File.Exists(Decrypted_FileDir & "\" & tmpfn & ".ini") Then

@@ -830,9 +830,10 @@ Partial Public Class MainForm
                     INIAcc.INIWrite(Path.Combine(Decrypted_FileDir, tempDecrypedSettingFile & ".ini"), "Recent Files", "File " & (i + 2).ToString, CStr(RecentFilesListBox.Items.Item(i)))
                 Next
 
-                ' The edited temporary copy is encrypted back over the original settings file. The
-                ' temporary copy is deleted only after this succeeds.
+                ' The edited temporary copy is encrypted back over the original settings file, and
+                ' then deleted, also when this fails.
                 If clsCommonMod.EncryptFile(Path.Combine(Decrypted_FileDir, tempDecrypedSettingFile & ".ini"), Path.Combine(CommonAppDataProductDir, SettingsINIFileName)) = False Then
+                    File.Delete(Path.Combine(Decrypted_FileDir, tempDecrypedSettingFile & ".ini"))
                     Throw New Exception("File Encryption failed!")
                 End If
 

@@ -34,6 +34,7 @@ Public Class frmWebApprovalActivation
         End If
         INIAcc.INIWrite(Path.Combine(Decrypted_FileDir, srandVar & ".ini"), "Application Info", "WebApproval", CStr(IIf(cb1.Checked, "Yes", "No")))
         If Not EncryptFile(Path.Combine(Decrypted_FileDir, srandVar & ".ini"), Path.Combine(CommonAppDataProductDir, PSettingsINIFileName)) Then
+            File.Delete(Path.Combine(Decrypted_FileDir, srandVar & ".ini"))
             Throw New Exception("File Encryption failed!")
         End If
 
