@@ -151,13 +151,13 @@ Public Class Form1
                     & " )"
             odbDest.ExecuteNonQuery(sSQL)
         Else
-            sSQL = "select count(*) + 1 from EmployeeTree where pNodeID = 1"
+            sSQL = "select count(*) + 1 from EmployeeTree where pNodeID = " & ParentNodeID
             tpos = odbDest.ExecuteScalar(sSQL)
 
             sSQL = "insert into EmployeeTree (NodeType, GroupName, Depth, NodeOrder, PNodeID, CreatedBy, ModifiedBy, ApprovedBy, Deleted) values ('Group', '" _
                   & dr("GroupName").ToString.Trim.Replace("'", "''") & "', " _
                   & dr("Depth") & ", " _
-                  & dr("NodeOrder") & ", " _
+                  & tpos & ", " _
                   & ParentNodeID & ", 0, 0, 0, 0" _
                   & " )"
             odbDest.ExecuteNonQuery(sSQL)
@@ -207,6 +207,7 @@ Public Class Form1
     ''' odbDest.
     ''' </summary>
     Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
+        If tvSrc.Nodes.Count < 1 OrElse odbDest Is Nothing Then Exit Sub
         Dim ret As MsgBoxResult = MsgBox("Do you want copy source file to destination structure ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "Replace File")
         If ret = MsgBoxResult.No Then Exit Sub
 
@@ -260,6 +261,7 @@ Public Class Form1
     ''' is also rejected.
     ''' </summary>
     Private Sub tvDest_NodeDragDrop(ByVal tc As Crownwood.DotNetMagic.Controls.TreeControl, ByVal n As Crownwood.DotNetMagic.Controls.Node, ByVal e As System.Windows.Forms.DragEventArgs) Handles tvDest.NodeDragDrop
+        isCopying = False
         If tvSrc.SelectedCount < 1 Then Exit Sub
         If tvDest.SelectedNode Is Nothing Then Exit Sub
         Dim msg As String = "Do you want to copy selected node(s) under " & tvDest.SelectedNode.Text.Trim & " ?"
