@@ -285,13 +285,12 @@ Public Class Form2
             Do
                 rowCount = rowCount + 1
 
-                ' An empty cell's Value is Nothing, so ToString throws. Because the four fields
-                ' were cleared after the previous row, the Catch then finds them all blank and
-                ' ends without a message.
-                FirstName = ws.Cells.Item(StartRowIndex, NumFN.Value - 1).Value.ToString.Trim
-                LastName = ws.Cells.Item(StartRowIndex, NumLN.Value - 1).Value.ToString.Trim
-                Email = ws.Cells.Item(StartRowIndex, NumEmail.Value - 1).Value.ToString.Trim
-                GroupName = ws.Cells.Item(StartRowIndex, NumGroup.Value - 1).Value.ToString.Trim
+                ' An empty cell's Value is Nothing, which Convert.ToString turns into an empty
+                ' string, so only a fully blank row ends the loop.
+                FirstName = Convert.ToString(ws.Cells.Item(StartRowIndex, NumFN.Value - 1).Value).Trim
+                LastName = Convert.ToString(ws.Cells.Item(StartRowIndex, NumLN.Value - 1).Value).Trim
+                Email = Convert.ToString(ws.Cells.Item(StartRowIndex, NumEmail.Value - 1).Value).Trim
+                GroupName = Convert.ToString(ws.Cells.Item(StartRowIndex, NumGroup.Value - 1).Value).Trim
 
                 If FirstName.Trim = "" And LastName.Trim = "" And Email.Trim = "" And GroupName.Trim = "" Then
                     wbv.ReleaseLock()
