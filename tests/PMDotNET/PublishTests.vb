@@ -102,9 +102,11 @@ Public Class PublishTests
         Dim held As DataSet = Store()
         Dim doc As DataRow = held.Tables("docs").Select("doctitle = 'Staff Handbook (PDF)'").Single()
         Assert.AreEqual(held.Tables("treecat").Select("CatDesc = 'Anna''s Documents'").Single()("CatID"), doc("catID"))
-        Dim text As String = PrintTests.PdfText(Path.Combine(_data, "docs", doc("docid") & ".pdf"))
+        Dim pdf As String = Path.Combine(_data, "docs", doc("docid") & ".pdf")
+        Dim text As String = PrintTests.PdfText(pdf)
         Assert.That(text, Does.Contain("Table of Contents"))
         Assert.That(text, Does.Contain("Follow safety signs and instructions."))
+        Assert.That(System.Text.Encoding.ASCII.GetString(File.ReadAllBytes(pdf)).TrimEnd(), Does.EndWith("%%EOF"), "nothing after the PDF's end")
         Assert.AreEqual(doc("docid").ToString(), mf.GetDashboardConfigValue("docid"))
     End Sub
 
