@@ -69,6 +69,22 @@ Public Class EmpIntegrationTests
             Assert.That(d.Seen.Last(), Does.Contain("Root Employee tree not found"))
         End Using
         Assert.AreEqual(0, f.tvSrc.Nodes.Count)
+        Using d As New Dialogs()
+            f.btnAdd.PerformClick()
+            Assert.IsEmpty(d.Seen, "Add with no source tree does nothing")
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub AddBeforeTheDestinationIsLoadedDoesNothing()
+        Dim f As New Form1
+        f.Show()
+        Using d As New Dialogs(Dialogs.PickFile(_src))
+            f.btnSource.PerformClick()
+            f.btnAdd.PerformClick()
+            Assert.AreEqual(1, d.Seen.Count, "only the file dialog")
+        End Using
+        Assert.AreEqual(2, PM.Rows(_dest, "SELECT * FROM EmployeeTree").Rows.Count)
     End Sub
 
     <Test>
@@ -80,6 +96,7 @@ Public Class EmpIntegrationTests
         End Using
         Dim sales As DataTable = PM.Rows(_dest, "SELECT * FROM EmployeeTree WHERE GroupName = 'Sales' AND PNodeID = 1")
         Assert.AreEqual(1, sales.Rows.Count)
+        Assert.AreEqual(3, CInt(sales.Rows(0)("NodeOrder")), "after Team and Jones")
         Assert.AreEqual(1, PM.Rows(_dest, "SELECT * FROM EmployeeTree WHERE LastName = 'Smith' AND PNodeID = ?", sales.Rows(0)("EmployeeTreeID")).Rows.Count)
         Assert.AreEqual(1, PM.Rows(_dest, "SELECT * FROM EmployeeTree WHERE LastName = 'Jones' AND PNodeID = 1").Rows.Count)
         Assert.AreEqual(3, f.tvDest.Nodes(0).Nodes.Count, "the destination tree is shown again")
@@ -157,6 +174,21 @@ Public Class EmpIntegrationTests
         Assert.AreEqual(1, PM.Rows(_dest, "SELECT * FROM EmployeeTree WHERE LastName = 'Green' AND PNodeID = ?", warehouse.Rows(0)("EmployeeTreeID")).Rows.Count)
         Assert.AreEqual("DONE", f.wbv.ActiveWorksheet.Cells(1, 4).Value)
         Assert.AreEqual("DONE - Add Group", f.wbv.ActiveWorksheet.Cells(2, 4).Value)
+    End Sub
+
+    <Test>
+    Public Sub ARowWithAnEmptyFirstNameDoesNotEndTheImport()
+        Dim csv As String = Path.Combine(_dir, "gap.csv")
+        File.WriteAllText(csv, "Last,First,Email,Group" & vbLf & "White,,white@example.com,Team" & vbLf & "Green,Dana,dana@example.com,Team" & vbLf)
+        Dim f As New Form2
+        f.Show()
+        Using d As New Dialogs(Dialogs.PickFile(csv), Dialogs.PickFile(_dest), Dialogs.Reply(DialogResult.Yes), Dialogs.Reply(DialogResult.OK))
+            f.btnSource.PerformClick()
+            f.btnSearchDest.PerformClick()
+            f.btnAdd.PerformClick()
+        End Using
+        Assert.AreEqual(1, PM.Rows(_dest, "SELECT * FROM EmployeeTree WHERE LastName = 'Green' AND PNodeID = 2").Rows.Count, "the row after it is imported")
+        Assert.AreEqual(1, PM.Rows(_dest, "SELECT * FROM EmployeeTree WHERE LastName = 'White' AND FirstName = '' AND PNodeID = 2").Rows.Count)
     End Sub
 
     <Test>
