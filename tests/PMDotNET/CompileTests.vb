@@ -27,6 +27,22 @@ Public Class CompileTests
     End Sub
 
     <Test>
+    Public Sub CompilingPartOfTheHandbookTakesOnlyTheTickedPolicy()
+        Dim mf As MainForm = PM.StartWithNewHandbook("Staff Handbook", True)
+        Using New Dialogs(Sub(f)
+                              Dim c As CompileHandbookForm = DirectCast(f, CompileHandbookForm)
+                              c.nextButton.PerformClick()
+                              PM.FindNode(c.TreeControl2.Nodes, "Code of Conduct").Checked = True
+                              Wizard(False)(f)
+                          End Sub, AddressOf Progress)
+            mf.compileHandbookToolStripButton.PerformClick()
+        End Using
+        Dim text As String = EditorTests.TextOf(mf)
+        Assert.That(text, Does.Contain("All staff act honestly"))
+        Assert.That(text, Does.Not.Contain("Employees take annual, personal and other leave"), "Leave was not ticked")
+    End Sub
+
+    <Test>
     Public Sub CompilingToHtmlWritesTheSiteIntoTheChosenFolder()
         Dim mf As MainForm = PM.StartWithNewHandbook("Staff Handbook", True)
         Dim site As String = Directory.CreateDirectory(Path.Combine(PM.Root, "site")).FullName

@@ -145,19 +145,22 @@ Public Class HandbookFileTests
         Assert.AreEqual(1, documents.Distinct().Count(), String.Join(" | ", documents))
     End Sub
 
-    ''' <summary>B2: Save As copies the handbook and goes on in the copy.</summary>
+    ''' <summary>B2: Save As copies the handbook, with the open policy's unsaved edit once the user saves it, and goes on in the copy.</summary>
     <Test>
     Public Sub SaveAsCopiesTheHandbookAndOpensTheCopy()
-        Dim mf As MainForm = PM.StartWithNewHandbook("Staff Handbook", True)
+        Dim mf As MainForm = OpenSamplePolicy()
+        TypeText(mf, "Unsaved line.")
         Dim copy As String = Path.Combine(PM.Root, "Copy.pm")
         ' Mono's file dialog would start in the desktop folder, which this machine lacks.
         mf.SaveFileDialog1.InitialDirectory = PM.Root
-        Using d As New Dialogs(Dialogs.PickFile(copy))
+        Using d As New Dialogs(Dialogs.PickFile(copy), Dialogs.Reply(DialogResult.Yes))
             mf.SaveAsToolStripMenuItem.PerformClick()
+            Assert.That(String.Join(" | ", d.Seen), Does.Contain("save these changes"))
         End Using
         Assert.AreEqual(copy, mf.PMFile.PmFilePath)
         Assert.That(mf.Text, Does.Contain(copy))
         Assert.AreEqual(6, PM.Rows(copy, "SELECT * FROM PolicyTree").Rows.Count)
+        Assert.That(PolicyDocument(mf), Does.Contain("Unsaved line."))
     End Sub
 
     ''' <summary>L2: the policy log lists the saved versions, and a version shows its text.</summary>
