@@ -156,6 +156,30 @@ Public Class TreeTests
     End Sub
 
     <Test>
+    Public Sub AddNewPolicyWizardFromLibraryRefusesATakenTitle()
+        Dim mf As MainForm = StartSample()
+        Dim seen As New List(Of String)
+        Pick(mf, "Human Resources")
+        Using New Dialogs(Sub(f)
+                              Dim w As AddNewPolicyForm = DirectCast(f, AddNewPolicyForm)
+                              ' From Library on the title page takes the resource's title, "Leave", and captions Next "OK".
+                              Using Nested(f, AddressOf ChooseLeave)
+                                  w.fromLibraryButton.PerformClick()
+                              End Using
+                              Using n As Dialogs = Nested(f, Dialogs.Reply(DialogResult.OK))
+                                  w.nextButton.PerformClick()
+                                  Dialogs.Pump(200)
+                                  seen.AddRange(n.Seen)
+                              End Using
+                              w.cancelButton.PerformClick()
+                          End Sub)
+            mf.AddNewPolicyToolStripMenuItem1.PerformClick()
+        End Using
+        Assert.That(String.Join(" | ", seen), Does.Contain("title already exists!"))
+        Assert.AreEqual(1, PM.Rows(mf.PMFile.PmFilePath, "SELECT * FROM PolicyTree WHERE PolicyName = ?", "Leave").Rows.Count)
+    End Sub
+
+    <Test>
     Public Sub AddNewPolicyWithoutTheWizardAddsABlankPolicy()
         Dim mf As MainForm = StartSample()
         GlobalINIInst.UseWizard = False
@@ -242,6 +266,23 @@ Public Class TreeTests
     End Sub
 
     <Test>
+    Public Sub MoveDownPastAHeadingWhileSwappingPolicyRefs()
+        Dim mf As MainForm = StartSample()
+        Pick(mf, "Human Resources")
+        Using New Dialogs(Dialogs.Fill(Sub(f) DirectCast(f, AddNewHeadingForm).headingNameTextBox.Text = "Security", "OK"))
+            mf.AddNewHeadingToolStripMenuItem1.PerformClick()
+        End Using
+        mf.SwapPolicyRefWhenMovingToolStripMenuItem.Checked = True
+        Pick(mf, "Leave")
+        Using d As New Dialogs()
+            mf.MoveDownToolStripMenuItem1.PerformClick()
+            Assert.AreEqual(0, d.Seen.Count, String.Join(" | ", d.Seen))
+        End Using
+        Assert.AreEqual("Code of Conduct, Security, Leave", Shown(mf, "Human Resources"))
+        Assert.AreEqual("HR-002", Policy(mf, "Leave")("PolicyNo"))
+    End Sub
+
+    <Test>
     Public Sub CutAndPasteBeforeAfterAndAsChild()
         Dim mf As MainForm = StartSample()
         Pick(mf, "Workplace Safety")
@@ -262,6 +303,13 @@ Public Class TreeTests
         Assert.AreEqual("Leave", Shown(mf, "Health and Safety"))
         Assert.AreEqual(3, CInt(Policy(mf, "Leave")("PNodeID")))
         Assert.AreEqual("Workplace Safety, Code of Conduct", Shown(mf, "Human Resources"))
+        ' A heading pasted one level deeper takes its policies down with it.
+        Pick(mf, "Human Resources")
+        mf.CutToolStripMenuItem1.PerformClick()
+        Pick(mf, "Health and Safety")
+        mf.AsChildToolStripMenuItem1.PerformClick()
+        Assert.AreEqual(3, CInt(Policy(mf, "Human Resources")("Depth")))
+        Assert.AreEqual(4, CInt(Policy(mf, "Code of Conduct")("Depth")))
     End Sub
 
     <Test>
@@ -279,6 +327,14 @@ Public Class TreeTests
         End Using
         Assert.AreEqual("PN 1.2", Policy(mf, "Leave")("PolicyNo"))
         Assert.AreEqual("PN 2.1", Policy(mf, "Workplace Safety")("PolicyNo"))
+        ' A new policy after such refs still gets one.
+        GlobalINIInst.UseWizard = False
+        Pick(mf, "Health and Safety")
+        Using d As New Dialogs(Dialogs.Fill(Sub(f) DirectCast(f, AddNewPolicyWithBlank).policyNameTextBox.Text = "First Aid", "OK"))
+            mf.AddNewPolicyToolStripMenuItem.PerformClick()
+            Assert.AreEqual(1, d.Seen.Count, String.Join(" | ", d.Seen))
+        End Using
+        Assert.AreEqual("PN0001", Policy(mf, "First Aid")("PolicyNo"))
     End Sub
 
     ''' <summary>The employee picker's answer: adds each name from the employee list, then OK.</summary>
@@ -331,6 +387,24 @@ Public Class TreeTests
     End Sub
 
     <Test>
+    Public Sub CheckingTheOnlySubgroupChecksItsGroup()
+        Dim mf As MainForm = StartSample()
+        BradanorCommData.EmpListDb.ExecuteNonQuery("INSERT INTO EmployeeTree (GroupName, Depth, NodeOrder, PNodeID, NodeType) VALUES ('Staff', 2, 2, 1, 'Group')")
+        Dim staff As Integer = CInt(BradanorCommData.EmpListDb.ExecuteReader("SELECT MAX(EmployeeTreeID) FROM EmployeeTree").Rows(0)(0))
+        BradanorCommData.EmpListDb.ExecuteNonQuery("INSERT INTO EmployeeTree (GroupName, Depth, NodeOrder, PNodeID, NodeType) VALUES ('Sales', 3, 1, " & staff & ", 'Group')")
+        Pick(mf, "Leave")
+        Using New Dialogs(Dialogs.Fill(Sub(f)
+                                           Dim tree As TreeControl = DirectCast(f, SelectEmployeesForm).TreeControl1
+                                           tree.Nodes(0).Checked = False
+                                           PM.FindNode(tree.Nodes, "Sales").Checked = True
+                                       End Sub, "OK"))
+            mf.whomToApplyButton.PerformClick()
+        End Using
+        Assert.AreEqual("Staff", mf.whomToApplyTextBox.Text)
+        Assert.AreEqual(1, PM.Rows(mf.PMFile.PmFilePath, "SELECT * FROM PolicyTreeEmployeeTree WHERE PolicyTreeID = 5 AND EmployeeTreeID = ?", staff).Rows.Count)
+    End Sub
+
+    <Test>
     Public Sub AssignToTagsLinksThePolicyToTheChosenTags()
         Dim mf As MainForm = StartSample()
         Pick(mf, "Leave")
@@ -346,6 +420,23 @@ Public Class TreeTests
         Assert.AreEqual("QA/Legislation", mf.tagsTextBox.Text)
         Dim tags As DataTable = PM.Rows(mf.PMFile.PmFilePath, "SELECT TagName FROM PolicyTreeTags INNER JOIN Tags ON PolicyTreeTags.TagsID = Tags.TagsID WHERE PolicyTreeID = 5 ORDER BY TagName")
         Assert.AreEqual("Legislation, QA", String.Join(", ", tags.Rows.Cast(Of DataRow)().Select(Function(t) CStr(t(0)))))
+    End Sub
+
+    <Test>
+    Public Sub AssignToTagsKeepsTheChoiceAcrossTheTagEditor()
+        Dim mf As MainForm = StartSample()
+        Pick(mf, "Leave")
+        Using New Dialogs(Dialogs.Fill(Sub(f)
+                                           Dim d As AssignToTagsForm = DirectCast(f, AssignToTagsForm)
+                                           d.ListView1.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "QA").Selected = True
+                                           d.addButton.PerformClick()
+                                           Using Nested(f, Dialogs.Fill(Sub(g) Dialogs.Pump(200), "OK"))
+                                               d.editTagsButton.PerformClick()
+                                           End Using
+                                       End Sub, "OK"))
+            mf.tagButton.PerformClick()
+        End Using
+        Assert.AreEqual("QA", mf.tagsTextBox.Text)
     End Sub
 
     <Test>
