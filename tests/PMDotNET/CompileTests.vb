@@ -1,6 +1,6 @@
 Imports Policies_Manual_DotNET
 
-''' <summary>E1–E2: compiling the handbook into the editor, and to an HTML site.</summary>
+''' <summary>Compiling the handbook into the editor, and to an HTML site.</summary>
 <TestFixture>
 Public Class CompileTests
     <TearDown>

@@ -1,7 +1,7 @@
 Imports Policies_Manual_DotNET
 Imports Crownwood.DotNetMagic.Controls
 
-''' <summary>D1–D10: viewing and editing a policy's text in the editor (Tern1) through the menus, tool strips and the editor's right-click menu.</summary>
+''' <summary>Viewing and editing a policy's text in the editor (Tern1) through the menus, tool strips and the editor's right-click menu.</summary>
 <TestFixture>
 Public Class EditorTests
     <TearDown>

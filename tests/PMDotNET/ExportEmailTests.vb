@@ -2,7 +2,7 @@ Imports System.Xml.Linq
 Imports Crownwood.DotNetMagic.Controls
 Imports Policies_Manual_DotNET
 
-''' <summary>F1, F2, K1, K2, K4: policies exported to and imported from a workbook, e-mailed, notified, and their compliance.</summary>
+''' <summary>Policies exported to and imported from a workbook, e-mailed, notified, and their compliance.</summary>
 <TestFixture>
 Public Class ExportEmailTests
     ''' <summary>The harness's first employee as the employee trees show her.</summary>

@@ -1,7 +1,7 @@
 Imports Policies_Manual_DotNET
 
 ''' <summary>
-''' The jobs of the forms the first commit lacked: C9, B1, L1, D6, J1, J2/J10, J4, J8, J9, N2
+''' The jobs of the forms the first commit lacked.
 ''' and the evaluation notice, each from its menu item in the shipped (Professional) edition.
 ''' </summary>
 <TestFixture>
@@ -33,7 +33,7 @@ Public Class FormsTests
                             End Sub, "OK")
     End Function
 
-    ''' <summary>C9: the professional edition asks no admin password; every heading and policy goes.</summary>
+    ''' <summary>The professional edition asks no admin password; every heading and policy goes.</summary>
     <Test>
     Public Sub RemoveAllPoliciesEmptiesTheHandbook()
         Dim mf As MainForm = PM.StartWithNewHandbook("Staff Handbook", True)
@@ -45,7 +45,7 @@ Public Class FormsTests
         Assert.AreEqual(0, mf.TreeControl1.Nodes(0).Nodes.Count)
     End Sub
 
-    ''' <summary>C9: once a policy was e-mailed, every node is only flagged deleted, and leaves the tree.</summary>
+    ''' <summary>Once a policy was e-mailed, every node is only flagged deleted, and leaves the tree.</summary>
     <Test>
     Public Sub RemoveAllPoliciesOnlyFlagsThemOnceOneWasEmailed()
         Dim mf As MainForm = PM.StartWithNewHandbook("Staff Handbook", True)
@@ -59,7 +59,7 @@ Public Class FormsTests
         Assert.AreEqual(0, mf.TreeControl1.Nodes(0).Nodes.Count)
     End Sub
 
-    ''' <summary>L1: version control turned on is kept in the handbook.</summary>
+    ''' <summary>Version control turned on is kept in the handbook.</summary>
     <Test>
     Public Sub VersionControlTurnedOnIsKeptInTheHandbook()
         Dim mf As MainForm = PM.StartWithNewHandbook("Staff Handbook")
@@ -69,7 +69,7 @@ Public Class FormsTests
         Assert.IsTrue(CBool(PM.Rows(mf.PMFile.PmFilePath, "SELECT * FROM PolicyVersionControlMode").Rows(0)("ModeOn")))
     End Sub
 
-    ''' <summary>B1: with version control on, Save asks first, and a major change raises the major version.</summary>
+    ''' <summary>With version control on, Save asks first, and a major change raises the major version.</summary>
     <Test>
     Public Sub SaveUnderVersionControlAsksFirstAndRaisesTheVersion()
         Dim mf As MainForm = PM.StartWithNewHandbook("Staff Handbook", True)
@@ -88,7 +88,7 @@ Public Class FormsTests
         Assert.That(PM.Rows(mf.PMFile.PmFilePath, "SELECT * FROM PolicyText WHERE PolicyTreeID = ?", id).Rows(0)("Description"), Does.Contain("Revised."))
     End Sub
 
-    ''' <summary>D6: a hyperlink inserted, then edited, is saved in the policy text.</summary>
+    ''' <summary>A hyperlink inserted, then edited, is saved in the policy text.</summary>
     <Test>
     Public Sub AHyperlinkInsertedThenEditedIsSavedInThePolicyText()
         Dim mf As MainForm = PM.StartWithNewHandbook("Staff Handbook", True)
@@ -109,7 +109,7 @@ Public Class FormsTests
         Assert.That(text, Does.Contain("Fair Work Ombudsman"))
     End Sub
 
-    ''' <summary>J4: a renamed term is stored and shows in the menus.</summary>
+    ''' <summary>A renamed term is stored and shows in the menus.</summary>
     <Test>
     Public Sub ARenamedTermShowsInTheMenus()
         Dim mf As MainForm = PM.StartWithNewHandbook("Staff Handbook")
@@ -121,7 +121,7 @@ Public Class FormsTests
         Assert.AreEqual("Procedure", PM.Rows(GlobalINIInst.GlobalINIDBInst.DataSourcePath, "SELECT * FROM Terminology WHERE TerminologyID = 3").Rows(0)("Singular"))
     End Sub
 
-    ''' <summary>J1: the employee editor's Settings make the e-mail address optional.</summary>
+    ''' <summary>The employee editor's Settings make the e-mail address optional.</summary>
     <Test>
     Public Sub EmployeeSettingsMakeTheEmailOptional()
         Dim mf As MainForm = PM.StartWithNewHandbook("Staff Handbook")
@@ -140,7 +140,7 @@ Public Class FormsTests
         Assert.IsTrue(CBool(setting("FName")))
     End Sub
 
-    ''' <summary>J2, J10: the professional edition offers no employee database mapping and no admin password.</summary>
+    ''' <summary>The professional edition offers no employee database mapping and no admin password.</summary>
     <Test>
     Public Sub TheProfessionalEditionOffersNoEmployeeDatabaseMappingNorAdminPassword()
         Dim mf As MainForm = PM.StartWithNewHandbook("Staff Handbook")
@@ -148,7 +148,7 @@ Public Class FormsTests
         Assert.IsFalse(mf.ChangeAdminPasswordToolStripMenuItem.Available)
     End Sub
 
-    ''' <summary>J8: reconfigured to blank policies, Add New Policy opens the blank policy form.</summary>
+    ''' <summary>Reconfigured to blank policies, Add New Policy opens the blank policy form.</summary>
     <Test>
     Public Sub ReconfiguredToBlankPoliciesAddNewPolicyOpensTheBlankForm()
         Dim mf As MainForm = PM.StartWithNewHandbook("Staff Handbook", True)
@@ -167,7 +167,7 @@ Public Class FormsTests
         Assert.IsInstanceOf(Of AddNewPolicyWithBlank)(shown)
     End Sub
 
-    ''' <summary>J9: the e-mail body text is stored in the handbook.</summary>
+    ''' <summary>The e-mail body text is stored in the handbook.</summary>
     <Test>
     Public Sub EmailBodyTextIsStoredInTheHandbook()
         Dim mf As MainForm = PM.StartWithNewHandbook("Staff Handbook")
@@ -177,7 +177,7 @@ Public Class FormsTests
         Assert.AreEqual("Dear staff of <COMPANY>, please read.", PM.Rows(mf.PMFile.PmFilePath, "SELECT * FROM EmailBodyText").Rows(0)("BodyText"))
     End Sub
 
-    ''' <summary>J9: the tree background image turned on is stored and shown behind the policy tree.</summary>
+    ''' <summary>The tree background image turned on is stored and shown behind the policy tree.</summary>
     <Test>
     Public Sub TreeBackgroundImageTurnedOnShowsBehindTheTree()
         Dim mf As MainForm = PM.StartWithNewHandbook("Staff Handbook")
@@ -189,7 +189,7 @@ Public Class FormsTests
         Assert.IsNotNull(mf.TreeControl1.BackgroundImage)
     End Sub
 
-    ''' <summary>N2: About shows the edition and year version; Modification History shows ModifLog.rtf.</summary>
+    ''' <summary>About shows the edition and year version; Modification History shows ModifLog.rtf.</summary>
     <Test>
     Public Sub AboutAndModificationHistoryShowTheProductAndItsHistory()
         Dim mf As MainForm = PM.StartWithNewHandbook("Staff Handbook")

@@ -1,7 +1,7 @@
 Imports Policies_Manual_DotNET
 Imports Crownwood.DotNetMagic.Controls
 
-''' <summary>A4–A7, B1, B2, L2: opening, converting, saving and closing handbooks, the employee database, the policy log.</summary>
+''' <summary>Opening, converting, saving and closing handbooks, the employee database, the policy log.</summary>
 <TestFixture>
 Public Class HandbookFileTests
     <TearDown>
@@ -9,7 +9,7 @@ Public Class HandbookFileTests
         PM.Finish()
     End Sub
 
-    ''' <summary>A4, A6: Open › Other Files binds the existing employee database; Open › Recent reopens the first handbook.</summary>
+    ''' <summary>Open › Other Files binds the existing employee database; Open › Recent reopens the first handbook.</summary>
     <Test>
     Public Sub OpenKeepsTheRecentFilesAndBindsTheEmployeeDatabase()
         Dim mf As MainForm = PM.StartWithNewHandbook("Staff Handbook")
@@ -31,7 +31,7 @@ Public Class HandbookFileTests
         CollectionAssert.AreEqual({first, other}, RecentFiles())
     End Sub
 
-    ''' <summary>A5: a handbook of the old format goes through the conversion wizard into a new file, which opens.</summary>
+    ''' <summary>A handbook of the old format goes through the conversion wizard into a new file, which opens.</summary>
     <Test>
     Public Sub ALegacyHandbookIsConvertedAndOpened()
         Dim mf As MainForm = PM.StartWithNewHandbook()
@@ -69,7 +69,7 @@ Public Class HandbookFileTests
         CollectionAssert.Contains(RecentFiles(), converted)
     End Sub
 
-    ''' <summary>A6: a handbook whose employee database has gone restores it from the copy it holds.</summary>
+    ''' <summary>A handbook whose employee database has gone restores it from the copy it holds.</summary>
     <Test>
     Public Sub AMissingEmployeeDatabaseIsRestoredFromTheHandbook()
         Dim mf As MainForm = PM.StartWithNewHandbook()
@@ -84,7 +84,7 @@ Public Class HandbookFileTests
         Assert.IsFalse(mf.TmpPanel.Visible, "the handbook is open")
     End Sub
 
-    ''' <summary>A6: an employee database older than the handbook's copy is backed up and replaced by that copy when the user agrees.</summary>
+    ''' <summary>An employee database older than the handbook's copy is backed up and replaced by that copy when the user agrees.</summary>
     <Test>
     Public Sub AnOlderEmployeeDatabaseIsBackedUpAndReplacedByTheHandbooksCopy()
         Dim mf As MainForm = PM.StartWithNewHandbook()
@@ -99,7 +99,7 @@ Public Class HandbookFileTests
         Assert.AreEqual(1, PM.Rows(Path.Combine(folder, name), "SELECT * FROM EmployeeTree WHERE LastName = ?", "Smith").Rows.Count)
     End Sub
 
-    ''' <summary>A7: Exit asks to save the edited policy; Cancel keeps the window, No closes it unsaved.</summary>
+    ''' <summary>Exit asks to save the edited policy; Cancel keeps the window, No closes it unsaved.</summary>
     <Test>
     Public Sub ExitOffersToSaveTheEditedPolicy()
         Dim mf As MainForm = OpenSamplePolicy()
@@ -116,7 +116,7 @@ Public Class HandbookFileTests
         Assert.That(PolicyDocument(mf), Does.Not.Contain("Unsaved line."))
     End Sub
 
-    ''' <summary>B1: with version control on, Save writes the policy's text and name, raises its version and logs a snapshot.</summary>
+    ''' <summary>With version control on, Save writes the policy's text and name, raises its version and logs a snapshot.</summary>
     <Test>
     Public Sub SaveWritesThePolicyRaisesItsVersionAndLogsIt()
         Dim mf As MainForm = OpenSamplePolicy()
@@ -145,7 +145,7 @@ Public Class HandbookFileTests
         Assert.AreEqual(1, documents.Distinct().Count(), String.Join(" | ", documents))
     End Sub
 
-    ''' <summary>B2: Save As copies the handbook, with the open policy's unsaved edit once the user saves it, and goes on in the copy.</summary>
+    ''' <summary>Save As copies the handbook, with the open policy's unsaved edit once the user saves it, and goes on in the copy.</summary>
     <Test>
     Public Sub SaveAsCopiesTheHandbookAndOpensTheCopy()
         Dim mf As MainForm = OpenSamplePolicy()
@@ -163,7 +163,7 @@ Public Class HandbookFileTests
         Assert.That(PolicyDocument(mf), Does.Contain("Unsaved line."))
     End Sub
 
-    ''' <summary>L2: the policy log lists the saved versions, and a version shows its text.</summary>
+    ''' <summary>The policy log lists the saved versions, and a version shows its text.</summary>
     <Test>
     Public Sub PolicyLogListsTheVersionsAndShowsOne()
         Dim mf As MainForm = OpenSamplePolicy()

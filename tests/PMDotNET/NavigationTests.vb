@@ -1,7 +1,7 @@
 Imports Policies_Manual_DotNET
 Imports Crownwood.DotNetMagic.Controls
 
-''' <summary>G1–G4: search, search and replace, arrange by, the side bar and the Home page, on the sample handbook.</summary>
+''' <summary>Search, search and replace, arrange by, the side bar and the Home page, on the sample handbook.</summary>
 <TestFixture>
 Public Class NavigationTests
     <TearDown>
@@ -56,7 +56,7 @@ Public Class NavigationTests
         Assert.That(doc, Does.Not.Contain("hazards"))
     End Sub
 
-    ''' <summary>G3: arranged by whom to apply, by tags (a placeholder while none is assigned) or by author, each group lists its own policies.</summary>
+    ''' <summary>Arranged by whom to apply, by tags (a placeholder while none is assigned) or by author, each group lists its own policies.</summary>
     <Test>
     Public Sub ArrangeByGroupsThePoliciesByWhomToApplyTagsAndAuthor()
         Dim mf As MainForm = StartSample()

@@ -1,6 +1,6 @@
 Imports Policies_Manual_DotNET
 
-''' <summary>E3, E4: the compiled handbook exported to RTF and PDF, printed and previewed.</summary>
+''' <summary>The compiled handbook exported to RTF and PDF, printed and previewed.</summary>
 <TestFixture>
 Public Class PrintTests
     <TearDown>

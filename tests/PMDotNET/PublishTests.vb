@@ -1,7 +1,7 @@
 Imports Policies_Manual_DotNET
 Imports Crownwood.DotNetMagic.Controls
 
-''' <summary>M1–M3, C3/C4, K6: publishing to the dashboard stand-in, deleting there, its sign-in and web approvals.</summary>
+''' <summary>Publishing to the dashboard stand-in, deleting there, its sign-in and web approvals.</summary>
 <TestFixture>
 Public Class PublishTests
     Private _server As Process

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports Policies_Manual_DotNET
 Imports Crownwood.DotNetMagic.Controls
 
-''' <summary>H1–H3: the resource library (Resources\ beside the exe: Leave.rtf, Code of Conduct.pdf), the bundled resources, its mapped folder, and the policies written out as resource RTF files.</summary>
+''' <summary>The resource library (Resources\ beside the exe: Leave.rtf, Code of Conduct.pdf), the bundled resources, its mapped folder, and the policies written out as resource RTF files.</summary>
 <TestFixture>
 Public Class ResourceTests
     <TearDown>
@@ -97,7 +97,7 @@ Public Class ResourceTests
         Assert.AreEqual(folder, File.ReadAllText(explorer & ".args").Trim(), "the folder shown")
     End Sub
 
-    ''' <summary>H3: Update Resource Folder replaces the library beside the exe by the handbook's policies, then shows it.</summary>
+    ''' <summary>Update Resource Folder replaces the library beside the exe by the handbook's policies, then shows it.</summary>
     <Test>
     Public Sub UpdateResourceFolderReplacesTheLibraryByTheHandbooksPolicies()
         Dim mf As MainForm = PM.StartWithNewHandbook("Staff Handbook", True)

@@ -1,7 +1,7 @@
 Imports Policies_Manual_DotNET
 Imports Crownwood.DotNetMagic.Controls
 
-''' <summary>J1, J3, J5, J6, J7, K3, N1, N3: employees, tags, styles, company and client details, a manual notification, the user guide and the activation re-check.</summary>
+''' <summary>Employees, tags, styles, company and client details, a manual notification, the user guide and the activation re-check.</summary>
 <TestFixture>
 Public Class SettingsTests
     <TearDown>
@@ -64,7 +64,7 @@ Public Class SettingsTests
         Assert.AreEqual("Acme Holdings", GlobalINIInst.GlobalINIDBInst.ExecuteReader("SELECT BusiEntityName FROM CompanyDetails").Rows(0)(0))
     End Sub
 
-    ''' <summary>J7: in the shared-employee edition a new handbook asks for its client's details and keeps them.</summary>
+    ''' <summary>In the shared-employee edition a new handbook asks for its client's details and keeps them.</summary>
     <Test>
     Public Sub ANewHandbookOfTheSharedEmployeeEditionKeepsItsClientDetails()
         Dim plain As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".ini")
@@ -129,7 +129,7 @@ Public Class SettingsTests
         Assert.IsFalse(File.Exists(page), "the page goes when the guide closes")
     End Sub
 
-    ''' <summary>N1: Help › Help hands the shipped help file to the system to open; while the test runs, the
+    ''' <summary>Help › Help hands the shipped help file to the system to open; while the test runs, the
     ''' file is a script that notes the path it was started by (PM.NotingScript).</summary>
     <Test>
     Public Sub HelpOpensTheHelpFile()

@@ -1,6 +1,6 @@
 Imports Policies_Manual_DotNET
 
-''' <summary>A2/A3: the start behind the licence check, the first run's company details, a new handbook.</summary>
+''' <summary>The start behind the licence check, the first run's company details, a new handbook.</summary>
 <TestFixture>
 Public Class StartTests
     <TearDown>
@@ -9,7 +9,7 @@ Public Class StartTests
     End Sub
 
     ''' <summary>
-    ''' A2: the main window's first tick runs the activation check, which the stand-in refuses, and
+    ''' The main window's first tick runs the activation check, which the stand-in refuses, and
     ''' the program ends there. It ends the process, so it runs in a child process.
     ''' </summary>
     <Test>
@@ -51,7 +51,7 @@ Public Class StartTests
         Assert.AreEqual(1, empDb.ExecuteReader("SELECT * FROM EmployeeTree WHERE LastName = 'Smith'").Rows.Count)
     End Sub
 
-    ''' <summary>A3: File › New from the sample template, on the employee database already there: the copy is named after its file and its policies are stamped.</summary>
+    ''' <summary>File › New from the sample template, on the employee database already there: the copy is named after its file and its policies are stamped.</summary>
     <Test>
     Public Sub NewFromTheSampleTemplateIsNamedAfterItsFileAndStamped()
         Dim mf As MainForm = PM.StartWithNewHandbook("Staff Handbook")

@@ -1,7 +1,7 @@
 Imports Policies_Manual_DotNET
 Imports Crownwood.DotNetMagic.Controls
 
-''' <summary>C1–C10, I1–I3: the policy tree's jobs and the policy information panel, on the sample handbook.</summary>
+''' <summary>The policy tree's jobs and the policy information panel, on the sample handbook.</summary>
 <TestFixture>
 Public Class TreeTests
     <TearDown>

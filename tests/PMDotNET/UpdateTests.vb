@@ -1,6 +1,6 @@
 Imports Policies_Manual_DotNET
 
-''' <summary>N4: Help › Check for Updates against the update server stand-in, for each of its answers.</summary>
+''' <summary>Help › Check for Updates against the update server stand-in, for each of its answers.</summary>
 <TestFixture>
 Public Class UpdateTests
     Private _server As Process
