@@ -716,7 +716,6 @@ End Function 'isValidAdminPassword
 
 
     Private Sub searchScopeComboBox_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles searchScopeComboBox.SelectedIndexChanged
-        Dim abc As Integer = 1
     End Sub
 
 
