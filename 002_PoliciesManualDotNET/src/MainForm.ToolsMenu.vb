@@ -174,7 +174,7 @@ Partial Public Class MainForm
     ''' </summary>
     Private Sub Timer7_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer7.Tick
         Timer7.Enabled = False
-        Dim ppbF2 As Handbook
+        Dim handbookToEmail As Handbook
         Dim isUsingWebApproval As Boolean = IsWebApprovalActivated()
         Dim dashboardCompany As String
         Dim dashboardUser As String = ""
@@ -186,15 +186,15 @@ Partial Public Class MainForm
         If isUsingWebApproval Then
             CheckDashboardAuthentication(dashboardUser, dashboardPwd, dashboardCompany)
         End If
-        ppbF2 = New Handbook
-        ppbF2.MainForm = Me
+        handbookToEmail = New Handbook
+        handbookToEmail.MainForm = Me
         ' The policy tree gets the same ArrayList that holds what to email, so CompileToEmail
         ' builds exactly the policies chosen in the dialog.
         _policyTree.WhatToCompileArr = _whatToEmailArr
-        ppbF2.CompileToEmail()
+        handbookToEmail.CompileToEmail()
         ' The email is built only when drafting succeeded; a failed compile ends the tick with no
         ' message from this method.
-        If ppbF2.IsDraftingSuccessful Then
+        If handbookToEmail.IsDraftingSuccessful Then
             Dim SendEmailInst As New Email
             SendEmailInst.MainForm = Me
             SendEmailInst.WhomToEmailArr = _whomToEmailArr

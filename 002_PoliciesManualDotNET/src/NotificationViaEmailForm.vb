@@ -199,9 +199,9 @@ Public Class NotificationViaEmailForm
             ' The caller must replace _whatToNotifyArr before the top-level call, because this
             ' method only ever adds to it.
             If pNode Is Nothing Then
-                Dim xx As Integer
-                For xx = 0 To TreeControl1.Nodes.Count - 1
-                    Dim md As Crownwood.DotNetMagic.Controls.Node = TreeControl1.Nodes(xx)
+                Dim n As Integer
+                For n = 0 To TreeControl1.Nodes.Count - 1
+                    Dim md As Crownwood.DotNetMagic.Controls.Node = TreeControl1.Nodes(n)
                     If md.Checked = True Then
                         nodeInfo = CType(md.Tag, PolicyTree.TNodeInfo)
                         ' The NodeType string is compared case-insensitively with the name of

@@ -200,7 +200,7 @@ Partial Public Class PolicyTree
                 'Update sort order of cut node
                 Dim al As New ArrayList
                 Dim inserted As Boolean = False
-                Dim bool1 As Boolean = False
+                Dim atInsertPoint As Boolean = False
                 Dim index As Integer = 0
 
                 'As long as current index does not reach maximum index(row count), keep searching PolicyTreeID
@@ -216,15 +216,15 @@ Partial Public Class PolicyTree
                             End While
                             If idx < dataTable.Rows.Count Then
                                 If dataTable.Rows(idx)("PolicyTreeID") = selNodeInfo.PolicyTreeID Then
-                                    bool1 = True
+                                    atInsertPoint = True
                                 End If
                             End If
                         End If
                     End If
                     ' inserted makes sure the cut node goes in only once, even though the Before
                     ' check can raise the flag again on later passes.
-                    If bool1 And Not inserted Then
-                        bool1 = False
+                    If atInsertPoint And Not inserted Then
+                        atInsertPoint = False
                         al.Add(_cutTreeNodeInfo.PolicyTreeID)
                         inserted = True
                         Continue Do
@@ -237,7 +237,7 @@ Partial Public Class PolicyTree
 
                     If pasteWhere = PasteWhere.After Then
                         If dataTable.Rows(index)("PolicyTreeID") = selNodeInfo.PolicyTreeID Then
-                            bool1 = True
+                            atInsertPoint = True
                         End If
                     End If
 
@@ -344,15 +344,15 @@ Partial Public Class PolicyTree
             End With
 
             ' determine if there is any policies sent
-            Dim temp As Boolean
-            ' temp becomes True only when nothing under the root was ever emailed; otherwise it
-            ' stays False.
+            Dim deletePermanently As Boolean
+            ' deletePermanently becomes True only when nothing under the root was ever emailed;
+            ' otherwise it stays False.
             If Not Email.AnySubNodeEmailedEverBefore(_mainForm.PMFile.Database, _mainForm.TreeControl1.GetFirstNode()) Then
-                temp = True
+                deletePermanently = True
             End If
 
             ' traverse & hide policies from policy tree
-            TraverseTreeNodesToRemove(removeAllPoliciesForm, temp, Nothing)
+            TraverseTreeNodesToRemove(removeAllPoliciesForm, deletePermanently, Nothing)
 
             removeAllPoliciesForm.Label1.Text = "Completed!"
             removeAllPoliciesForm.Label1.Refresh()
