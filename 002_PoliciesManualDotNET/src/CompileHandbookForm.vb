@@ -403,13 +403,13 @@ Public Class CompileHandbookForm
             ' radio buttons unchecked, as the designer left them.
             locVal = row("DetailsLoc")
             ' Set radio buttons according to location of details
-            If locVal = CInt(1) Then
+            If locVal = 1 Then
                 loc1RadioButton.Checked = True
-            ElseIf locVal = CInt(2) Then
+            ElseIf locVal = 2 Then
                 loc2RadioButton.Checked = True
-            ElseIf locVal = CInt(3) Then
+            ElseIf locVal = 3 Then
                 loc3RadioButton.Checked = True
-            ElseIf locVal = CInt(4) Then
+            ElseIf locVal = 4 Then
                 loc4RadioButton.Checked = True
             End If
 
