@@ -53,7 +53,6 @@ Public Class ImportData
 
             xlApp = New Excel.Application
 
-            'fix bug 751
             If excelVersion = ExcelVersion.Excel2007 Then
                 ' Skipping Office file validation lets Workbooks.Open go ahead without the
                 ' validation check when excelVersion reports Excel 2007.
