@@ -263,9 +263,6 @@ Partial Public Class MainForm
                                    Path.Combine(CommonAppDataProductDir, SettingsINIFileName)) = False Then
                     Throw New Exception("File Encryption failed!")
                 End If
-                If File.Exists(Path.Combine(Decrypted_FileDir, tmpfn & ".ini")) Then
-                    Kill(Path.Combine(Decrypted_FileDir, tmpfn & ".ini"))
-                End If
             End If
         End With
         Finally
