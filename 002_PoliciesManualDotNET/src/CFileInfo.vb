@@ -25,9 +25,10 @@ Public Class CFileInfo
 		For check As Integer = 1 To 600
 			Threading.Thread.Sleep(500)
 			Application.DoEvents()
-			If File.Exists(filePath) AndAlso Not FileInUse(filePath) AndAlso New FileInfo(filePath).Length > 0 Then
-				If New FileInfo(filePath).Length = lastLength Then Exit For
-				lastLength = New FileInfo(filePath).Length
+			If File.Exists(filePath) AndAlso Not FileInUse(filePath) Then
+				Dim length As Long = New FileInfo(filePath).Length
+				If length > 0 AndAlso length = lastLength Then Exit For
+				lastLength = length
 			End If
 		Next
 	End Sub
