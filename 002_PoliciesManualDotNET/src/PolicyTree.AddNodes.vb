@@ -405,7 +405,7 @@ Partial Public Class PolicyTree
                 ' the end.
                 num = value.Substring(2)
                 ' Suffixes that are not numeric are skipped and do not affect the count.
-                If IsNumeric(num) AndAlso Integer.TryParse(num, parsed) AndAlso parsed > maxCount Then
+                If Integer.TryParse(num, parsed) AndAlso parsed > maxCount Then
                     maxCount = parsed
                 End If
             Next
