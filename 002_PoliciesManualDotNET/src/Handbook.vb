@@ -2222,8 +2222,8 @@ Public Class Handbook
     ''' <summary>
     ''' E-mail variant of the RTF build. It prepares the main editor the same way but delegates
     ''' traversal to PolicyTree.TraverseTreeNodes2_Email and does not use sb. The TOC goes in at the
-    ''' stored _tocBeginLine and _tocBeginCol without a tocloc lookup or title. The result is saved
-    ''' to CompiledPoliciesPath, and success is recorded in IsDraftingSuccessful.
+    ''' position PolicyTree records (TocBeginLine, TocBeginCol) without a tocloc lookup or title.
+    ''' The result is saved to CompiledPoliciesPath, and success is recorded in IsDraftingSuccessful.
     ''' </summary>
     Private Sub _progressBarFormToEmail_RunCompilation() Handles _progressBarFormToEmail.RunCompilation
 
@@ -2284,7 +2284,7 @@ Public Class Handbook
 
             _progressBarFormToEmail.Label1.Text = "Inserting table of content..."
             _progressBarFormToEmail.Label1.Refresh()
-            _tern1.SetTerCursorPos(_tocBeginLine, _tocBeginCol, True)
+            _tern1.SetTerCursorPos(_mainForm.PolicyTree.TocBeginLine, _mainForm.PolicyTree.TocBeginCol, True)
             _tern1.TerInsertToc(True)
 
             With _mainForm.TernWin          'edit TOC pagelevel Style

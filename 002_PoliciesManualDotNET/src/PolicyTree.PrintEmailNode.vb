@@ -248,10 +248,8 @@ Partial Public Class PolicyTree
                     _mainForm.Tern1.InsertTerText(ControlChars.CrLf & ControlChars.NullChar, True)
                     _mainForm.Tern1.InsertTerText(ControlChars.CrLf & ControlChars.NullChar, True)
                     _mainForm.Tern1.InsertTerText(ControlChars.CrLf & ControlChars.NullChar, True)
-                    ' The position after the heading and its three blank lines is recorded first.
-                    ' After the second section break, text is inserted again at the heading's
-                    ' start and the fields are re-recorded, so the later position is the one
-                    ' _tocBeginLine and _tocBeginCol keep.
+                    ' The position after the heading and its three blank lines is recorded: the
+                    ' TOC goes in there, before the second section break.
                     _mainForm.Tern1.GetTerCursorPos(_tocBeginLine, _tocBeginCol)
 
                     _mainForm.Tern1.TerSectBreak(True)
@@ -260,8 +258,6 @@ Partial Public Class PolicyTree
                     'change page border, paper size to portrait again from landscape
                     _mainForm.Tern1.TerSetSectEx(numSections, leftM, 1, 1)
                     _mainForm.Tern1.SetTerCursorPos(lnNLMark, colNLMark, True)
-                    _mainForm.Tern1.InsertTerText("Table of Contents", True)
-                    _mainForm.Tern1.GetTerCursorPos(_tocBeginLine, _tocBeginCol)
 
                     _mainForm.Tern1.SetTerCursorPos(lnNLMark, colNLMark, True)
                     _mainForm.Tern1.TerSelectParaText(True)

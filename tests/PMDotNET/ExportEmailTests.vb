@@ -181,6 +181,9 @@ Public Class ExportEmailTests
         Dim attached As String = File.ReadAllText(Path.Combine(Path.ChangeExtension(mail, Nothing), "Compiled Policies.rtf"))
         Assert.That(attached, Does.Contain("two weeks ahead"))
         Assert.That(attached, Does.Not.Contain("Workplace Safety"))
+        ' The contents heading once, and the contents after it, not at the top of the document.
+        Assert.AreEqual(attached.IndexOf("Table of Contents"), attached.LastIndexOf("Table of Contents"))
+        Assert.Less(attached.IndexOf("Table of Contents"), attached.IndexOf("Leave\tab"))
         Assert.AreEqual("Leave", PM.Rows(mf.PMFile.PmFilePath, "SELECT EmailedPolicyName FROM SentEmailPolicyTree").Rows.Cast(Of DataRow).Single()(0))
         Assert.AreEqual(1, PM.Rows(mf.PMFile.PmFilePath, "SELECT * FROM EmployeeTreePolicyTree").Rows.Count)
     End Sub
