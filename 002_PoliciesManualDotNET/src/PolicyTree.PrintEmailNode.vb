@@ -257,7 +257,6 @@ Partial Public Class PolicyTree
                     _mainForm.Tern1.TerGetSectInfo(numSections, leftM, bDefaultHeader, topM)
                     'change page border, paper size to portrait again from landscape
                     _mainForm.Tern1.TerSetSectEx(numSections, leftM, 1, 1)
-                    _mainForm.Tern1.SetTerCursorPos(lnNLMark, colNLMark, True)
 
                     _mainForm.Tern1.SetTerCursorPos(lnNLMark, colNLMark, True)
                     _mainForm.Tern1.TerSelectParaText(True)
